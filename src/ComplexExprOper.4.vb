@@ -556,7 +556,7 @@ Partial Public Class ComplexExprOper
     End Function
 
 
-    Public Function multiplyOutExpr(ByVal numOnly As Boolean, ByVal denOnly As Boolean) As StepHolder
+    Public Function multiplyOutExpr(Optional ByVal numOnly As Boolean = False, Optional ByVal denOnly As Boolean = False) As StepHolder
 
         'Create the step holder
         Dim sh As New StepHolder(Nothing)

@@ -284,7 +284,7 @@ Public Class ComplexExprStr : Inherits ExprBase
     ''' numerator of 1 is dropped rather than written as "/1". With no denominator the result is 1
     ''' over the numerator, or just 1.
     ''' </summary>
-    Public Function invert(ByVal doAbs As Boolean) As String
+    Public Function invert(Optional ByVal doAbs As Boolean = False) As String
         Dim out As String
         If denominator.str <> "" Then
             out = numerator.oper & denominator.str

@@ -3,6 +3,7 @@
 ''' with parentheses and trig, root and log terms.
 ''' </summary>
 Public Class ComplexFactorStr : Inherits AlgStr
+    Public Enum ComplexFactorType : frontOnly : singleFactor : multipleFactors : End Enum ' kinds of factored term (values a guess: no caller names one)
 
     Private _allFactors As String
     ''' <summary>
@@ -358,7 +359,7 @@ Public Class ComplexFactorStr : Inherits AlgStr
     ''' This includes the factor at currentFactor itself. The FactorStr overload passes id + 1 so
     ''' the given factor is excluded, and prepFactor passes 0 to get every factor.
     ''' </summary>
-    Public Function getRemainingFactors(ByVal currentFactor As Integer) As String
+    Public Function getRemainingFactors(Optional ByVal currentFactor As Integer = 0) As String
         Dim returnStr As String = ""
         If parenDepth > 0 Or hasRoot Then
             Dim allFactors As ArrayList = getFactors()

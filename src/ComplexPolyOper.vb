@@ -1123,7 +1123,7 @@ Public Class ComplexPolyOper
 #End Region
 
 #Region "Individually Simplify the Expressions"
-    Public Function simplifyExpressions(ByVal dontMultiply As Boolean, _
+    Public Function simplifyExpressions(Optional ByVal dontMultiply As Boolean = False, _
         Optional ByVal noReduce As Boolean = False) As StepHolder
         Dim s As New StepHolder
         s.merge(simplifyExpressionsOnce(dontMultiply, noReduce))

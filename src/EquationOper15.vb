@@ -28,7 +28,7 @@ Partial Public Class EquationOper
         answerLoc = "Straight_Lines.htm#Slope_Intercept_Form"
 
 
-        _s.merge(simplifyRightSide)
+        _s.merge(simplifyRightSide(False))
         ' Only a line with y alone on the left and a linear, non-complex right side with no x
         ' in a denominator gets m and b. Anything else falls to the vertical or non-linear
         ' branch.
@@ -36,7 +36,7 @@ Partial Public Class EquationOper
             _s _
                 .add("y=mx+b", "To find the slope and y intercept, use the #y=mx+b# formula where #m=slope# and #b# is the #y intercept#.", 2)
             _s _
-                .addQuestion("Which of the following statements is true?", "y=mx+b where m=slope and b=y-intercept", "y=mx+b where b=slope and m=y-intercept", "y=mx+b where m=x-intercept and b=y-intercept", , 1)
+                .addQuestion("Which of the following statements is true?", "y=mx+b where m=slope and b=y-intercept", "y=mx+b where b=slope and m=y-intercept", "y=mx+b where m=x-intercept and b=y-intercept", "", 1)
             _s.changeDetailLevelLastStep(1, txt, answerLoc)
             _s.setTutorialLastStep(2, answerLoc)
             _s.setTutorialLastStep(3, answerLoc)

@@ -125,7 +125,7 @@ Partial Public Class Example
         Dim r As PolyStr = New PolyStr(eq)
         ' A polynomial of order below 2 has a constant derivative, which has no root and so no
         ' local extremum, so it is regenerated.
-        If r.get_order("x") < 2 Then
+        If r.order("x") < 2 Then
             Return localMinMax()
         End If
 

@@ -46,7 +46,7 @@ Partial Public Class frmInsert
         Dim Str As String = sender.Text
         Dim StartLoc As Integer = sender.SelectionStart
         sender.Clear()
-        For i = 0 To Str.Length - 1
+        For i As Integer = 0 To Str.Length - 1
             If Char.IsNumber(Str(i)) Then
                 ' Once a digit is lowered, later digits keep the offset, so "C12" lowers both 1
                 ' and 2. Any non-digit resets the offset to the baseline.

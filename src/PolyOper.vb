@@ -71,7 +71,7 @@ Public Class PolyOper
     ''' False, True, True, True) sets noRational, dontFactor, noExpand and noDoubleTriple to True
     ''' and leaves the others False.
     ''' </summary>
-    Public Sub New(ByVal initStr As String, ByVal pInfo As ProblemInfo, ByVal dontMultiply As Boolean, Optional ByVal forceToSingle As Boolean = False, Optional ByVal noRational As Boolean = False, Optional ByVal orig As Boolean = False, Optional ByVal divideIt As Boolean = False, Optional ByVal noArrange As Boolean = False, Optional ByVal dontFactor As Boolean = False, Optional ByVal noExpand As Boolean = False, Optional ByVal noDoubleTriple As Boolean = True, Optional ByVal noMinimize As Boolean = False, Optional ByVal forceArrange As Boolean = False, Optional ByVal noSinCos As Boolean = False, Optional ByVal multiplyOut As Boolean = False)
+    Public Sub New(ByVal initStr As String, ByVal pInfo As ProblemInfo, Optional ByVal dontMultiply As Boolean = False, Optional ByVal forceToSingle As Boolean = False, Optional ByVal noRational As Boolean = False, Optional ByVal orig As Boolean = False, Optional ByVal divideIt As Boolean = False, Optional ByVal noArrange As Boolean = False, Optional ByVal dontFactor As Boolean = False, Optional ByVal noExpand As Boolean = False, Optional ByVal noDoubleTriple As Boolean = True, Optional ByVal noMinimize As Boolean = False, Optional ByVal forceArrange As Boolean = False, Optional ByVal noSinCos As Boolean = False, Optional ByVal multiplyOut As Boolean = False)
         MyBase.new()
         cPolyTxt = New ComplexPolyStr(initStr)
         _dontMultiply = dontMultiply

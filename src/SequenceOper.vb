@@ -125,7 +125,7 @@ Public Class SequenceOper
                 sh.merge(findTheNthTerm(n, noidentify))
                 ' addplus gives a_n a leading sign so it can follow a<S>1<s> directly. For
                 ' example, with n=10 and terms 3,5,7 this yields "10/2*(3+21)".
-                Dim nthTermStr As ExprStr = New EquationStr(sh.last).rightSide
+                Dim nthTermStr As ExprStr = New ExprStr(New EquationStr(sh.last).rightSide.str)
                 Dim end2plus As String = nthTermStr.addplus
 
                 'replace variables with values

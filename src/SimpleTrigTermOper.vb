@@ -713,7 +713,7 @@ Public Class SimpleTrigTermOper
         Return returnStep
     End Function
 
-    Public Function findPeriodPhaseAmplitude(ByVal periodOnly As Boolean) As StepHolder
+    Public Function findPeriodPhaseAmplitude(Optional ByVal periodOnly As Boolean = False) As StepHolder
         Dim returnStep As StepHolder = New StepHolder(Nothing)
         Dim detailParen As PolyStr = New PolyStr(cTrigTxt.str)
         Dim vSh As String = ""

@@ -60,6 +60,9 @@ Public Class StepHolder
             Return localStep(i)
         End Get
     End Property
+    Public Function [step](ByVal i As Integer) As probStep
+        Return localStep(i)
+    End Function
     Public _indeterminateForm As Boolean
     Public _showSlope As Boolean
     ''' <summary>
@@ -105,10 +108,14 @@ Public Class StepHolder
             _topDrawData = Value
         End Set
     End Property
-    Public ReadOnly Property cantUseSub() As Boolean
+    Private _cantUseSub As Boolean
+    Public Property cantUseSub() As Boolean
         Get
-            If Last.IndexOf("Can't use") >= 0 Then Return True Else Return False
+            If _cantUseSub Or Last.IndexOf("Can't use") >= 0 Then Return True Else Return False
         End Get
+        Set(ByVal Value As Boolean)
+            _cantUseSub = Value
+        End Set
     End Property
     Public Property lastStepId() As Integer
         Get
@@ -1879,7 +1886,7 @@ Public Class StepHolder
     ''' <param name="preStep">the steps printed before</param>
     ''' <returns>true if sussessful, false otherwise</returns>
     ''' <remarks></remarks>
-    Public Function add(ByVal nextStep As String, ByVal explanation As String, ByVal detailLevel As Integer, Optional ByVal preStep As String = "", Optional ByVal tutorial As String = "", Optional ByVal squeezetheoremStep As Boolean = False, Optional ByVal fromMerge As Boolean = False, Optional ByVal noFormat As Boolean = False) As Boolean
+    Public Function add(ByVal nextStep As String, ByVal explanation As String, Optional ByVal detailLevel As Integer = 1, Optional ByVal preStep As String = "", Optional ByVal tutorial As String = "", Optional ByVal squeezetheoremStep As Boolean = False, Optional ByVal fromMerge As Boolean = False, Optional ByVal noFormat As Boolean = False) As Boolean
         ' Adds a step at the end. It returns False without adding when the cleaned text equals the
         ' current last step. Explanations stored by presetExplanations are attached to the new
         ' step.

@@ -25,7 +25,7 @@ Public Class TrigPolyOper
     ''' The optional flags are stored unchanged and steer every later pass. orig limits when a
     ''' sin/cos rewrite is kept in simplify and enables the final minimize.
     ''' </summary>
-    Public Sub New(ByVal inStr As String, ByVal pInfo As ProblemInfo, ByVal orig As Boolean, Optional ByVal noSinCos As Boolean = False, Optional ByVal noDoubleTriple As Boolean = False, Optional ByVal divideIt As Boolean = False, Optional ByVal noMinimize As Boolean = False, Optional ByVal convertToSincCosOnly As Boolean = False)
+    Public Sub New(ByVal inStr As String, ByVal pInfo As ProblemInfo, Optional ByVal orig As Boolean = False, Optional ByVal noSinCos As Boolean = False, Optional ByVal noDoubleTriple As Boolean = False, Optional ByVal divideIt As Boolean = False, Optional ByVal noMinimize As Boolean = False, Optional ByVal convertToSincCosOnly As Boolean = False)
         cTrigTxt = New TrigPolyStr(inStr)
         probInfo = pInfo
         _orig = orig

@@ -4,7 +4,7 @@ Imports System.Drawing.Printing
 Imports Microsoft.VisualBasic.Compatibility
 
 
-Module basEffects
+Public Module basEffects
     Public ProductInfo As ProductName = New ProductName()
 
     'microsoft.win32
@@ -301,7 +301,7 @@ Module basEffects
 
     End Function
 
-    Public MainForm As System.Windows.Forms.Form
+    Public MainForm As frmMainSolved
     ''' <summary>
     ''' MainForm must be set before this is called. The wait cursor covers building and showing the
     ''' non-modal window. WizExtraSteps and WizHelp are copied as they stand at the moment of the

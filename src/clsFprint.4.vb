@@ -4,7 +4,7 @@ Partial Public Class clsFprint
 
     Private Sub fLoadDrawString(ByVal getString As String)
         Dim dum As Integer
-        Dim DrawGeom As New clsGeom()
+        Dim DrawGeom As New frmPaper.clsGeom()
         Dim tempOnCircle() As String
         Dim tempPoint() As String
         Dim tempPointLabel() As String

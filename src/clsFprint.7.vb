@@ -1,5 +1,6 @@
 Option Strict Off
 Option Explicit On
+Imports algebra2Solved06.FprintDrawing
 Imports System.Drawing.Drawing2D
 Partial Public Class clsFprint
 

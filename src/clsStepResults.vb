@@ -257,6 +257,9 @@ Public Class StepResults
         End Get
 
     End Property
+    Public Function [step](ByVal stepCount As Integer) As String
+        Return stepText(stepCount)
+    End Function
     Default Public ReadOnly Property stepText(ByVal stepCount As Integer) As String
         Get
             If (stepCount < _steptext.Count And stepCount >= 0) Then

@@ -12,7 +12,7 @@ Partial Public Class frmInsert
         ' whole text.
         If Char.IsNumber(CChar(TableRowValue.Text)) = True Then
             If CInt(TableRowValue.Text) > 0 Then
-                For i% = 1 To 2
+                For i As Integer = 1 To 2
                     If i% = 1 Then
                         temp &= "x"
                     Else
@@ -45,7 +45,7 @@ Partial Public Class frmInsert
         ' Only the first character of the text is tested here.
         If Char.IsNumber(CChar(TableRowValue2.Text)) = True Then
             If CInt(TableRowValue2.Text) > 0 Then
-                For i% = 1 To 2
+                For i As Integer = 1 To 2
                     If i% = 1 Then
                         temp &= "x"
                     Else

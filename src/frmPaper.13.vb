@@ -87,7 +87,7 @@ Partial Public Class frmPaper
         End If
     End Sub
 
-    Private Class clsGeom
+    Friend Class clsGeom
         Public Point() As Point
         Public PointLabel() As String
         Public WithinSegment As String

@@ -1,0 +1,18 @@
+''' <summary>
+''' Holds a product of factors of which some are trig factors; everything else comes from
+''' ComplexFactorStr.
+''' </summary>
+Public Class ComplexTrigFactorStr : Inherits ComplexFactorStr
+
+    ''' <summary>
+    ''' The number of trig factors.
+    ''' </summary>
+    Public Function trigTermCount() As Integer
+        Throw New NotImplementedException()
+    End Function
+
+    Public Sub New(ByVal inTxt As String)
+        MyBase.New(inTxt)
+    End Sub
+
+End Class

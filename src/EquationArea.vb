@@ -1,0 +1,5 @@
+''' <summary>
+''' Module imported by NormalDist.vb. Nothing in it is used.
+''' </summary>
+Public Module EquationArea
+End Module

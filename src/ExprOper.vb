@@ -1,0 +1,87 @@
+''' <summary>
+''' Routes one expression (a single term, possibly a fraction) to ComplexExprOper when it is
+''' complex and to SimpleExprOper otherwise, the way PolyOper routes a polynomial.
+''' </summary>
+Public Class ExprOper
+    Inherits OperBase
+
+    Private _initStr As String
+    Private probInfo As ProblemInfo
+    Private _dontMultiply As Boolean
+    Private _noRational As Boolean
+    Private _divideIt As Boolean
+    Private _forceToSingle As Boolean
+    Private _noImag As Boolean
+    Private _noReduce As Boolean
+    Private _dontFactor As Boolean
+    Private _makeDecimal As Boolean
+    Private _noReorder As Boolean
+    Private _noExpand As Boolean
+    Private _noDoubleTriple As Boolean
+    Private _noMinimize As Boolean
+    Private _hasMultipleTerms As Boolean
+    Private _multiplyIt As Boolean
+
+    Public Sub New(ByVal initStr As String, ByVal pInfo As ProblemInfo, Optional ByVal dontMultiply As Boolean = False, Optional ByVal noRational As Boolean = False, Optional ByVal divideIt As Boolean = False, Optional ByVal forceToSingle As Boolean = False, Optional ByVal noImag As Boolean = False, Optional ByVal noReduce As Boolean = False, Optional ByVal dontFactor As Boolean = False, Optional ByVal makeDecimal As Boolean = False, Optional ByVal noReorder As Boolean = False, Optional ByVal noExpand As Boolean = False, Optional ByVal noDoubleTriple As Boolean = False, Optional ByVal noMinimize As Boolean = False, Optional ByVal hasMultipleTerms As Boolean = False, Optional ByVal multiplyIt As Boolean = False)
+        MyBase.New()
+        _initStr = initStr
+        probInfo = pInfo
+        _dontMultiply = dontMultiply
+        _noRational = noRational
+        _divideIt = divideIt
+        _forceToSingle = forceToSingle
+        _noImag = noImag
+        _noReduce = noReduce
+        _dontFactor = dontFactor
+        _makeDecimal = makeDecimal
+        _noReorder = noReorder
+        _noExpand = noExpand
+        _noDoubleTriple = noDoubleTriple
+        _noMinimize = noMinimize
+        _hasMultipleTerms = hasMultipleTerms
+        _multiplyIt = multiplyIt
+    End Sub
+
+    Public Function simplify() As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function factor() As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    ''' <summary>
+    ''' Only complex expressions have extra parentheses to remove.
+    ''' </summary>
+    Public Function removeExtraParen() As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function simplifyForLimit(ByVal var As String) As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function evaluateLimit(ByVal lim As String, ByVal var As String) As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function checkConvergent(ByVal var As String, ByVal start As String, ByVal lim As String) As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function derivative(ByVal var As String, ByVal implicit As ImplicitInfo, ByVal usedName As ArrayList) As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function integrate(ByVal var As String, ByVal intStr As IntegralStr, ByVal noBar As Boolean) As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function expandExpToExpr(ByVal pow As PowStr) As StepHolder
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function convertToRadical() As StepHolder
+        Throw New NotImplementedException()
+    End Function
+End Class
