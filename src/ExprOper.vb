@@ -43,45 +43,75 @@ Public Class ExprOper
     End Sub
 
     Public Function simplify() As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.simplify)
+        Return update(simpleOper.simplify)
     End Function
 
     Public Function factor() As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.factor)
+        Return update(simpleOper.factor)
     End Function
 
     ''' <summary>
     ''' Only complex expressions have extra parentheses to remove.
     ''' </summary>
     Public Function removeExtraParen() As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.removeExtraParen)
+        Return New StepHolder(Nothing)
     End Function
 
     Public Function simplifyForLimit(ByVal var As String) As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.simplifyForLimit(var))
+        Return update(simpleOper.simplifyForLimit(var))
     End Function
 
     Public Function evaluateLimit(ByVal lim As String, ByVal var As String) As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.evaluateLimit(lim, var))
+        Return update(simpleOper.evaluateLimit(lim, var))
     End Function
 
     Public Function checkConvergent(ByVal var As String, ByVal start As String, ByVal lim As String) As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.checkConvergent(var, start, lim))
+        Return update(simpleOper.checkConvergent(var, start, lim))
     End Function
 
     Public Function derivative(ByVal var As String, ByVal implicit As ImplicitInfo, ByVal usedName As ArrayList) As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.derivative(var, implicit, usedName))
+        Return update(simpleOper.derivative(var, implicit, usedName))
     End Function
 
     Public Function integrate(ByVal var As String, ByVal intStr As IntegralStr, ByVal noBar As Boolean) As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.integrate(var, intStr, noBar))
+        Return update(simpleOper.integrate(var, intStr, noBar))
     End Function
 
     Public Function expandExpToExpr(ByVal pow As PowStr) As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.expandExpToExpr(pow))
+        Return update(simpleOper.expandExpToExpr(pow))
     End Function
 
     Public Function convertToRadical() As StepHolder
-        Throw New NotImplementedException()
+        If isComplex() Then Return update(complexOper.convertToRadical)
+        Return update(simpleOper.convertToRadical)
+    End Function
+
+    Private Function isComplex() As Boolean
+        Return New ExprStr(_initStr).isComplex
+    End Function
+
+    Private Function complexOper() As ComplexExprOper
+        Return New ComplexExprOper(_initStr, probInfo, _dontMultiply, _divideIt, _forceToSingle, _noReduce, _dontFactor, _noReorder, _noExpand, _noDoubleTriple, _noMinimize, _hasMultipleTerms, _multiplyIt)
+    End Function
+
+    Private Function simpleOper() As SimpleExprOper
+        Return New SimpleExprOper(_initStr, probInfo, _noReduce, _noImag, _makeDecimal, _noExpand)
+    End Function
+
+    ''' <summary>
+    ''' Like PolyOper, the expression held becomes the last step, when there is one.
+    ''' </summary>
+    Private Function update(ByVal steps As StepHolder) As StepHolder
+        If steps.last <> "" Then _initStr = steps.last
+        Return steps
     End Function
 End Class

@@ -11,4 +11,14 @@ Public Class FactoringStepHolder
     Public Sub New()
         MyBase.New(Nothing)
     End Sub
+
+    ''' <summary>
+    ''' Merges the steps as StepHolder does and takes over what leaves and what stays under the
+    ''' radical, where newsteps has them.
+    ''' </summary>
+    Public Overloads Function merge(ByVal newsteps As FactoringStepHolder) As Boolean
+        If newsteps.outTerm <> "" Then outTerm = newsteps.outTerm
+        If newsteps.insidefactor <> "" Then insidefactor = newsteps.insidefactor
+        Return MyBase.merge(CType(newsteps, StepHolder))
+    End Function
 End Class

@@ -17,6 +17,6 @@ Public Class ImplicitInfo
     ''' A member-wise copy that the caller can change without touching this one.
     ''' </summary>
     Public Function clone() As ImplicitInfo
-        Throw New NotImplementedException()
+        Return CType(MemberwiseClone(), ImplicitInfo)
     End Function
 End Class

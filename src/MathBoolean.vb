@@ -18,7 +18,7 @@ Public Class MathBoolean
     ''' Toggles val.
     ''' </summary>
     Public Sub reverseBoolean()
-        Throw New NotImplementedException()
+        _val = Not _val
     End Sub
 
     Public Sub New()

@@ -10,6 +10,9 @@ Public Class MyRegEx
     ''' matches. Every caller passes True for ignoreCase.
     ''' </summary>
     Public Function getValue(ByVal input As String, ByVal pattern As String, ByVal ignoreCase As Boolean) As String
-        Throw New NotImplementedException()
+        Dim options As System.Text.RegularExpressions.RegexOptions = System.Text.RegularExpressions.RegexOptions.None
+        If ignoreCase Then options = System.Text.RegularExpressions.RegexOptions.IgnoreCase
+        ' A pattern without a capture group gives "", as Groups(1) then does not match.
+        Return System.Text.RegularExpressions.Regex.Match(input, pattern, options).Groups(1).Value
     End Function
 End Class

@@ -3,10 +3,7 @@
 ''' clone gives a nested solve its own copy.
 ''' </summary>
 Public Class ProblemInfo
-    ''' <summary>
-    ''' The product; callers read it without checking for Nothing.
-    ''' </summary>
-    Public pName As basEffects.ProductName = ProductInfo
+    Private _pName As basEffects.ProductName = ProductInfo
     Public isStepByStepTest As Boolean = False
     Public canConvertNumberToRadical As Boolean = False
     Public originalIntegral As String = ""
@@ -17,9 +14,24 @@ Public Class ProblemInfo
     End Sub
 
     ''' <summary>
+    ''' The product; callers read it without checking for Nothing, so Nothing (a Subject made
+    ''' without product, Problem.New) stands for the running product.
+    ''' </summary>
+    Public Property pName() As basEffects.ProductName
+        Get
+            Return _pName
+        End Get
+        Set(ByVal Value As basEffects.ProductName)
+            If Value Is Nothing Then _pName = ProductInfo Else _pName = Value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' A member-wise copy. With keepTestMode False the copy is not in step-by-step test mode.
     ''' </summary>
     Public Function clone(ByVal keepTestMode As Boolean) As ProblemInfo
-        Throw New NotImplementedException()
+        Dim newInfo As ProblemInfo = CType(MemberwiseClone(), ProblemInfo)
+        If Not keepTestMode Then newInfo.isStepByStepTest = False
+        Return newInfo
     End Function
 End Class

@@ -12,4 +12,12 @@ Partial Public Class frmAbout
 
     End Sub
 
+    Private Sub frmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' The name, version and copyright as the splash screen shows them (gVersionNumber is set
+        ' there).
+        LabelName.Text = ProductInfo.exeName
+        LabelVersion.Text = "Version " & gVersionNumber
+        LabelCopyright.Text = "Copyright © 2010 Galmevex, Inc.  All rights reserved."
+    End Sub
+
 End Class

@@ -76,7 +76,7 @@ Public Class frmDB
                 AdminButton.Visible = False
             End If
             myArr.Clear()
-            myStr = "SELECT AVG(UserScore) FROM UserRecords"
+            myStr = "SELECT AVG(UserScore) FROM UserRecords WHERE 1 = 1"
             If FlatComboBox1.Text <> "All Subjects" Then
                 myStr = myStr & " AND UserSubject = '" & FlatComboBox1.Text.Replace("'", "''") & "'"
             End If

@@ -36,6 +36,12 @@ Public Class probStep
     Public testStep As Boolean = False
 
     Public Sub New(ByVal stepText As String, ByVal expl As String, ByVal detail As Integer)
+        ' Levels without an explanation or tutorial read as "": merge passes every level through
+        ' StepHolder.cleanExpl, which cannot take Nothing.
+        For level As Integer = 0 To 5
+            _expl(level) = ""
+            _tutorial(level) = ""
+        Next
         _stepText = stepText
         _detail = detail
         _expl(detail) = expl
@@ -119,13 +125,13 @@ Public Class probStep
     ''' Removes the operator in front of the step text.
     ''' </summary>
     Public Sub removeFrontOper()
-        Throw New NotImplementedException()
+        _stepText = New ExprStr(_stepText).removeFrontOper
     End Sub
 
     ''' <summary>
     ''' Replaces a leading plus of the step text.
     ''' </summary>
     Public Sub replaceFrontPlus()
-        Throw New NotImplementedException()
+        _stepText = New MathString(_stepText).replaceFrontPlus
     End Sub
 End Class

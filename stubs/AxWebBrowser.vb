@@ -1,7 +1,8 @@
 ' Stand-in for the outside library AxSHDocVw (the Windows Forms wrapper of the Internet Explorer
 ' WebBrowser ActiveX control, not available here). No HTML renderer: AxWebBrowser keeps the address
 ' and the back/forward history, raises BeforeNavigate2 / ProgressChange / NavigateComplete2 on each
-' navigation, and shows a local page as plain text (tags stripped) in a read-only text box. An
+' navigation, and shows a local page as plain text (tags stripped) in a read-only text box, scrolled
+' to the #anchor the address names. A simple PDF (uncompressed text) is shown as its text. An
 ' address it cannot fetch (http and other schemes) is shown as a page that cannot be displayed.
 Imports System.ComponentModel
 Imports System.IO
@@ -131,7 +132,7 @@ Namespace Global.AxSHDocVw
 
         ''' <summary>Reloads the current page (no navigation events, as in IE).</summary>
         Public Sub Refresh2()
-            If mIndex >= 0 Then mPage.Text = PageText(mHistory(mIndex))
+            If mIndex >= 0 Then ShowText(PageText(mHistory(mIndex)))
         End Sub
 
         ''' <summary>Print, print preview and page setup need the IE renderer: not supported here.</summary>
@@ -148,14 +149,25 @@ Namespace Global.AxSHDocVw
 
         Private Sub ShowPage(ByVal address As String)
             RaiseEvent ProgressChange(Me, New DWebBrowserEvents2_ProgressChangeEvent(0, 100))
-            mPage.Text = PageText(address)
-            mPage.SelectionStart = 0
+            ShowText(PageText(address))
             RaiseEvent ProgressChange(Me, New DWebBrowserEvents2_ProgressChangeEvent(100, 100))
             RaiseEvent NavigateComplete2(Me, New DWebBrowserEvents2_NavigateComplete2Event(Me, address))
         End Sub
 
-        ' The text to show for an address: a local .htm/.html/.txt file as text, anything else as a
-        ' page that cannot be displayed.
+        ' Shows the text with the caret (and the view) at the anchor mark, or at the top.
+        Private Sub ShowText(ByVal text As String)
+            Dim at As Integer = Math.Max(text.IndexOf(AnchorMark), 0)
+            mPage.Text = text.Replace(AnchorMark, "")
+            mPage.SelectionStart = at
+            mPage.SelectionLength = 0
+            mPage.ScrollToCaret()
+        End Sub
+
+        ' Put where the page's <a name=...> for the address's #fragment stands.
+        Private Const AnchorMark As Char = ChrW(&HE000)
+
+        ' The text to show for an address: a local .htm/.html/.txt/.pdf file as text, anything else
+        ' as a page that cannot be displayed.
         Private Shared Function PageText(ByVal address As String) As String
             Dim path As String = address
             Dim scheme As Integer = address.IndexOf(":"c)
@@ -171,7 +183,11 @@ Namespace Global.AxSHDocVw
             End If
 
             Dim hash As Integer = path.IndexOf("#"c)
-            If hash >= 0 Then path = path.Substring(0, hash)
+            Dim fragment As String = ""
+            If hash >= 0 Then
+                fragment = path.Substring(hash + 1)
+                path = path.Substring(0, hash)
+            End If
             If Not File.Exists(path) Then
                 ' A browser takes "\" as a path separator as well.
                 Dim alt As String = path.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
@@ -181,9 +197,13 @@ Namespace Global.AxSHDocVw
 
             Select Case System.IO.Path.GetExtension(path).ToLowerInvariant()
                 Case ".htm", ".html"
-                    Return HtmlToText(File.ReadAllText(path))
+                    Return HtmlToText(MarkAnchor(File.ReadAllText(path), fragment))
                 Case ".txt"
                     Return File.ReadAllText(path)
+                Case ".pdf"
+                    Dim text As String = PdfText(File.ReadAllBytes(path))
+                    If text = "" Then Return CannotShow(address, "This kind of document can only be shown by its own program.")
+                    Return text
                 Case Else
                     Return CannotShow(address, "This kind of document can only be shown by its own program.")
             End Select
@@ -191,6 +211,30 @@ Namespace Global.AxSHDocVw
 
         Private Shared Function CannotShow(ByVal address As String, ByVal reason As String) As String
             Return "The page cannot be displayed" & vbCrLf & vbCrLf & address & vbCrLf & vbCrLf & reason
+        End Function
+
+        ' Marks the first <a name="fragment"> of the page (names compared ignoring case).
+        Private Shared Function MarkAnchor(ByVal html As String, ByVal fragment As String) As String
+            If fragment = "" Then Return html
+            Dim a As Match = Regex.Match(html, "<a\s[^>]*\bname\s*=\s*[""']?" & Regex.Escape(fragment) & "(?=[""'\s>])[^>]*>", RegexOptions.IgnoreCase)
+            If Not a.Success Then Return html
+            Return html.Substring(0, a.Index) & AnchorMark & html.Substring(a.Index + a.Length)
+        End Function
+
+        ' The text of a PDF whose page contents are not compressed: the strings shown by Tj and ',
+        ' a line break for T*, Td, TD and ' and at the end of each text block. "" when it has none.
+        Private Shared Function PdfText(ByVal bytes As Byte()) As String
+            Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(bytes)
+            If Not pdf.StartsWith("%PDF") Then Return ""
+            Dim sb As New System.Text.StringBuilder()
+            For Each block As Match In Regex.Matches(pdf, "\bBT\b(.*?)\bET\b", RegexOptions.Singleline)
+                For Each op As Match In Regex.Matches(block.Groups(1).Value, "\((?<s>(?:\\.|[^\\)])*)\)\s*(?<op>Tj|')|(?<op>T\*|Td|TD)\b")
+                    If op.Groups("op").Value <> "Tj" Then sb.Append(vbCrLf)
+                    If op.Groups("s").Success Then sb.Append(Regex.Replace(op.Groups("s").Value, "\\(.)", Function(m As Match) If(m.Groups(1).Value = "n", vbLf, m.Groups(1).Value)))
+                Next
+                sb.Append(vbCrLf)
+            Next
+            Return Regex.Replace(sb.ToString(), "(\r\n){3,}", vbCrLf & vbCrLf).Trim()
         End Function
 
         Private Shared Function HtmlToText(ByVal html As String) As String

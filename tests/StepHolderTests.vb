@@ -1,0 +1,82 @@
+Imports algebra2Solved06
+
+''' <summary>
+''' The step model as the engines fill it: StepHolder.add and merge, and what StepResults hands to
+''' the paper.
+''' </summary>
+Public Class StepHolderTests
+
+    <Fact>
+    Public Sub TwoArgumentAddIsShownAtTheLowestDetail()
+        Dim h As New StepHolder(Nothing)
+        h.add("No Roots", "Since the expression has no variables it has no roots.")
+        Assert.Equal(1, h.detailLevel(0))
+    End Sub
+
+    <Fact>
+    Public Sub AStepEqualToTheLastIsDropped()
+        Dim h As New StepHolder(Nothing)
+        Assert.True(h.add("+x=2", "Solve.", 2))
+        Assert.False(h.add("+x=2", "Again.", 2))
+        Assert.Equal(1, h.stepCount)
+    End Sub
+
+    <Fact>
+    Public Sub MergeKeepsTheFlagsOfEachStep()
+        Dim inner As New StepHolder(Nothing)
+        inner.add("+x=2", "First.", 2, "Given:")
+        inner.add("+x=3", "Second.", 1, "Then:", "", True)
+        inner.changeDetailLevelLastStep(3, "More detail.")
+        inner.add("Check the answer.", "Text only.", 1)
+        inner.setLastAsTextOnly()
+        inner.add("+x=4", "Hidden.", 1)
+        inner.setLastAsTestStepOnly()
+        Dim outer As New StepHolder(Nothing)
+        outer.add("+2x=4", "Start.", 1)
+        outer.merge(inner)
+
+        Assert.Equal(5, outer.stepCount)
+        Assert.Equal("Then:", outer.preStepText(2))
+        Assert.True(outer(2).squeezeThereomStep)
+        Assert.Equal(3, outer.detailLevel(2))
+        Assert.Equal("More detail.", outer.explText(2, 3))
+        Assert.Equal("Second.", outer.explText(2, 1))
+        Assert.True(outer.textOnly(3))
+        Assert.True(outer.testStep(4))
+        Assert.Equal("Check the answer.", outer.last)
+    End Sub
+
+    <Fact>
+    Public Sub FactoringMergeCarriesWhatLeavesTheRadical()
+        Dim inner As New FactoringStepHolder()
+        inner.add("+36*2", "Find all the perfect root terms within the radical.", 3)
+        inner.outTerm = "6"
+        inner.insidefactor = "+2"
+        Dim outer As New FactoringStepHolder()
+        outer.merge(inner)
+        Assert.Equal("6", outer.outTerm)
+        Assert.Equal("+2", outer.insidefactor)
+        Assert.Equal("+36*2", outer.last)
+    End Sub
+
+    <Fact>
+    Public Sub ResultsShowTheStepsOfTheChosenDetail()
+        Dim h As New StepHolder(Nothing)
+        h.add("x+1=3", "Start.", 1)
+        h.add("A", "", 1) : h.setLastAsTextOnly()
+        h.add("B", "", 1) : h.setLastAsTextOnly()
+        h.add("x=3-1", "Subtract 1 from each side.", 2)
+        h.add("x=2", "Simplify.", 1)
+        h.add("y=1", "Aside.", 2)
+        h.add("x=2", "Repeated.", 1)
+        h.add("x=5", "Check.", 1) : h.setLastAsTestStepOnly()
+        h.noGraphOverride = True
+        Dim r As New StepResults(False, ProductInfo, h, 1, 0, False)
+        Assert.Equal(2, r.stepCount)
+        Assert.Equal("x+1=3", r.step(0))
+        Assert.Equal("A<N>B<n>", r.step(1))
+        Assert.Equal("x=2", r.step(2))
+        Assert.Equal("Simplify.", r.explText(2))
+    End Sub
+
+End Class
