@@ -41,6 +41,14 @@ Public Class AlgStr
     End Property
 
     ''' <summary>
+    ''' The text, so that a string class joined into a string reads as its text
+    ''' (SimplePolyOper.simplifyEachTerm: newPoly &amp; expr.ToString).
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        Return str
+    End Function
+
+    ''' <summary>
     ''' The live MathString that holds the text; callers change the text through initStr.str.
     ''' </summary>
     Public ReadOnly Property initStr() As MathString
@@ -210,7 +218,7 @@ Public Class AlgStr
     ''' True when the text contains an absolute-value bar "|".
     ''' </summary>
     Public Function hasABS() As Boolean
-        Return str.IndexOf("|") >= 0
+        Return str.IndexOf("|"c) >= 0
     End Function
 
     ''' <summary>
@@ -243,14 +251,14 @@ Public Class AlgStr
     ''' True when the text contains the division sign "{".
     ''' </summary>
     Public Function hasDivision() As Boolean
-        Return str.IndexOf("{") >= 0
+        Return str.IndexOf("{"c) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains a factorial "!".
     ''' </summary>
     Public Function hasFactorial() As Boolean
-        Return str.IndexOf("!") >= 0
+        Return str.IndexOf("!"c) >= 0
     End Function
 
     ''' <summary>
@@ -264,14 +272,14 @@ Public Class AlgStr
     ''' True when the text contains INFINITY.
     ''' </summary>
     Public Function hasInfinity() As Boolean
-        Return str.IndexOf(Problem.INFINITY) >= 0
+        Return str.IndexOf(Problem.INFINITY, StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains -INFINITY.
     ''' </summary>
     Public Function hasNegInfinity() As Boolean
-        Return str.IndexOf(Problem.NEGATIVE_INFINITY) >= 0
+        Return str.IndexOf(Problem.NEGATIVE_INFINITY, StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
@@ -285,28 +293,28 @@ Public Class AlgStr
     ''' True when the text contains "log" or "ln" (raw input).
     ''' </summary>
     Public Function hasLogOrLn() As Boolean
-        Return str.IndexOf("log") >= 0 Or str.IndexOf("ln") >= 0
+        Return str.IndexOf("log", StringComparison.Ordinal) >= 0 Or str.IndexOf("ln", StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains a mixed number MIXED...ENDMIXED.
     ''' </summary>
     Public Function hasMixedNumber() As Boolean
-        Return str.IndexOf("MIXED") >= 0
+        Return str.IndexOf("MIXED", StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains an opening bracket "(" or "[".
     ''' </summary>
     Public Function hasParen() As Boolean
-        Return str.IndexOf("(") >= 0 Or str.IndexOf("[") >= 0
+        Return str.IndexOf("("c) >= 0 Or str.IndexOf("["c) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains a percent sign "%".
     ''' </summary>
     Public Function hasPercent() As Boolean
-        Return str.IndexOf("%") >= 0
+        Return str.IndexOf("%"c) >= 0
     End Function
 
     ''' <summary>
@@ -334,14 +342,14 @@ Public Class AlgStr
     ''' True when the text contains the Spanish spelling "sen" of sine.
     ''' </summary>
     Public Function hasSen() As Boolean
-        Return str.IndexOf("sen") >= 0
+        Return str.IndexOf("sen", StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains a function group opened by "@".
     ''' </summary>
     Public Function hasSpecial() As Boolean
-        Return str.IndexOf("@") >= 0
+        Return str.IndexOf("@"c) >= 0
     End Function
 
     ''' <summary>
@@ -415,7 +423,7 @@ Public Class AlgStr
     ''' True when the text contains function notation (f(x)=...).
     ''' </summary>
     Public Function isFunction() As Boolean
-        Return str.IndexOf("<O>") >= 0
+        Return str.IndexOf("<O>", StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
@@ -431,7 +439,7 @@ Public Class AlgStr
             If term.oper <> "*" Then degree = 0
             If New MathString(term.initStr.getDenominator).hasVariableNoConst Then Return False
             Dim numer As New MathString(term.initStr.getNumerator)
-            If numer.hasVariableNoConst And (numer.str.IndexOf(")^") >= 0 Or numer.str.IndexOf("@") >= 0) Then Return False
+            If numer.hasVariableNoConst And (numer.str.IndexOf(")^", StringComparison.Ordinal) >= 0 Or numer.str.IndexOf("@"c) >= 0) Then Return False
             For Each found As MathString.FoundVar In numer.findVars
                 If Not MathString.isConstant(found.letter) Then
                     If found.inExp Or found.inRoot Or found.absGroup >= 0 Then Return False
@@ -450,7 +458,7 @@ Public Class AlgStr
     ''' True when the text contains a matrix.
     ''' </summary>
     Public Function isMatrix() As Boolean
-        Return str.IndexOf("MATRIX") >= 0 Or str.IndexOf("<M>") >= 0
+        Return str.IndexOf("MATRIX", StringComparison.Ordinal) >= 0 Or str.IndexOf("<M>", StringComparison.Ordinal) >= 0
     End Function
 
     ''' <summary>
@@ -473,14 +481,14 @@ Public Class AlgStr
     Public Function isSolution() As Boolean
         ' Function notation applied to something other than a single letter ("<O>f,3<o>",
         ' "<O>f,<O>g,x<o><o>"): the input asks for a value, not for a function definition.
-        Dim pos As Integer = str.IndexOf("<O>")
+        Dim pos As Integer = str.IndexOf("<O>", StringComparison.Ordinal)
         Do While pos >= 0
-            Dim comma As Integer = str.IndexOf(",", pos)
+            Dim comma As Integer = str.IndexOf(","c, pos)
             If comma < 0 Then Exit Do
-            Dim close As Integer = str.IndexOf("<o>", comma)
+            Dim close As Integer = str.IndexOf("<o>", comma, StringComparison.Ordinal)
             Dim arg As String = If(close > comma, str.Substring(comma + 1, close - comma - 1), str.Substring(comma + 1))
             If Not New MathChar(arg).isVariable Then Return True
-            pos = str.IndexOf("<O>", pos + 3)
+            pos = str.IndexOf("<O>", pos + 3, StringComparison.Ordinal)
         Loop
         Return False
     End Function
@@ -500,7 +508,7 @@ Public Class AlgStr
     ''' </summary>
     Private Function hasSubVar(ByVal letters As String) As Boolean
         For Each letter As String In varList
-            If letters.IndexOf(letter) >= 0 Then Return True
+            If letters.IndexOf(letter, StringComparison.Ordinal) >= 0 Then Return True
         Next
         Return False
     End Function
@@ -519,7 +527,7 @@ Public Class AlgStr
     ''' </summary>
     Private Shared Function powerAfter(ByVal txt As String, ByVal pos As Integer) As String
         If pos + 1 < txt.Length AndAlso txt.Chars(pos + 1) = "^" Then
-            Dim close As Integer = txt.IndexOf("^", pos + 2)
+            Dim close As Integer = txt.IndexOf("^"c, pos + 2)
             If close > pos + 1 Then Return txt.Substring(pos + 2, close - pos - 2)
         End If
         Return "1"
@@ -625,8 +633,8 @@ Public Class AlgStr
                 Dim close As Integer = closingMark(txt, i)
                 Dim inside As String = txt.Substring(i + 1, close - i - 1)
                 Dim index As String = "2"
-                If inside.StartsWith(";") Then
-                    Dim secondMark As Integer = inside.IndexOf(";", 1)
+                If inside.StartsWith(";", StringComparison.Ordinal) Then
+                    Dim secondMark As Integer = inside.IndexOf(";"c, 1)
                     index = inside.Substring(1, secondMark - 1)
                     inside = inside.Substring(secondMark + 1)
                 End If
@@ -670,12 +678,12 @@ Public Class AlgStr
         Dim code As String = group.Substring(0, 3)
         Dim rest As String = group.Substring(3)
         Dim base As String = ""
-        If rest.StartsWith(ChrW(2)) Then
+        If rest <> "" AndAlso rest.Chars(0) = ChrW(2) Then
             base = rest.Substring(1, rest.IndexOf(ChrW(3)) - 1)
             rest = rest.Substring(rest.IndexOf(ChrW(3)) + 1)
         End If
         Dim power As String = ""
-        If rest.StartsWith("^") Then
+        If rest.StartsWith("^", StringComparison.Ordinal) Then
             Dim powerEnd As Integer = closingMark(rest, 0)
             power = rest.Substring(1, powerEnd - 1)
             rest = rest.Substring(powerEnd + 1)

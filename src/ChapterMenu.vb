@@ -1417,7 +1417,7 @@ Public Class ChapterMenu
             ElseIf pStr.initStr.isEquation Then
                 equationChecks(pStr)
             ElseIf pStr.numberOfTerms = 1 And pStr.isComplex And Not pStr.hasRoot And Not pStr.hasABS _
-                And pStr.initStr.charCount("/") <= 1 And InStr(pStr.str, ",") <= 0 And pStr.hasFraction And pStr.hasVariable _
+                And pStr.initStr.charCount("/") <= 1 And InStr(pStr.str, ",") <= 0 And pStr.hasFraction And pStr.hasVariableNoConst _
                 And Not pStr.hasTrig And Not pStr.hasLog Then
                 ' A single rational term is expr_poly when the first factor of its numerator has
                 ' several terms, either directly or inside one parenthesized factor. Otherwise it

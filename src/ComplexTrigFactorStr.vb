@@ -8,7 +8,11 @@ Public Class ComplexTrigFactorStr : Inherits ComplexFactorStr
     ''' The number of trig factors.
     ''' </summary>
     Public Function trigTermCount() As Integer
-        Throw New NotImplementedException()
+        Dim count As Integer
+        For Each aFactor As FactorStr In getFactors()
+            If aFactor.isTrigFactor Then count += 1
+        Next
+        Return count
     End Function
 
     Public Sub New(ByVal inTxt As String)

@@ -10,7 +10,9 @@ Public Class LogTermStr : Inherits TrigTermStr
     ''' </summary>
     Public ReadOnly Property base() As String
         Get
-            Throw New NotImplementedException()
+            Dim marked As String = baseWithMarks
+            If marked = "" Then Return ""
+            Return marked.Substring(1, marked.Length - 2)
         End Get
     End Property
 
@@ -19,7 +21,11 @@ Public Class LogTermStr : Inherits TrigTermStr
     ''' </summary>
     Public ReadOnly Property baseWithMarks() As String
         Get
-            Throw New NotImplementedException()
+            Dim pos As Integer = str.IndexOf("log" & ChrW(2))
+            If pos < 0 Then Return ""
+            Dim closeBase As Integer = str.IndexOf(ChrW(3), pos)
+            If closeBase < 0 Then Return ""
+            Return str.Substring(pos + 3, closeBase - pos - 2)
         End Get
     End Property
 

@@ -19,7 +19,7 @@ Public Class MathString
     ''' The text without one leading "+" ("+3x" gives "3x").
     ''' </summary>
     Public Function replaceFrontPlus() As String
-        If _str.StartsWith("+") Then Return _str.Substring(1)
+        If _str.StartsWith("+", StringComparison.Ordinal) Then Return _str.Substring(1)
         Return _str
     End Function
 
@@ -45,21 +45,21 @@ Public Class MathString
     ''' True when the text contains a decimal point.
     ''' </summary>
     Public Function hasDecimal() As Boolean
-        Return _str.IndexOf(".") >= 0
+        Return _str.IndexOf("."c) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains "=".
     ''' </summary>
     Public Function hasEqual() As Boolean
-        Return _str.IndexOf("=") >= 0
+        Return _str.IndexOf("="c) >= 0
     End Function
 
     ''' <summary>
     ''' True when the text contains an exponent "^".
     ''' </summary>
     Public Function hasExponent() As Boolean
-        Return _str.IndexOf("^") >= 0
+        Return _str.IndexOf("^"c) >= 0
     End Function
 
     ''' <summary>
@@ -73,7 +73,7 @@ Public Class MathString
     ''' True when the text contains a root mark "~".
     ''' </summary>
     Public Function hasRoot() As Boolean
-        Return _str.IndexOf("~") >= 0
+        Return _str.IndexOf("~"c) >= 0
     End Function
 
     ''' <summary>
@@ -124,7 +124,7 @@ Public Class MathString
     ''' True when the text starts with "-".
     ''' </summary>
     Public Function isNegative() As Boolean
-        Return _str.StartsWith("-")
+        Return _str.StartsWith("-", StringComparison.Ordinal)
     End Function
 
     ''' <summary>
@@ -156,12 +156,15 @@ Public Class MathString
         "ENDCOLOR", "COLOR", "INFINITY", "Infinity", "PLUSC", "DONTTOUCH"}
 
     ''' <summary>
-    ''' Function names, the internal three-letter codes and the typed forms. Longer forms come first.
+    ''' Function names as typed (they count wherever they stand, "sinx" included) and the internal
+    ''' three-letter codes written by Problem.addInitialPlusSigns (they count after "@" or before a
+    ''' bracket, an exponent, a log base or a tag). Longer forms come first.
     ''' </summary>
-    Friend Shared ReadOnly functionNames() As String = {"arcsin", "arccos", "arctan", "arccot", "arcsec", "arccsc", _
+    Private Shared ReadOnly functionNames() As String = {"arcsin", "arccos", "arctan", "arccot", "arcsec", "arccsc", _
         "sinh", "cosh", "tanh", "coth", "sech", "csch", _
-        "sin", "cos", "tan", "cot", "sec", "csc", "sen", "asi", "aco", "ata", "act", "ase", "acs", _
-        "sih", "coh", "tah", "cth", "seh", "csh", "cis", "log", "ln"}
+        "sin", "cos", "tan", "cot", "sec", "csc", "sen", "log", "ln"}
+    Private Shared ReadOnly functionCodes() As String = {"asi", "aco", "ata", "act", "ase", "acs", _
+        "sih", "coh", "tah", "cth", "seh", "csh", "cis"}
 
     ''' <summary>
     ''' The named constants: e (Euler), i (imaginary unit) and "`" (pi).
@@ -180,12 +183,14 @@ Public Class MathString
     End Function
 
     ''' <summary>
-    ''' The function name that starts at pos, "" when none. A name counts after "@" (the internal
-    ''' form "@sin(x)&amp;") or when a bracket, an exponent, a log base or a tag follows it ("sin(x)").
+    ''' The function name or code that starts at pos, "" when none.
     ''' </summary>
     Friend Function functionNameAt(ByVal pos As Integer) As String
         For Each name As String In functionNames
-            If String.CompareOrdinal(_str, pos, name, 0, name.Length) = 0 And pos + name.Length <= _str.Length Then
+            If startsAt(pos, name) Then Return name
+        Next
+        For Each name As String In functionCodes
+            If startsAt(pos, name) Then
                 If pos > 0 AndAlso _str.Chars(pos - 1) = "@" Then Return name
                 If pos + name.Length < _str.Length Then
                     Dim nextCh As Char = _str.Chars(pos + name.Length)
@@ -194,6 +199,10 @@ Public Class MathString
             End If
         Next
         Return ""
+    End Function
+
+    Private Function startsAt(ByVal pos As Integer, ByVal word As String) As Boolean
+        Return pos + word.Length <= _str.Length AndAlso String.CompareOrdinal(_str, pos, word, 0, word.Length) = 0
     End Function
 
     ''' <summary>
@@ -205,7 +214,7 @@ Public Class MathString
         If tag > 0 Then Return tag
         If Not Char.IsLetter(_str.Chars(pos)) Then Return 0
         For Each word As String In markerWords
-            If String.CompareOrdinal(_str, pos, word, 0, word.Length) = 0 And pos + word.Length <= _str.Length Then Return word.Length
+            If startsAt(pos, word) Then Return word.Length
         Next
         Dim name As String = functionNameAt(pos)
         If name <> "" Then Return name.Length

@@ -9,7 +9,8 @@ Public Class PowStr
     ''' </summary>
     Public ReadOnly Property insideParen() As PolyStr
         Get
-            Throw New NotImplementedException()
+            If getOpenParenType() = "" Then Return New PolyStr(str)
+            Return New PolyStr(str.Substring(1, str.Length - 2))
         End Get
     End Property
 
@@ -18,7 +19,11 @@ Public Class PowStr
     ''' </summary>
     Public ReadOnly Property getOpenParenType() As String
         Get
-            Throw New NotImplementedException()
+            ' Only a bracket that encloses the whole exponent counts: "(x+1)" but not "(x)(y)".
+            If str.Length > 1 AndAlso New MathChar(str.Chars(0)).isOpenParen Then
+                If FactorStr.closingMark(str, 0) = str.Length - 1 Then Return str.Chars(0)
+            End If
+            Return ""
         End Get
     End Property
 
@@ -27,7 +32,8 @@ Public Class PowStr
     ''' </summary>
     Public ReadOnly Property getCloseParenType() As String
         Get
-            Throw New NotImplementedException()
+            If getOpenParenType() = "" Then Return ""
+            Return str.Chars(str.Length - 1)
         End Get
     End Property
 
@@ -35,63 +41,73 @@ Public Class PowStr
     ''' True when the exponent is a number.
     ''' </summary>
     Public Function checkNumeric() As Boolean
-        Throw New NotImplementedException()
+        ' A signed whole or decimal number ("+2", "-0.5", "(3)"); a fraction is not a number here.
+        Return TermStr.isPlainNumber(insideParen.str)
     End Function
 
     ''' <summary>
     ''' True when the exponent is a fraction.
     ''' </summary>
     Public Function hasFracExp() As Boolean
-        Throw New NotImplementedException()
+        Return insideParen.hasFraction
     End Function
 
     ''' <summary>
     ''' True when the exponent is not a plain number (variables, several terms, fractions ...).
     ''' </summary>
     Public Function isComplex() As Boolean
-        Throw New NotImplementedException()
+        ' No written power is the power one, which is a plain number.
+        Return str <> "" And Not checkNumeric()
     End Function
 
     ''' <summary>
     ''' True when the exponent is an even integer.
     ''' </summary>
     Public Function isEven() As Boolean
-        Throw New NotImplementedException()
+        Return isWholeNumber() AndAlso CDbl(insideParen.str) Mod 2 = 0
     End Function
 
     ''' <summary>
     ''' True when the exponent is an odd integer.
     ''' </summary>
     Public Function isOdd() As Boolean
-        Throw New NotImplementedException()
+        Return isWholeNumber() AndAlso CDbl(insideParen.str) Mod 2 <> 0
     End Function
 
     ''' <summary>
     ''' True when the exponent starts with "-".
     ''' </summary>
     Public Function isNegative() As Boolean
-        Throw New NotImplementedException()
+        Return str.StartsWith("-") Or insideParen.str.StartsWith("-")
     End Function
 
     ''' <summary>
     ''' True when the exponent differs from 1 (an absent, "+1" or "1" power is one).
     ''' </summary>
     Public Function isNotOne() As Boolean
-        Throw New NotImplementedException()
+        Dim powTxt As String = insideParen.initStr.replaceFrontPlus
+        Return Not (powTxt = "" Or powTxt = "1")
     End Function
 
     ''' <summary>
     ''' True when the exponent is 2.
     ''' </summary>
     Public Function isSquared() As Boolean
-        Throw New NotImplementedException()
+        Return checkNumeric() AndAlso CDbl(insideParen.str) = 2
     End Function
 
     ''' <summary>
     ''' True when the exponent is 0.
     ''' </summary>
     Public Function isZero() As Boolean
-        Throw New NotImplementedException()
+        Return checkNumeric() AndAlso CDbl(insideParen.str) = 0
+    End Function
+
+    ''' <summary>
+    ''' True when the exponent is a whole number.
+    ''' </summary>
+    Private Function isWholeNumber() As Boolean
+        Return checkNumeric() AndAlso CDbl(insideParen.str) = Math.Floor(CDbl(insideParen.str))
     End Function
 
     Public Sub New(ByVal txt As String)

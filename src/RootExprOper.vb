@@ -629,7 +629,7 @@ Public Class RootExprOper
         End If
 
         ' With nothing left inside, the result has no radical at all.
-        If outSideFrontStr <> "" Then resultStr = retFront & "~;" & index & ";(" & outNumFractString & outSideFrontStr & ")~" & previousCloseParen Else : resultStr = retFront & previousCloseParen
+        If outSideFrontStr <> "" Then resultStr = retFront & "~;" & index & ";(" & outNumFractString & outSideFrontStr & ")~" & previousCloseParen Else resultStr = retFront & previousCloseParen
 
         If retFront <> "" Then
             ' Doubled parentheses at both ends of the radicand are collapsed to one pair.

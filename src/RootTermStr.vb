@@ -10,7 +10,8 @@ Public Class RootTermStr
     ''' </summary>
     Public ReadOnly Property beforeRoot() As String
         Get
-            Throw New NotImplementedException()
+            ' The same reading as RootExprStr.beforeRoot.
+            Return New RootExprStr(str).beforeRoot
         End Get
     End Property
 
@@ -19,7 +20,8 @@ Public Class RootTermStr
     ''' </summary>
     Public ReadOnly Property afterRoot() As String
         Get
-            Throw New NotImplementedException()
+            ' The same reading as RootExprStr.afterRoot.
+            Return New RootExprStr(str).afterRoot
         End Get
     End Property
 
@@ -28,7 +30,8 @@ Public Class RootTermStr
     ''' </summary>
     Public ReadOnly Property insideRoot() As ComplexPolyStr
         Get
-            Throw New NotImplementedException()
+            ' The radicand without its brackets, as RootExprStr.insideRoot reads it.
+            Return New ComplexPolyStr(insideRootParen)
         End Get
     End Property
 

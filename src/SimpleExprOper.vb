@@ -2418,6 +2418,7 @@ Public Class SimpleExprOper
 
                         End If
                     End If
+                End If
                     '----------------------------------------------------------------end of if contains log factor
                     Return R
                     'end if for negative
@@ -2607,7 +2608,6 @@ Public Class SimpleExprOper
                             R.add(tS, tS2, 2)
                         End If
                     End If
-                End If
             End If
         End If
 

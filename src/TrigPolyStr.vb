@@ -8,7 +8,13 @@ Public Class TrigPolyStr : Inherits ComplexPolyStr
     ''' The terms as TrigExprStr items, each with its id.
     ''' </summary>
     Public Shadows Function getExprAll() As ArrayList
-        Throw New NotImplementedException()
+        Dim terms As New ArrayList
+        For Each term As ComplexExprStr In getExprAllStr()
+            Dim trigTerm As New TrigExprStr(term.str)
+            trigTerm.id = term.id
+            terms.Add(trigTerm)
+        Next
+        Return terms
     End Function
 
     Public Sub New(ByVal inTxt As String)

@@ -3,15 +3,31 @@
 ''' type is the three-letter code of the function (sin cos tan cot sec csc, log, the inverse codes
 ''' asi aco ata act ase acs, the hyperbolic codes sih coh tah cth seh csh, and cis). A bare
 ''' three-letter window such as "sin" or "log" also gives its type (input conversion uses this).
+''' A log keeps its base between ChrW(2) and ChrW(3) right after the code.
 ''' </summary>
 Public Class TrigTermStr : Inherits ComplexExprStr
+
+    ''' <summary>
+    ''' The function codes, each with its spoken name, its inverse and its reciprocal.
+    ''' </summary>
+    Private Shared ReadOnly codes() As String = {"sin", "cos", "tan", "cot", "sec", "csc", "log", _
+        "asi", "aco", "ata", "act", "ase", "acs", "sih", "coh", "tah", "cth", "seh", "csh", "cis"}
+    Private Shared ReadOnly names() As String = {"sine", "cosine", "tangent", "cotangent", "secant", "cosecant", "logarithm", _
+        "inverse sine", "inverse cosine", "inverse tangent", "inverse cotangent", "inverse secant", "inverse cosecant", _
+        "hyperbolic sine", "hyperbolic cosine", "hyperbolic tangent", "hyperbolic cotangent", "hyperbolic secant", "hyperbolic cosecant", "cis"}
+    Private Shared ReadOnly inverses() As String = {"asi", "aco", "ata", "act", "ase", "acs", "", _
+        "sin", "cos", "tan", "cot", "sec", "csc", "", "", "", "", "", "", ""}
+    Private Shared ReadOnly reciprocals() As String = {"csc", "sec", "cot", "tan", "cos", "sin", "", _
+        "", "", "", "", "", "", "csh", "seh", "cth", "tah", "coh", "sih", ""}
 
     ''' <summary>
     ''' The three-letter function code; "" when the text is not a function.
     ''' </summary>
     Public ReadOnly Property type() As String
         Get
-            Throw New NotImplementedException()
+            Dim pos As Integer = codePos()
+            If pos < 0 Then Return ""
+            Return str.Substring(pos, 3)
         End Get
     End Property
 
@@ -20,16 +36,20 @@ Public Class TrigTermStr : Inherits ComplexExprStr
     ''' </summary>
     Public ReadOnly Property typeName() As String
         Get
-            Throw New NotImplementedException()
+            Dim i As Integer = Array.IndexOf(codes, type)
+            If i < 0 Then Return ""
+            Return names(i)
         End Get
     End Property
 
     ''' <summary>
-    ''' type, power and insideWithParen without the "@" and "&amp;" marks.
+    ''' type, power and insideWithParen without the "@" and "&amp;" marks (a log base stays).
     ''' </summary>
     Public ReadOnly Property typeAndInside() As String
         Get
-            Throw New NotImplementedException()
+            Dim pos As Integer = codePos()
+            If pos < 0 Then Return ""
+            Return str.Substring(pos, groupEnd() - pos)
         End Get
     End Property
 
@@ -38,7 +58,9 @@ Public Class TrigTermStr : Inherits ComplexExprStr
     ''' </summary>
     Public ReadOnly Property frontTerm() As TermStr
         Get
-            Throw New NotImplementedException()
+            Dim pos As Integer = codePos()
+            If pos < 0 Then Return New TermStr(str)
+            Return New TermStr(str.Substring(0, pos).TrimEnd("@"c))
         End Get
     End Property
 
@@ -47,7 +69,10 @@ Public Class TrigTermStr : Inherits ComplexExprStr
     ''' </summary>
     Public ReadOnly Property power() As PowStr
         Get
-            Throw New NotImplementedException()
+            Dim start As Integer = powerPos()
+            If start < 0 OrElse start >= str.Length OrElse str.Chars(start) <> "^"c Then Return New PowStr("+1")
+            Dim close As Integer = matchingMark(start)
+            Return New PowStr(str.Substring(start + 1, close - start - 1))
         End Get
     End Property
 
@@ -56,16 +81,46 @@ Public Class TrigTermStr : Inherits ComplexExprStr
     ''' </summary>
     Public ReadOnly Property inside() As ComplexPolyStr
         Get
-            Throw New NotImplementedException()
+            Dim withParen As String = insideWithParen
+            If withParen.Length >= 2 Then Return New ComplexPolyStr(withParen.Substring(1, withParen.Length - 2))
+            Return New ComplexPolyStr("")
         End Get
     End Property
 
     ''' <summary>
-    ''' The argument with its brackets, e.g. "(x)".
+    ''' The argument with its brackets, e.g. "(x)". An argument written without brackets gets "(" and
+    ''' ")".
     ''' </summary>
     Public ReadOnly Property insideWithParen() As String
         Get
-            Throw New NotImplementedException()
+            Dim start As Integer = argumentPos()
+            If start < 0 Then Return ""
+            If New MathChar(str.Chars(start)).isOpenParen Then
+                Return str.Substring(start, matchingMark(start) - start + 1)
+            End If
+            Return "(" & str.Substring(start, groupEnd() - start) & ")"
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The bracket that opens the argument.
+    ''' </summary>
+    Public Shadows ReadOnly Property getOpenParen() As String
+        Get
+            Dim withParen As String = insideWithParen
+            If withParen = "" Then Return MyBase.getOpenParen
+            Return withParen.Substring(0, 1)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The bracket that closes the argument.
+    ''' </summary>
+    Public Shadows ReadOnly Property getCloseParen() As String
+        Get
+            Dim withParen As String = insideWithParen
+            If withParen = "" Then Return MyBase.getCloseParen
+            Return withParen.Substring(withParen.Length - 1)
         End Get
     End Property
 
@@ -74,130 +129,236 @@ Public Class TrigTermStr : Inherits ComplexExprStr
     ''' </summary>
     Public ReadOnly Property singleInsideExpr() As ComplexExprStr
         Get
-            Throw New NotImplementedException()
+            Return inside.getExpr(0)
         End Get
     End Property
 
     ''' <summary>
-    ''' The right-triangle definition text, e.g. "sin(x)=opp/hyp".
+    ''' The quotient identity of the function in terms of sine and cosine, e.g.
+    ''' "@tan(x)&amp;=@sin(x)&amp;/@cos(x)&amp;".
     ''' </summary>
     Public ReadOnly Property definition() As String
         Get
-            Throw New NotImplementedException()
+            Dim arg As String = insideWithParen
+            Dim result As String = "@" & type & arg & "&="
+            Select Case type
+                Case "tan" : Return result & "@sin" & arg & "&/@cos" & arg & "&"
+                Case "cot" : Return result & "@cos" & arg & "&/@sin" & arg & "&"
+                Case "sec" : Return result & "1/@cos" & arg & "&"
+                Case "csc" : Return result & "1/@sin" & arg & "&"
+                Case "sin" : Return result & "1/@csc" & arg & "&"
+                Case "cos" : Return result & "1/@sec" & arg & "&"
+            End Select
+            Return ""
         End Get
     End Property
 
     ''' <summary>
-    ''' The name of the inverse function.
+    ''' The code of the function that undoes this one ("asi" gives "sin").
     ''' </summary>
     Public ReadOnly Property getInvTerm() As String
         Get
-            Throw New NotImplementedException()
+            Return arcType()
         End Get
     End Property
 
     ''' <summary>
-    ''' The code of the inverse function ("sin" gives "asi").
+    ''' The code of the inverse function ("sin" gives "asi", "asi" gives "sin"); "" when there is
+    ''' none among the codes.
     ''' </summary>
     Public Function arcType() As String
-        Throw New NotImplementedException()
+        Dim i As Integer = Array.IndexOf(codes, type)
+        If i < 0 Then Return ""
+        Return inverses(i)
     End Function
 
     ''' <summary>
     ''' True when the argument is one term.
     ''' </summary>
     Public Function hasSingleInside() As Boolean
-        Throw New NotImplementedException()
+        Return inside.numberOfTerms = 1
     End Function
 
     ''' <summary>
-    ''' The term written as 1 over its reciprocal function (sec becomes 1/cos).
+    ''' The term written as 1 over its reciprocal function (sec becomes 1/cos), with the same
+    ''' coefficient, power and argument.
     ''' </summary>
     Public Overloads Function invert() As String
-        Throw New NotImplementedException()
+        Dim i As Integer = Array.IndexOf(codes, type)
+        If i < 0 OrElse reciprocals(i) = "" Then Return str
+        Dim front As String = frontTerm.str
+        If front = "" Or front = "+" Or front = "-" Then front &= "1"
+        Dim powerPart As String = ""
+        If power.isNotOne Then powerPart = "^" & power.str & "^"
+        Return New MathString(front).addplus & "/@" & reciprocals(i) & powerPart & insideWithParen & "&"
     End Function
 
     ''' <summary>
     ''' True for any inverse function.
     ''' </summary>
     Public Function isArc() As Boolean
-        Throw New NotImplementedException()
+        Return Array.IndexOf(New String() {"asi", "aco", "ata", "act", "ase", "acs"}, type) >= 0
     End Function
 
     Public Function isSin() As Boolean
-        Throw New NotImplementedException()
+        Return type = "sin"
     End Function
 
     Public Function isCos() As Boolean
-        Throw New NotImplementedException()
+        Return type = "cos"
     End Function
 
     Public Function isTan() As Boolean
-        Throw New NotImplementedException()
+        Return type = "tan"
     End Function
 
     Public Function isCot() As Boolean
-        Throw New NotImplementedException()
+        Return type = "cot"
     End Function
 
     Public Function isSec() As Boolean
-        Throw New NotImplementedException()
+        Return type = "sec"
     End Function
 
     Public Function isCsc() As Boolean
-        Throw New NotImplementedException()
+        Return type = "csc"
     End Function
 
     Public Function isArcSin() As Boolean
-        Throw New NotImplementedException()
+        Return type = "asi"
     End Function
 
     Public Function isArcCos() As Boolean
-        Throw New NotImplementedException()
+        Return type = "aco"
     End Function
 
     Public Function isArcTan() As Boolean
-        Throw New NotImplementedException()
+        Return type = "ata"
     End Function
 
     Public Function isArcCot() As Boolean
-        Throw New NotImplementedException()
+        Return type = "act"
     End Function
 
     Public Function isArcSec() As Boolean
-        Throw New NotImplementedException()
+        Return type = "ase"
     End Function
 
     Public Function isArcCsc() As Boolean
-        Throw New NotImplementedException()
+        Return type = "acs"
     End Function
 
     Public Function isSinh() As Boolean
-        Throw New NotImplementedException()
+        Return type = "sih"
     End Function
 
     Public Function isCosh() As Boolean
-        Throw New NotImplementedException()
+        Return type = "coh"
     End Function
 
     Public Function isTanh() As Boolean
-        Throw New NotImplementedException()
+        Return type = "tah"
     End Function
 
     Public Function isCoth() As Boolean
-        Throw New NotImplementedException()
+        Return type = "cth"
     End Function
 
     Public Function isSech() As Boolean
-        Throw New NotImplementedException()
+        Return type = "seh"
     End Function
 
     Public Function isCsch() As Boolean
-        Throw New NotImplementedException()
+        Return type = "csh"
     End Function
 
     Public Function isCis() As Boolean
-        Throw New NotImplementedException()
+        Return type = "cis"
+    End Function
+
+    ''' <summary>
+    ''' Position of the function code: right after the first "@", or at the start of a bare name
+    ''' (after a leading sign); -1 when the text holds no function code there.
+    ''' </summary>
+    Private Function codePos() As Integer
+        Dim pos As Integer = str.IndexOf("@") + 1
+        If pos = 0 Then
+            Do While pos < str.Length AndAlso (str.Chars(pos) = "+"c Or str.Chars(pos) = "-"c)
+                pos += 1
+            Loop
+        End If
+        If pos + 3 > str.Length OrElse Array.IndexOf(codes, str.Substring(pos, 3)) < 0 Then Return -1
+        Return pos
+    End Function
+
+    ''' <summary>
+    ''' Position right after the code and a log base: where a power "^...^" would start.
+    ''' </summary>
+    Private Function powerPos() As Integer
+        Dim pos As Integer = codePos()
+        If pos < 0 Then Return -1
+        pos += 3
+        If pos < str.Length AndAlso str.Chars(pos) = ChrW(2) Then
+            Dim closeBase As Integer = str.IndexOf(ChrW(3), pos)
+            If closeBase > pos Then pos = closeBase + 1
+        End If
+        Return pos
+    End Function
+
+    ''' <summary>
+    ''' Position where the argument starts (after the power), -1 when there is none.
+    ''' </summary>
+    Private Function argumentPos() As Integer
+        Dim pos As Integer = powerPos()
+        If pos < 0 Or pos >= str.Length Then Return -1
+        If str.Chars(pos) = "^"c Then pos = matchingMark(pos) + 1
+        If pos >= str.Length OrElse str.Chars(pos) = "&"c Then Return -1
+        Return pos
+    End Function
+
+    ''' <summary>
+    ''' Position of the "&amp;" that closes the function group, or the end of the text.
+    ''' </summary>
+    Private Function groupEnd() As Integer
+        Dim depth As Integer
+        For i As Integer = codePos() To str.Length - 1
+            If str.Chars(i) = "@"c Then
+                depth += 1
+            ElseIf str.Chars(i) = "&"c Then
+                If depth = 0 Then Return i
+                depth -= 1
+            End If
+        Next
+        Return str.Length
+    End Function
+
+    ''' <summary>
+    ''' Position of the mark that closes the bracket or caret at pos, at the same bracket depth;
+    ''' the end of the text when it is missing.
+    ''' </summary>
+    Private Function matchingMark(ByVal pos As Integer) As Integer
+        Dim opening As New MathChar(str.Chars(pos))
+        Dim depth As Integer
+        For i As Integer = pos + 1 To str.Length - 1
+            Dim ch As New MathChar(str.Chars(i))
+            If opening.isOpenParen Then
+                If ch.isOpenParen Then
+                    depth += 1
+                ElseIf ch.isCloseParen Then
+                    If depth = 0 Then Return i
+                    depth -= 1
+                End If
+            Else
+                If ch.isOpenParen Then
+                    depth += 1
+                ElseIf ch.isCloseParen Then
+                    depth -= 1
+                ElseIf ch.isExponent And depth = 0 Then
+                    Return i
+                End If
+            End If
+        Next
+        Return str.Length - 1
     End Function
 
     Public Sub New(ByVal inTxt As String)

@@ -120,6 +120,7 @@ Public Module basEffects
 
     'microsoft.win32
     Public Sub frmFontSmooth()
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Exit Sub ' no user32 outside Windows
         Dim rtn As Integer
         SystemParametersInfo(SPI_GETFONTSMOOTHING, 1, rtn, 0)
 
@@ -687,9 +688,12 @@ Public Module basEffects
     End Sub
 
     Public Sub GlobalPrintPreview(ByVal PrintDocument1 As System.Drawing.Printing.PrintDocument)
+        ' Mono's preview leaves its preview controller on the document, and a later Print drew nothing.
+        Dim printController As PrintController = PrintDocument1.PrintController
         PrintPreviewDialog1.Document = PrintDocument1
         PrintPreviewDialog1.WindowState = FormWindowState.Maximized
         PrintPreviewDialog1.ShowDialog()
+        PrintDocument1.PrintController = printController
     End Sub
 
     Public Sub GlobalPageSetup(ByVal PrintDocument1 As System.Drawing.Printing.PrintDocument)
@@ -765,6 +769,14 @@ Public Module basEffects
         'columns within page
         fPrint.ObjectDimensions.X = e.PageBounds.Width
         fPrint.ObjectDimensions.Y = e.PageBounds.Height
+        ' Mono draws text on a printer page in points whatever the PageUnit, and lines and images
+        ' in the PageUnit: points scaled by 0.72 are hundredths of an inch for both (on Windows
+        ' too). Mono's PageBounds also stays portrait on a landscape page.
+        If Not sender.PrintController.IsPreview Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+            If e.PageSettings.Landscape And fPrint.ObjectDimensions.Y > fPrint.ObjectDimensions.X Then fPrint.ObjectDimensions = New Point(fPrint.ObjectDimensions.Y, fPrint.ObjectDimensions.X)
+        End If
         fPrint.Font = GetFont
         fPrint.ForeColor = GetColor
 

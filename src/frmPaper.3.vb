@@ -124,6 +124,7 @@ Partial Public Class frmPaper
         QI.Left = newPic(currentPage).Left + (newPic(currentPage).Width / 2) - (QI.Width / 2)
         QI.Top = 180
         QI.BringToFront()
+        frmPaper_Activated(Me, EventArgs.Empty) ' the activation that Mono raised before Load
 
     End Sub
 
@@ -248,7 +249,7 @@ Partial Public Class frmPaper
                 AutoScrollPosition = New Point(0, newfPrint.Y - 50)
                 Me.Update()
             Else
-                PaperBitmap = New Bitmap(PaperBitmap.Width, newPic(currentPage).Height + 391, Imaging.PixelFormat.Format24bppRgb)
+                PaperBitmap = New Bitmap(PaperBitmap.Width, newPic(currentPage).Height + 391, Imaging.PixelFormat.Format32bppRgb)
                 gr = Me.CreateGraphics
                 gr = Graphics.FromImage(PaperBitmap)
                 gr.DrawImage(newPic(currentPage).BackgroundImage, 0, 0)
@@ -376,7 +377,7 @@ Partial Public Class frmPaper
         ' Only a page that screen mode has lengthened, such as one 1140 pixels tall, is cut back
         ' to the standard page size.
         If PaperBitmap.Height > 770 Then
-            PaperBitmap = New Bitmap(770, 749, Imaging.PixelFormat.Format24bppRgb)
+            PaperBitmap = New Bitmap(770, 749, Imaging.PixelFormat.Format32bppRgb)
             newPic(currentPage).Height = PaperBitmap.Height
         End If
 
@@ -551,6 +552,7 @@ Partial Public Class frmPaper
     ''' changed while another window was active.
     ''' </summary>
     Private Sub frmPaper_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        If BuildStr Is Nothing Then Exit Sub ' Mono activates an MDI child before its Load
         If gProblemFontSize = enProblemFontSize.Large Then
             newfPrint.Font = New Font("GalmevexFont", 14)
         Else

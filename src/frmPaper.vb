@@ -192,7 +192,7 @@ Partial Public Class frmPaper
     ''' This is a fixed 770 by 749 page with no alpha channel. At 24 bits per pixel each row is 2310
     ''' bytes, padded to 2312, so the buffer takes about 1.7 MB.
     ''' </summary>
-    Dim PaperBitmap As New Bitmap(770, 749, Imaging.PixelFormat.Format24bppRgb)
+    Dim PaperBitmap As New Bitmap(770, 749, Imaging.PixelFormat.Format32bppRgb) ' 32 bpp: Mono draws no 24 bpp background image
     ''' <summary>
     ''' This starts as a 1 by 1 bitmap rather than Nothing, so it can be used before any real image
     ''' has been assigned.

@@ -3,7 +3,7 @@ Public Class frmSplash
 
     Private Sub frmSplash_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            BackgroundImage = Image.FromFile(Microsoft.VisualBasic.Compatibility.VB6.Support.GetPath() & "\Resources\splash.bmp")
+            BackgroundImage = Image.FromStream(System.IO.File.OpenRead(Microsoft.VisualBasic.Compatibility.VB6.Support.GetPath() & "\Resources\splash.bmp")) ' a stream, so that the path is mapped under Mono
         Catch ex As Exception
             ' A missing image is not fatal; the splash still runs without a background.
             Call FMsgBox("The splash screen image could not be found.", MsgBoxStyle.OkOnly, "", 2, False)

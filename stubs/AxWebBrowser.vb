@@ -158,6 +158,9 @@ Namespace Global.AxSHDocVw
         Private Sub ShowText(ByVal text As String)
             Dim at As Integer = Math.Max(text.IndexOf(AnchorMark), 0)
             mPage.Text = text.Replace(AnchorMark, "")
+            ' Scrolls to the end first, so that the anchor comes to the top of the view, as in IE.
+            mPage.SelectionStart = mPage.TextLength
+            mPage.ScrollToCaret()
             mPage.SelectionStart = at
             mPage.SelectionLength = 0
             mPage.ScrollToCaret()
@@ -228,7 +231,7 @@ Namespace Global.AxSHDocVw
             If Not pdf.StartsWith("%PDF") Then Return ""
             Dim sb As New System.Text.StringBuilder()
             For Each block As Match In Regex.Matches(pdf, "\bBT\b(.*?)\bET\b", RegexOptions.Singleline)
-                For Each op As Match In Regex.Matches(block.Groups(1).Value, "\((?<s>(?:\\.|[^\\)])*)\)\s*(?<op>Tj|')|(?<op>T\*|Td|TD)\b")
+                For Each op As Match In Regex.Matches(block.Groups(1).Value, "\((?<s>(?:\\.|[^\\)])*)\)\s*(?<op>Tj|')|(?<op>T\*|Td\b|TD\b)")
                     If op.Groups("op").Value <> "Tj" Then sb.Append(vbCrLf)
                     If op.Groups("s").Success Then sb.Append(Regex.Replace(op.Groups("s").Value, "\\(.)", Function(m As Match) If(m.Groups(1).Value = "n", vbLf, m.Groups(1).Value)))
                 Next
@@ -241,7 +244,7 @@ Namespace Global.AxSHDocVw
             Dim s As String = Regex.Replace(html, "<(script|style|head)\b.*?</\1\s*>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             s = Regex.Replace(s, "<!--.*?-->", "", RegexOptions.Singleline)
             s = Regex.Replace(s, "\s+", " ")
-            s = Regex.Replace(s, "<(br|/p|p|/div|/h[1-6]|/tr|/table|hr)\b[^>]*>", vbCrLf, RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "<(br|/p|p|/div|h[1-6]|/h[1-6]|/tr|/table|hr)\b[^>]*>", vbCrLf, RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "<li\b[^>]*>", vbCrLf & "* ", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "<[^>]*>", "")
             s = System.Net.WebUtility.HtmlDecode(s)

@@ -15,7 +15,7 @@ Public Class FinanceStr
     Private _text As String = ""
 
     Public Function valid() As Boolean
-        Throw New NotSupportedException("Finance engine is not part of this edition")
+        Return False ' no finance input is valid in this edition
     End Function
 
     Public ReadOnly Property rate() As FinanceValue

@@ -1,5 +1,5 @@
-' Stand-in: the image-decoding and topic-ranking editions' neural-network engine (RBM,
-' perceptrons, feature detectors); not part of Algebra 2.
+' Stand-in: the image-decoding and topic-ranking editions' neural-network engine (RBM and
+' perceptrons); not part of Algebra 2.
 
 ''' <summary>
 ''' A restricted Boltzmann machine over ArrayList vectors, used to cluster word problems.
@@ -100,18 +100,4 @@ Public Class MultiClassPerceptron
     Public Function predict(ByVal probin As String) As MyHashTable
         Throw New NotSupportedException("Neural-network engine is not part of this edition")
     End Function
-End Class
-
-''' <summary>
-''' Turns a typed problem into a feature vector for the topic ranking. lastVector holds the vector
-''' of the last problem looked at.
-''' </summary>
-Public Class FeatureDetectors
-    Public lastVector As New ArrayList
-
-    Private _features As Integer
-
-    Public Sub New(ByVal features As Integer)
-        _features = features
-    End Sub
 End Class

@@ -83,6 +83,7 @@ Namespace Global.System.Data.OleDb
                 j += direction
             End While
             If j < 0 OrElse j >= tokens.Count Then Exit Sub
+            If tokens(j).StartsWith("IFNULL(") Then Exit Sub
             If tokens(j).StartsWith("[") OrElse Regex.IsMatch(tokens(j), "^[A-Za-z_]") Then
                 tokens(j) = "IFNULL(" & tokens(j) & ", '')"
             End If

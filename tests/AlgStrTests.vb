@@ -103,7 +103,8 @@ Public Class AlgStrTests
     <InlineData("+@sec(+x)&+1", True, False, True)>
     <InlineData("+@log(+x)&", False, True, False)>
     <InlineData("sin(x)+ln(x)", True, True, False)>
-    <InlineData("+cos+x", False, False, False)>
+    <InlineData("sinx", True, False, False)>
+    <InlineData("+2ata", False, False, False)>
     Public Sub FunctionQueries(text As String, trig As Boolean, log As Boolean, coTrig As Boolean)
         Dim poly As New ComplexPolyStr(text)
         Assert.Equal(trig, poly.hasTrig)
@@ -189,6 +190,23 @@ Public Class AlgStrTests
         Dim poly As New ComplexPolyStr(text)
         Assert.Equal(isFunction, poly.isFunction)
         Assert.Equal(isSolution, poly.isSolution)
+    End Sub
+
+    ' The engines read terms, factors and roots through this layer (PolyOper as Problem calls it);
+    ' an ExprStr joined into a string reads as its text.
+    <Theory>
+    <InlineData("+3x^+2^+2x-5x^+2^+7", "-2x^+2^+2x+7")>
+    <InlineData("+(+2x+3)(+x-4)", "+2x^+2^-5x-12")>
+    <InlineData("+(+4x^+3^y^+2^)/(+2xy)", "+2x^+2^y")>
+    Public Sub EnginesSimplifyThroughTheLayer(text As String, result As String)
+        Assert.Equal(result, New PolyOper(text, New ProblemInfo).simplify().last)
+    End Sub
+
+    <Theory>
+    <InlineData("+6x^+2^+11x-10", "(2x+5)(3x-2)")>
+    <InlineData("+x^+3^-8", "(+x-2)(+x^+2^+2x+4)")>
+    Public Sub EnginesFactorThroughTheLayer(text As String, result As String)
+        Assert.Equal(result, New PolyOper(text, New ProblemInfo).factor().last)
     End Sub
 
 End Class

@@ -11,7 +11,7 @@ Public Class HelpTests
 
     ' xunit runs a shadow copy of the program, away from the Help and Resources files the build puts
     ' beside it, so these are copied to where GetPath looks.
-    Public Sub New()
+    Shared Sub New()
         Dim built As String = AppDomain.CurrentDomain.BaseDirectory
         For Each name As String In Directory.GetFiles(Path.Combine(built, "Help")).Append(Path.Combine(built, "Resources", "manual.pdf"))
             Dim target As String = Path.Combine(VB6.GetPath(), name.Substring(built.Length).TrimStart("/"c))

@@ -2,6 +2,10 @@ Imports System.IO
 Imports System.Reflection
 Imports algebra2Solved06
 
+' Forms of tests on other threads interfere: Mono's ShowDialog disables every open form, and
+' Application.OpenForms holds them all. So the test classes run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Student accounts and records go through basEffects.GetDBData/ExecuteSQL and frmDB's data
 ''' adapter to the database file that basEffects.ConnectionString names. Each test points it at

@@ -1,0 +1,111 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports algebra2Solved06
+
+''' <summary>
+''' The Example button: frmTopics lists the Algebra 2 chapters and their topics, and the chosen
+''' topic's Example generates a problem of that topic's form, at the chosen difficulty, that the
+''' solver can solve.
+''' </summary>
+Public Class ExampleTests
+
+    ' The per-chapter examples wait for the string layer the generators build their text with
+    ' (TermStr, EquationStr, ExprStr.hasExp, ComplexFactorStr.hasTrigFactor ...) and for the
+    ' solver (Problem.solveTmp, issue 8). Remove the Skip once those have landed.
+    Private Const Waits As String = "waits for the string layer and issue 8 (Problem.solveTmp)"
+
+    Private Shared Function Algebra2() As ProductName
+        Return New ProductName(True) With {.isAlgebra2 = True}
+    End Function
+
+    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
+        Dim c As Control = form.Controls.Find(name, True)(0)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Loads the chooser as showing it would (but without a window, so no message loop), picks a
+    ''' chapter and a topic and presses OK (or Cancel).
+    ''' </summary>
+    Private Shared Function Choose(ByVal chapter As Integer, ByVal topic As Integer, ByVal button As String, ByRef chapterCount As Integer, ByRef topicCount As Integer) As frmTopics
+        Dim saved As ProductName = basEffects.ProductInfo
+        basEffects.ProductInfo = Algebra2()
+        Try
+            Dim foo As New frmTopics()
+            foo.Text = "Example Problem"
+            GetType(Form).GetMethod("OnLoad", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(foo, New Object() {EventArgs.Empty})
+            Dim chapters As ListBox = CType(foo.Controls.Find("ChapterList", True)(0), ListBox)
+            Dim topics As ListBox = CType(foo.Controls.Find("TopicList", True)(0), ListBox)
+            chapterCount = chapters.Items.Count
+            chapters.SelectedIndex = chapter
+            topicCount = topics.Items.Count
+            topics.SelectedIndex = topic
+            Click(foo, button)
+            Return foo
+        Finally
+            basEffects.ProductInfo = saved
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub OkReturnsTheChosenTopic()
+        Dim chapterCount, topicCount As Integer
+        Dim foo As frmTopics = Choose(1, 2, "OKButton", chapterCount, topicCount)
+        Assert.Equal(13, chapterCount)
+        ' Factoring Polynomials holds 213 to 220.
+        Assert.Equal(8, topicCount)
+        Assert.Equal(215, foo.SelectedSubject.id)
+    End Sub
+
+    <Fact>
+    Public Sub CancelChoosesNothing()
+        Dim chapterCount, topicCount As Integer
+        Assert.Null(Choose(0, 0, "CancelButton1", chapterCount, topicCount).SelectedSubject)
+    End Sub
+
+    ''' <summary>
+    ''' One topic per chapter, at each difficulty: the example has the topic's form and solves.
+    ''' </summary>
+    <Theory(Skip:=Waits)>
+    <InlineData(23, "^\(.+\)/\(.+\)$")>
+    <InlineData(213, "^[^()=_]*[a-z][^()=_]*$")>
+    <InlineData(103, "^\(-?\d+,-?\d+\),m=-?\d+$")>
+    <InlineData(107, "^[^=]*\|[^=]*=[^=]*$")>
+    <InlineData(111, "^[^=]*/[^=]*=[^=]*$|^[^=]*=[^=]*/[^=]*$")>
+    <InlineData(700, "^[^_=]+=[^_=]+_[^_=]+=[^_=]+$")>
+    <InlineData(100, "^[^=]*\^2[^=]*=[^=]*$|^[^=]*=[^=]*\^2[^=]*$")>
+    <InlineData(6, "^[^<>]+[<>]=?[^<>]+[<>]=?[^<>]+$")>
+    <InlineData(402, "^f\(x\)=[^_]*x[^_]*_x=\d+$")>
+    <InlineData(1500, "^[-+*/()^0-9i]*i[-+*/()^0-9i]*$")>
+    <InlineData(1102, "^[^=]*(log|ln)[^=]*=[^=]+$")>
+    <InlineData(1301, "^M\[[-0-9,_]+\][-+]?M\[[-0-9,_]+\]$")>
+    <InlineData(1001, "^[^=]*x\^2[^=]*=0$")>
+    Public Sub ExampleOfEachChapterHasItsFormAndSolves(ByVal id As Integer, ByVal form As String)
+        Dim subj As New Subject(CStr(id), False, Algebra2())
+        For level As Integer = 1 To 3
+            Dim ex As New Example(subj)
+            ex.complexity = level
+            Dim text As String = ex.generate()
+            Assert.Matches(form, text)
+            Dim prob As New Problem(text, 2, subj)
+            prob.solve()
+            Assert.True(prob.success And prob.results.stepCount > 0, id & " did not solve " & text)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The difficulty sets the size: matrix addition uses level-by-level or one larger matrices.
+    ''' </summary>
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    <InlineData(3)>
+    Public Sub DifficultySetsTheProblemSize(ByVal level As Integer)
+        Dim ex As New Example(New Subject("1301", False, Algebra2()))
+        ex.complexity = level
+        Dim first As String = Regex.Match(ex.generate(), "M\[([^\]]*)\]").Groups(1).Value
+        Dim rows As Integer = first.Split("_"c).Length
+        Assert.InRange(rows, level, level + 1)
+    End Sub
+
+End Class

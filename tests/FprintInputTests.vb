@@ -1,0 +1,41 @@
+Imports algebra2Solved06
+
+''' <summary>
+''' The input conversion of a problem page (clsFprint, as frmPaper.FixInput and StepResults use it):
+''' brackets that only group a fraction part, an exponent or a root go; the checker's messages
+''' collect in Explanation; step text is spaced for word-wrapping.
+''' </summary>
+Public Class FprintInputTests
+
+    <Theory>
+    <InlineData("<F>(x+1)/(y+2)<f>", "<F>x+1/y+2<f>")>
+    <InlineData("<F>[a+b]/c<f>", "<F>a+b/c<f>")>
+    <InlineData("<F>(x+1)(x-1)/2<f>", "<F>(x+1)(x-1)/2<f>")>
+    <InlineData("x<E>(m)+(n)<e>", "x<E>(m)+(n)<e>")>
+    <InlineData("<R>(x+3)<r>+(2)", "<R>x+3<r>+(2)")>
+    Public Sub BracketsThatOnlyGroupAPartGo(typed As String, drawn As String)
+        Dim fp As New clsFprint
+        Assert.Equal(drawn, fp.ETagRemoveOutsideParenBrack(fp.RTagRemoveOutsideParenBrack(fp.FTagRemoveOutsideParenBrack(typed))))
+    End Sub
+
+    <Fact>
+    Public Sub CheckerMessagesAreLinesOfTheExplanation()
+        Dim fp As New clsFprint With {.AllowedBegin = "", .AllowedPhrases = "", .Explanation = "",
+            .AllowedKeyString = "1234567890abcdefghijklmnopqrstuvwxyz()[]./*+-^~,`|{<>=?:&_%!'$"}
+        fp.CheckFinalString("x._(x")
+        Assert.Equal(" - Please enter a number after the decimal point <VBCRLF>  - The <C>(<c> needs a closing <C>)<c>", fp.Explanation)
+    End Sub
+
+    <Theory>
+    <InlineData("x<E>2+1<e>+3x-5=0", "x<E>2+1<e> +3x -5 = 0")>
+    <InlineData("x=-3, x=5", "x = -3,  x = 5")>
+    Public Sub StepTextBreaksBetweenTerms(stepText As String, spaced As String)
+        Assert.Equal(spaced, New clsFprint().ProblemSpacer(stepText))
+    End Sub
+
+    <Fact>
+    Public Sub DrawingTagsKeepTheirSpaces()
+        Assert.Equal("<Z>DRAW[SPACE]a[SPACE]b<z> c", New clsFprint().InTagSpaceReplace("<Z>DRAW a b<z> c"))
+    End Sub
+
+End Class

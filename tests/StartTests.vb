@@ -1,0 +1,94 @@
+Imports System.Drawing
+Imports System.Linq
+Imports System.Reflection
+Imports System.IO
+Imports algebra2Solved06
+Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6.Support
+
+''' <summary>
+''' The start: My.Application creates frmMainSolved (Application.myapp), the form shows the splash,
+''' reads its settings, builds its panels and opens the new-notebook dialog; choosing Problem opens
+''' a page that draws what is typed into the main window's input box.
+''' </summary>
+Public Class StartTests
+
+    ' xunit runs a shadow copy of the program, so the files that the start reads beside it are
+    ' copied to where GetPath looks (as in HelpTests).
+    Public Sub New()
+        For Each name As String In {"splash.bmp", "glossary.txt"}
+            Dim target As String = Path.Combine(VB6.GetPath(), "Resources", name)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            If Not File.Exists(target) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
+        Next
+    End Sub
+
+    Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
+        Return parent.Controls.Find(name, True)(0)
+    End Function
+
+    <Fact>
+    Public Sub StartOpensTheMainWindowAndAProblemPage()
+        ' The startup object creates the main form as the framework does (OnCreateMainForm).
+        Dim appType As Type = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.My.MyApplication")
+        Dim app As Object = Activator.CreateInstance(appType, True)
+        appType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        Dim main As Form = CType(appType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), Form)
+        Assert.IsType(Of frmMainSolved)(main)
+
+        ' The dialogs that the start opens modally are answered from a timer: the new-notebook
+        ' dialog gets a name and the Problem button; any other dialog is a failure and is closed.
+        Dim unexpected As String = ""
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is frmSelect Then
+                        Find(f, "TextBox1").Text = "Algebra"
+                        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Find(f, "ProblemButton"), {EventArgs.Empty})
+                        Exit For
+                    ElseIf TypeOf f Is frmDialog Then
+                        unexpected &= Find(f, "DisplayString").Text & " "
+                        f.Close()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        answer.Start()
+        Try
+            main.Show()
+            ' Load opens a notebook named on the command line: under the test host that is the
+            ' host's own command line, which is no notebook.
+            If Command() <> "" Then unexpected = unexpected.Replace("An error occurred while opening the Galmevex Notebook. ", "")
+            Assert.Equal("", unexpected)
+            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+            answer.Stop()
+
+            ' Notebook explorer (InitializeComponentPart3), help contents and glossary.
+            Dim notebook As TreeView = CType(Find(main, "TreeView1"), TreeView)
+            Assert.Same(Find(main, "PanelNotebook"), notebook.Parent)
+            Assert.Equal("Algebra", notebook.Nodes(0).Text)
+            Assert.Equal("Problem 1", notebook.Nodes(0).Nodes(0).Nodes(0).Text)
+            Assert.Equal(7, CType(Find(main, "TreeView3"), TreeView).Nodes.Count)
+            Assert.Contains("Quadratic Formula", CType(Find(main, "ListBox1"), ListBox).Items.Cast(Of String))
+
+            ' Typing in the input box draws the problem on the page, in the program's notation.
+            Dim paper As frmPaper = CType(main.MdiChildren.Single(), frmPaper)
+            Find(main, "TextBox4").Text = "2x^2+3x-5"
+            Assert.Equal("", unexpected)
+            Assert.Equal("2x^2+3x-5", paper.BuildStr)
+            Assert.Equal("2x<E>2<e>+3x-5", paper.FixInput(paper.BuildStr))
+            Dim page As Bitmap = CType(paper.newPic(0).BackgroundImage, Bitmap)
+            Dim inked As Integer = 0
+            For x As Integer = 60 To 300
+                For y As Integer = 60 To 110
+                    If page.GetPixel(x, y).GetBrightness < 0.5 Then inked += 1
+                Next
+            Next
+            Assert.True(inked > 50, "nothing drawn where the input is written")
+        Finally
+            answer.Dispose()
+            main.Close()
+        End Try
+    End Sub
+
+End Class
