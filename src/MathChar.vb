@@ -131,9 +131,10 @@ Public Class MathChar
     ''' True when the character is a variable letter.
     ''' </summary>
     Public Function isVariable() As Boolean
-        ' Letters, the pi sign "`" and theta (ChrW(7)) stand for variables.
+        ' Letters, the pi sign "`", theta (ChrW(7)) and the StepReplacer placeholders stand for variables.
         If _str.Length <> 1 Then Return False
-        Return Char.IsLetter(_str.Chars(0)) Or _str = "`" Or _str = ChrW(7)
+        Return Char.IsLetter(_str.Chars(0)) Or _str = "`" Or _str = ChrW(7) _
+            Or (StepReplacer.TRIG_SUB_VARS & StepReplacer.ROOT_SUB_VARS & StepReplacer.OTHER_SUB_VARS).IndexOf(_str.Chars(0)) >= 0
     End Function
 
     Public Sub New(ByVal ch As String)

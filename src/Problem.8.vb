@@ -63,7 +63,9 @@ Partial Public Class Problem
                 Case "matrixTranspose" : sh = matrixTranspose()
                 Case "identifyConic" : sh = identifyConic()
             End Select
-            If Not sh Is Nothing Then result.merge(sh)
+            ' Step 0 is the problem itself, which the page already shows (nextStep starts at 1).
+            result.add(New MathString(probIn).replaceFrontPlus, "", LOW_DETAIL)
+            If Not sh Is Nothing Then result.merge(sh, True)
         Catch ex As Exception
             ' A problem the topic can't handle: LoadingTimer_Tick reports it through success.
             _success = False

@@ -1162,6 +1162,7 @@ Public Class StepHolder
             Dim iseab, strList, tstr, iseb As String
             Dim inArr As Boolean
             iseab = inStep
+            strList = ""
             ' Color tags become brackets so the loop can find the highlighted parts.
             iseab = iseab.Replace("<C>", "[").Replace("<c>", "]")
             For Each iseb In iseab

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Swaps sub-expressions (absolute values, radicals, function applications, powered groups) for
-''' fresh one-letter placeholders, so that a simpler operator can work on the text. The caller
+''' fresh one-character placeholders, so that a simpler operator can work on the text. The caller
 ''' puts each placeholder back into its steps with replaceVarWithValue(name, replacer(name)).
 ''' </summary>
 Public Class StepReplacer
@@ -25,13 +25,18 @@ Public Class StepReplacer
     ''' </summary>
     Public noTrigSubVars As Boolean = False
     ''' <summary>
-    ''' The letters that stand for trig functions (AlgStr.hasTrigSubVars) and for radicals
-    ''' (AlgStr.hasRootSubVars). Other parts, and trig functions under noTrigSubVars, get letters
-    ''' of OTHER_SUB_VARS. None of them is a letter of a function code.
+    ''' The placeholders that stand for trig functions (AlgStr.hasTrigSubVars) and for radicals
+    ''' (AlgStr.hasRootSubVars). Other parts, and trig functions under noTrigSubVars, get those of
+    ''' OTHER_SUB_VARS. They are control characters, which no one types into a problem, and
+    ''' MathChar.isVariable reads them as variables, as it does theta (ChrW(7)). The trig ones are
+    ''' Chr(8) to Chr(13): SimpleExprOper.arrangeExprOnce puts them at the end of a term and
+    ''' SimplePolyOper.arrangePoly leaves their polynomial in its order. The others are
+    ''' characters whose codes (Asc, code page 1252, as arrangeExprOnce sorts) come after "z", so
+    ''' that 5x with a radical stays written x first.
     ''' </summary>
-    Public Const TRIG_SUB_VARS As String = "pqjkwg"
-    Public Const ROOT_SUB_VARS As String = "zhmf"
-    Public Const OTHER_SUB_VARS As String = "rvbdyu"
+    Public Const TRIG_SUB_VARS As String = ChrW(8) & ChrW(9) & ChrW(10) & ChrW(11) & ChrW(12) & ChrW(13)
+    Public Const ROOT_SUB_VARS As String = ChrW(&H81) & ChrW(&H8D) & ChrW(&H8F)
+    Public Const OTHER_SUB_VARS As String = ChrW(&H90) & ChrW(&H9D) & ChrW(127)
     Private Const TRIG_CODES As String = ",sin,cos,tan,cot,sec,csc,asi,aco,ata,act,ase,acs,sih,coh,tah,cth,seh,csh,cis,"
     ''' <summary>
     ''' Every text replaced so far and p3: their letters are not used as placeholders.
@@ -110,8 +115,8 @@ Public Class StepReplacer
 
     ''' <summary>
     ''' txt with each function group "@...&amp;", radical "~...~" and absolute value "|...|" (and
-    ''' with p1 each bracket group holding a letter) replaced by its placeholder. A trig function
-    ''' leaves its power on the placeholder: "@sin^2^(x)&amp;" gives "p^2^" with p standing for
+    ''' with p1 each bracket group holding a variable) replaced by its placeholder. A trig function
+    ''' leaves its power on the placeholder: "@sin^2^(x)&amp;" gives "P^2^" with P standing for
     ''' "@sin(x)&amp;", the form StepHolder.replaceVar puts back. With p2 or p4 only trig functions
     ''' are replaced. The same text always gets the same placeholder.
     ''' </summary>
@@ -151,7 +156,7 @@ Public Class StepReplacer
                     If _p1 And Not (_p2 Or _p4) Then
                         j = closeOf(txt, i)
                         group = txt.Substring(i, j - i + 1)
-                        If group.ToLower <> group.ToUpper Then name = placeholder(group, OTHER_SUB_VARS)
+                        If New MathString(group).hasVariable Then name = placeholder(group, OTHER_SUB_VARS)
                     End If
             End Select
             If name <> "" Then
@@ -192,7 +197,7 @@ Public Class StepReplacer
     End Function
 
     ''' <summary>
-    ''' The placeholder for group: the one it already has, or the first letter of letters that
+    ''' The placeholder for group: the one it already has, or the first character of letters that
     ''' occurs neither in the text, nor in p3, nor among the placeholders; "" when none is left.
     ''' </summary>
     Private Function placeholder(ByVal group As String, ByVal letters As String) As String

@@ -61,7 +61,6 @@ Public Class StartTests
             If Command() <> "" Then unexpected = unexpected.Replace("An error occurred while opening the Galmevex Notebook. ", "")
             Assert.Equal("", unexpected)
             If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
-            answer.Stop()
 
             ' Notebook explorer (InitializeComponentPart3), help contents and glossary.
             Dim notebook As TreeView = CType(Find(main, "TreeView1"), TreeView)
@@ -86,6 +85,7 @@ Public Class StartTests
             Next
             Assert.True(inked > 50, "nothing drawn where the input is written")
         Finally
+            answer.Stop()
             answer.Dispose()
             main.Close()
         End Try
