@@ -99,10 +99,15 @@ Public Class probStep
     End Property
 
     ''' <summary>
-    ''' The explanation at detail level level.
+    ''' The explanation at detail level level. A level without one of its own shows the nearest
+    ''' lower level's, so a step keeps its explanation on a paper of higher detail (StepResults
+    ''' reads the level of the paper, and merge carries only levels 1 to 3); "" below the first.
     ''' </summary>
     Public Function getExpl(ByVal level As Integer) As String
-        Return _expl(level)
+        For l As Integer = level To 0 Step -1
+            If _expl(l) <> "" Then Return _expl(l)
+        Next
+        Return ""
     End Function
 
     Public Sub setExpl(ByVal expl As String, ByVal level As Integer)

@@ -27,20 +27,62 @@ Public Class OperBaseTests
         Dim sr As New StepReplacer
         Dim poly As New ComplexPolyStr("+2@sin^2^(x)&+3@sin^2^(x)&+|x-3|")
         Dim replaced As String = sr.replaceOutExpr(poly)
-        Assert.Equal("+2p^2^+3p^2^+r", replaced)
+        Assert.Equal("+2T^2^+3T^2^+O", kinds(replaced))
+        Assert.True(New ComplexPolyStr(replaced).hasTrigSubVars)
         Dim steps As StepHolder = New PolyOper(replaced, New ProblemInfo).simplify
         For Each name As String In sr.used
             steps.replaceVarWithValue(name, sr(name), "")
         Next
-        Assert.Equal("+5@sin^2^(x)&+|x-3|", steps.last)
+        Assert.Equal("+5@sin^+2^(x)&+|x-3|", steps.last)
     End Sub
+
+    ''' <summary>
+    ''' Letters a user types are never taken for placeholders: p^2-q^2 is still a difference of
+    ''' squares.
+    ''' </summary>
+    <Fact>
+    Public Sub UserLettersAreNotPlaceholders()
+        Dim p As New PolyStr("+p^+2^-q^+2^+j+k+w+g+z+h+m+f+r+v+b+d+y+u")
+        Assert.False(p.hasTrigSubVars Or p.hasRootSubVars)
+        Assert.Equal("(+p-q)(+p+q)", New PolyOper("+p^+2^-q^+2^", New ProblemInfo).factor.last)
+    End Sub
+
+    ''' <summary>
+    ''' A radical or absolute value swapped out of a term stays after the letters when the term is
+    ''' arranged, so the simplified radical keeps its form 5x√(2x).
+    ''' </summary>
+    <Theory>
+    <InlineData("+~;2;(+50x^+3^)~", "+5x~;2;(+2x)~")>
+    <InlineData("+~;2;(+8)~+~;2;(+18)~", "+5~;2;(+2)~")>
+    Public Sub RadicalsSimplifyThroughPlaceholders(expr As String, simplified As String)
+        Assert.Equal(simplified, New PolyOper(expr, New ProblemInfo, False, False, False, True, False, False, False, False, True, False, False, False, False).simplify.last)
+    End Sub
+
+    ''' <summary>
+    ''' The text with each placeholder shown by its kind: T trig, R radical, O other.
+    ''' </summary>
+    Private Shared Function kinds(ByVal text As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In text
+            If StepReplacer.TRIG_SUB_VARS.IndexOf(c) >= 0 Then
+                sb.Append("T")
+            ElseIf StepReplacer.ROOT_SUB_VARS.IndexOf(c) >= 0 Then
+                sb.Append("R")
+            ElseIf StepReplacer.OTHER_SUB_VARS.IndexOf(c) >= 0 Then
+                sb.Append("O")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
 
     <Theory>
     <InlineData("+3x^2^-x", False, "+3x^2^-x")>
-    <InlineData("+2(x+1)+~;2;(x)~", False, "+2(x+1)+z")>
-    <InlineData("+2(x+1)+~;2;(x)~", True, "+2r+z")>
+    <InlineData("+2(x+1)+~;2;(x)~", False, "+2(x+1)+R")>
+    <InlineData("+2(x+1)+~;2;(x)~", True, "+2O+R")>
     Public Sub ReplacerRules(text As String, secondPass As Boolean, replaced As String)
-        Assert.Equal(replaced, New StepReplacer(secondPass).replaceOutExpr(New ComplexPolyStr(text)))
+        Assert.Equal(replaced, kinds(New StepReplacer(secondPass).replaceOutExpr(New ComplexPolyStr(text))))
     End Sub
 
     ''' <summary>

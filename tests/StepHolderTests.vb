@@ -79,4 +79,19 @@ Public Class StepHolderTests
         Assert.Equal("Simplify.", r.explText(2))
     End Sub
 
+    ''' <summary>
+    ''' As Problem hands an engine's steps to the paper: on a paper of more detail a step shows the
+    ''' explanation staged for that level, or else its own.
+    ''' </summary>
+    <Fact>
+    Public Sub EngineStepsKeepTheirExplanationsAtHigherDetail()
+        Dim result As New StepHolder(Nothing)
+        result.add("(+2x+3)(+x-4)", "", 1)
+        result.merge(New PolyOper("+(+2x+3)(+x-4)", New ProblemInfo).simplify, True)
+        Dim r As New StepResults(False, ProductInfo, result, 2, 3, False, True)
+        Assert.Equal("2x<E>2<e>-5x-12", r.answer)
+        Assert.Equal("Simplify the FOIL expression by multiplying and combining all like terms.", r.explText(r.stepCount - 1))
+        Assert.StartsWith("Remove the parentheses around the expression", r.explText(r.stepCount))
+    End Sub
+
 End Class
