@@ -215,6 +215,7 @@ Partial Public Class Problem
         Dim t As New Thread(AddressOf solveTmp)
         t.Start()
         Dim done As Boolean
+        Try
         If DEV_MODE Then
             done = t.Join(1000000)
         Else
@@ -224,6 +225,10 @@ Partial Public Class Problem
                 done = t.Join(100000)
             End If
         End If
+        Catch ex As ThreadAbortException
+            ' Cancel on the page aborts the thread waiting here; the worker stops with it.
+            t.Abort()
+        End Try
 
         ' timeOut is set on every call, so it always reflects only the latest solve.
         If Not done Then

@@ -8,6 +8,9 @@ Public Class frmCalculator
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        ' The buttons can take the focus, so the form previews the keys that frmCalculator_KeyPress
+        ' and frmCalculator_KeyDown handle.
+        Me.KeyPreview = True
     End Sub
 
     ''' <summary>

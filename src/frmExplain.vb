@@ -19,6 +19,9 @@ Public Class frmExplain
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        ' Load sizes the window for the designed 458-wide ExplainArea; a font-based rescale of the
+        ' children (other font metrics than the designer's) would leave the text wider than the window.
+        Me.AutoScale = False
     End Sub
 
     Private Sub frmExplain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

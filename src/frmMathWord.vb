@@ -78,6 +78,9 @@ Public Class frmMathWord
         CType(MdiParent, frmMainSolved).DocPanel.Visible = True
         ' Reapplies the current mode so the parent's shared buttons match this document's state.
         EditPaper(True, False)
+        ' Activated can come before Load (a child shown while the parent is still loading); the
+        ' choice is only restored once Load has read it, which also seeds the history.
+        If WordArrayList.Count = 0 Then Exit Sub
         CType(MdiParent, frmMainSolved).FlatComboBox3.SelectedIndex = SelectFont
         CType(MdiParent, frmMainSolved).FlatComboBox2.SelectedIndex = SelectFontSize
     End Sub

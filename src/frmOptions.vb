@@ -396,7 +396,10 @@ Partial Public Class frmOptions
 
     Private Sub QuickTipsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickTipsButton.Click
         If FMsgBox("Would you like to reset all the Quick Tips to show again?", MsgBoxStyle.YesNo, "Reset Quick Tips", 0, False) = MsgBoxResult.Yes Then
-
+            ' Each tip shows while its QuickTip* flag reads False, and sets it True once shown.
+            For Each TipName As String In regKey.GetValueNames()
+                If TipName.StartsWith("QuickTip") Then regKey.SetValue(TipName, False)
+            Next
         End If
     End Sub
 

@@ -53,7 +53,7 @@ Partial Public Class frmPaper
         If CType(probThread.ThreadState, Threading.ThreadState) = Threading.ThreadState.Stopped Then
             ' Every branch that ends the calculation sets the interval back to 250.
             LoadingTimer.Interval = 250
-            LoadScreen.Close()
+            If LoadScreen.Visible Then LoadScreen.Close() ' closing a dialog never shown disposes it
             If Not NewProb.success Then
                 FMsgBox("An error occurred while calculating the answer.  Please check to make sure the input is valid.", MsgBoxStyle.OkOnly, "Error", 2, False)
                 DoErase(True, DrawSurface.Visible)

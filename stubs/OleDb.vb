@@ -107,6 +107,13 @@ Namespace Global.System.Data.OleDb
             Return Command.ExecuteNonQuery()
         End Function
 
+        ''' <summary>The values for the command's @Name placeholders (Parameters.AddWithValue).</summary>
+        Public ReadOnly Property Parameters() As SqliteParameterCollection
+            Get
+                Return Command.Parameters
+            End Get
+        End Property
+
     End Class
 
     Public Class OleDbDataReader
