@@ -217,7 +217,11 @@ Public Class LogPolyOper
                 If coefTxt.IndexOf("/") > 0 And Not coefTxt.EndsWith(")") Then coefTxt = coefTxt.Substring(0, 1) & "(" & coefTxt.Substring(1) & ")"
                 s2 &= coefTxt & logOf(f, MatrixOper.signed(b))
             Next
-            If bases.Count > 1 Then usedProduct = True
+            Dim denCount As Integer = 0
+            For Each d As Boolean In divides
+                If d Then denCount += 1
+            Next
+            If bases.Count - denCount > 1 Or denCount > 1 Then usedProduct = True
             Dim fr As String = MatrixOper.shown(front)
             If fr <> "" And fr <> "+" Then
                 If fr = "-" Then

@@ -66,10 +66,14 @@ Partial Public Class frmDialog
 
     ''' <summary>
     ''' The tags that frmPaper.FixInput(text, True, False) puts into typed input, for example
-    ''' "x^2-9" becomes "x&lt;E&gt;2&lt;e&gt;-9".
+    ''' "x^2-9" becomes "x&lt;E&gt;2&lt;e&gt;-9". The allowed keys are the paper's.
     ''' </summary>
     Private Function TagInput(ByVal getString As String) As String
         Dim newfPrint As New clsFprint
+        newfPrint.AllowedBegin = ""
+        newfPrint.AllowedKeyString = "1234567890abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ()[]./*+-^~,`|{<>=?:&_%!'$"
+        newfPrint.AllowedPhrases = ""
+        newfPrint.Explanation = ""
         TagInput = newfPrint.CheckFinalString(getString)
         If TagInput = "" Then Exit Function
         TagInput = TagInput.Replace("sqrt", "~").Replace("sqr", "~")

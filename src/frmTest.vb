@@ -147,8 +147,8 @@ Partial Public Class frmTest
                 Y = WriteLine(gr, 44, Y, (k + 1) & ".  " & record.Questions(count))
                 If TestVersion = 1 Then
                     For choiceCount = 0 To Choices(k).Count - 1
-                        If placeButtons Then PlaceButton(k, choiceCount, Y)
                         Y = WriteLine(gr, 100, Y, Chr(97 + choiceCount) & ")  " & Choices(k)(choiceCount))
+                        If placeButtons Then PlaceButton(k, choiceCount, Y)
                     Next
                 ElseIf ShowAnswers Then
                     Y = WriteLine(gr, 100, Y, "Answer:  " & record.Answers(count))
@@ -181,11 +181,15 @@ Partial Public Class frmTest
         Return Y
     End Function
 
-    Private Sub PlaceButton(ByVal k As Integer, ByVal choiceCount As Integer, ByVal Y As Single)
+    ''' <summary>
+    ''' Puts the radio button of a choice to the left of its line, which ends at nextY.
+    ''' </summary>
+    Private Sub PlaceButton(ByVal k As Integer, ByVal choiceCount As Integer, ByVal nextY As Single)
         Dim newButton As New RadioButton
         newButton.Tag = choiceCount
+        newButton.AccessibleName = Chr(97 + choiceCount) & ") " & Choices(k)(choiceCount)
         newButton.Size = New Size(16, 16)
-        newButton.Location = New Point(78, CInt(Y + TestFont.Size * 0.2))
+        newButton.Location = New Point(78, CInt(nextY - TestFont.Size * 1.5 - 8))
         newButton.BackColor = Color.White
         newButton.Cursor = Cursors.Hand
         newButton.AutoCheck = False
