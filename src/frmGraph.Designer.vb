@@ -183,7 +183,6 @@ Partial Public Class frmGraph
         '
         'frmGraph
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(424, 238)
