@@ -170,9 +170,13 @@ Public Class ComplexFactorStr : Inherits AlgStr
                         nextTerm = True
                     ElseIf Not insidePower.val And aMath.isExponent And inExponent And Not insideRoot.val And Not insideAbs.val Then
                         nextTerm = True
+                    ElseIf aMath.isCloseSpecial And inTerm Then ' a function group is a factor (as in getFactors), not an inside term
+                        nextTerm = True
                     End If
                 End If
                 If aMath.isOpenParen And insideParen = 1 And inSpecial = False And insidePower.val = False Then
+                    inTerm = True
+                ElseIf aMath.isOpenSpecial And insideParen = 0 And insidePower.val = False Then
                     inTerm = True
                 ElseIf aMath.isRoot And insideRoot.val And insideParen = 0 Then
                     inTerm = True

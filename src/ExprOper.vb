@@ -43,6 +43,9 @@ Public Class ExprOper
     End Sub
 
     Public Function simplify() As StepHolder
+        ' A single logarithm of a power of its base is evaluated first (log2(8) is 3).
+        Dim logSteps As StepHolder = New LogExprOper(_initStr, probInfo, False, False).simplify
+        If logSteps.last <> "" AndAlso Not New ExprStr(logSteps.last).hasLog Then Return update(logSteps)
         If isComplex() Then Return update(complexOper.simplify)
         Return update(simpleOper.simplify)
     End Function

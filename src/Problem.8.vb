@@ -69,7 +69,6 @@ Partial Public Class Problem
         Catch ex As Exception
             ' A problem the topic can't handle: LoadingTimer_Tick reports it through success.
             _success = False
-            IO.File.AppendAllText("/tmp/s8/exc.txt", "=== " & saveProb & vbLf & ex.ToString & vbLf) 'S8DEBUG
         End Try
 
         ' answers was built from the empty result when detail was set, so it is rebuilt here.

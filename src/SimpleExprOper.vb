@@ -2317,7 +2317,7 @@ Public Class SimpleExprOper
                         R.startPoly = ""
                         R.endPoly = ""
 
-                        If New TermStr(lt.base).abs = New TermStr(inTerm.value.numOnly).abs Then
+                        If New TermStr(If(lt.base = "", "10", lt.base)).abs = New TermStr(inTerm.value.numOnly).abs Then ' a log without a base is base 10
                             R.add(lt.inside.str, "When the base of a logarithm in the exponent and the base of the " & _
                                   "exponent are the same, the result is the argument of the logarithm.")
                         ElseIf New TermStr(lt.base).absNoSign = inTerm.constant.getConstant(0) Then

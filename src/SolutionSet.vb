@@ -118,6 +118,7 @@ Public Class SolutionSet
                     Me._right = ss.rightBound
                     Me._leftIncl = ss.leftInclusive
                     Me._rightIncl = ss.rightInclusive
+                    Me._var = ss._var
                 Else
                     Me._left = bn.leftside.str
                     Me._right = bn.rightSide.str

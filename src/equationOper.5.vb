@@ -307,6 +307,7 @@ Partial Public Class EquationOper
             Dim rightTerm As ComplexExprStr = cEqTxt.rightSide.getExpr(0)
             If leftTerm.numerator.hasVarInLogFactor(var) And leftTerm.hasVariable And leftTerm.isLogOnly Then
                Dim logStr As New LogTermStr(leftTerm.numerator.str)
+               Dim logBase As String = logStr.base : If logBase = "" Then logBase = "10" ' a log written without a base is base 10
                'code change below added 5-23-08.
                If leftTerm.isNegative Then
                   'factor out negative.
@@ -321,11 +322,11 @@ Partial Public Class EquationOper
                   ' The "^" pairs delimit the exponent text. The right side is wrapped in parens
                   ' when it has its own exponent or the log argument holds a log, so the new base
                   ' raises the whole value. For example log2(x)=3 becomes 2^log2(x)^=2^3^.
-                  temp = logStr.base & "^" & leftTerm.str & "^" & cEqTxt.equal & logStr.base & "^(" & rightTerm.str & ")^"
+                  temp = logBase & "^" & leftTerm.str & "^" & cEqTxt.equal & logBase & "^(" & rightTerm.str & ")^"
                Else
-                  temp = logStr.base & "^" & leftTerm.str & "^" & cEqTxt.equal & logStr.base & "^" & rightTerm.str & "^"
+                  temp = logBase & "^" & leftTerm.str & "^" & cEqTxt.equal & logBase & "^" & rightTerm.str & "^"
                End If
-               states.add(temp, "Let both sides of the equation be the exponent of base #" & logStr.base & "#.", 1, "", "", False, False, False)
+               states.add(temp, "Let both sides of the equation be the exponent of base #" & logBase & "#.", 1, "", "", False, False, False)
                'simplify equation 'find change so do not have to call againn.
                cEqTxt = New EquationStr(states.last)
                ' endPoly appends "=right side" so each left-side simplify step is recorded as a

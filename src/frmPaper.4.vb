@@ -65,7 +65,8 @@ Partial Public Class frmPaper
             LoadScreen.CancelCalc.Visible = True
             ' ShowDialog blocks this handler until the dialog closes, so the timer is re-armed
             ' first. Its later ticks then poll the worker while the dialog is up.
-            LoadScreen.ShowDialog()
+            ' Mono fires no tick of a timer whose handler is still running: the dialog opens after it.
+            BeginInvoke(New MethodInvoker(Sub() If probThread.IsAlive Then LoadScreen.ShowDialog()))
         ElseIf LoadTimerCount >= 20000 Then
             probThread.Abort()
             LoadingTimer.Interval = 250

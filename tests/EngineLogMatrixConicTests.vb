@@ -69,4 +69,14 @@ Public Class EngineLogMatrixConicTests
     Public Sub ExpandLogs(ByVal typed As String, ByVal expected As String)
         Assert.Equal(expected, Answer("1101", typed))
     End Sub
+
+    ''' <summary>
+    ''' A log group is one factor, never a variable: it is neither squared nor doubled.
+    ''' </summary>
+    <Theory>
+    <InlineData("log<S>2<s>(8)", "3")>
+    <InlineData("3log(x)+log(x)", "4log(x)")>
+    Public Sub SimplifyLogs(ByVal typed As String, ByVal expected As String)
+        Assert.Equal(expected, Answer("1100", typed))
+    End Sub
 End Class

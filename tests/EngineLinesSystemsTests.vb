@@ -1,0 +1,101 @@
+Imports algebra2Solved06
+
+''' <summary>
+''' The engines of the Linear Equations, Systems, Inequalities and Functions chapters
+''' (LineSegmentOper, PointOper, EquationPointOper, EquationSystemOper, MultiInequalityOper,
+''' FunctionOper, MultipleFunctionOper) through Problem, as the page's Answer button runs a topic.
+''' </summary>
+<Collection("SolveTests")>
+Public Class EngineLinesSystemsTests
+
+    ' These answers go through EquationOper.solve, which solves nothing yet: EquationStr.hasVar
+    ' answers "has the variable" where the solver asks "is solved for the variable". Remove the
+    ' Skip once the string layer has that.
+    Private Const Waits As String = "waits for EquationStr.hasVar (solved for var)"
+
+    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
+        Dim subj As New Subject(id, False, Nothing)
+        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
+        Dim prob As New Problem(typed, 2, subj)
+        prob.solve()
+        Return prob
+    End Function
+
+    <Theory>
+    <InlineData("802", "(1,2),(3,4)", "m=1")>
+    <InlineData("802", "(2,1),(2,5)", "m=Undefined")>
+    <InlineData("801", "(1,2),(3,-4)", "y=-3x+5", Skip:=Waits)>
+    <InlineData("103", "(1,2),m=3", "y=3x-1", Skip:=Waits)>
+    <InlineData("808", "(1,2),y=3x+1", "y=3x-1", Skip:=Waits)>
+    <InlineData("809", "(1,2),x=3", "y=2")>
+    Public Sub LinesThroughPoints(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+
+    ''' <summary>
+    ''' Every method ends in the var=value system; a system without a single solution ends in the
+    ''' words the callers test (StepHolder.noSolution and alwaysTrue).
+    ''' </summary>
+    <Theory>
+    <InlineData("703", "2x+3y=12,x-y=1", "x=3<N>y=2<n>")>
+    <InlineData("1310", "2x+3y=12,x-y=1", "x=3<N>y=2<n>")>
+    <InlineData("1310", "x+y+z=6,x-y=1,2x+z=7", "Always True")>
+    <InlineData("1310", "x+y=5,x+y=7", "No Solution")>
+    <InlineData("700", "x+y=5,x-y=1", "x=3<N>y=2<n>", Skip:=Waits)>
+    <InlineData("701", "2x+3y=12,x-y=1", "x=3<N>y=2<n>", Skip:=Waits)>
+    <InlineData("701", "x+y=5,x+y=7", "No Solution", Skip:=Waits)>
+    <InlineData("704", "x+y=5,2x+2y=10", "Always True", Skip:=Waits)>
+    <InlineData("703", "x+y=5,2x+2y=7", "No Solution", Skip:=Waits)>
+    Public Sub SystemsEndInTheirSolution(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+
+    <Fact>
+    Public Sub EliminationCancelsAVariable()
+        Dim sh As StepHolder = New EquationSystemOper("+2x+3y=+12,+x-y=+1", New ProblemInfo).solveAddition
+        Assert.Contains("-5y=-10", sh.results.Cast(Of probStep).Select(Function(s) s.stepText))
+    End Sub
+
+    <Theory>
+    <InlineData("-3<2x+1<7", "-2<x<3")>
+    <InlineData("1<=-2x+3<5", "-1<x<=1")>
+    <InlineData("x>1<Z>X<z>x<5", "1<x<5")>
+    <InlineData("2x+1<-1<Z>U<z>x-3>0", "x<-1 or x>3", Skip:=Waits)>
+    Public Sub CompoundInequalities(ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve("6", typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+
+    ''' <summary>
+    ''' SolutionSet reads a two-sided inequality through MultiInequalityOper.solve(False): the
+    ''' quadratic inequality's interval and the solved form left as it is.
+    ''' </summary>
+    <Fact(Skip:=Waits)>
+    Public Sub QuadraticInequalityGivesTheInterval()
+        Assert.Equal("2<x<3", Solve("301", "x<E>2<e>-5x+6<0").results.answer)
+    End Sub
+
+    <Fact>
+    Public Sub ASolvedIntervalIsLeftAsItIs()
+        Assert.Equal(0, New MultiInequalityOper("-2<x<+3", "x", New ProblemInfo).solve(False).stepCount)
+        Dim s As New SolutionSet("-4<+2x<+6")
+        Assert.Equal("-2<x<3", s.getInequality)
+    End Sub
+
+    <Theory>
+    <InlineData("402", "<O>f,x<o>=2x+3,x=4", "<O>f,4<o>=11")>
+    <InlineData("450", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,(f+g)(x)", "(f+g)(x)=x<E>2<e>+2x+3")>
+    <InlineData("1202", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,f(g(x))", "f(g(x))=2x<E>2<e>+3")>
+    <InlineData("1201", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,f(g(2))", "f(g(2))=11")>
+    <InlineData("420", "<O>f,x<o>=2x+3", "<O>f<E>-1<e>,x<o>=<F>x-3/2<f>", Skip:=Waits)>
+    Public Sub Functions(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+End Class

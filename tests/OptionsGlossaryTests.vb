@@ -1,0 +1,162 @@
+Imports System.Linq
+Imports System.Reflection
+Imports System.IO
+Imports Microsoft.Win32
+Imports algebra2Solved06
+
+''' <summary>
+''' The Options dialog (its OK checks and ApplyOptions, the main window's save on close and read
+''' at start, Reset Quick Tips) and the glossary (search box, definition window, its links).
+''' The main window is built but not started; the settings go to a key of their own, so that a
+''' running copy of the program keeps its own.
+''' </summary>
+Public Class OptionsGlossaryTests
+    Implements IDisposable
+
+    Private ReadOnly main As New frmMainSolved
+    Private ReadOnly dialogs As New List(Of String)
+    Private ReadOnly answer As New Timer With {.Interval = 100}
+    Private Const KeyName As String = "SOFTWARE\Galmevex\OptionsGlossaryTests"
+
+    Public Sub New()
+        MainForm = main
+        regKey = Registry.CurrentUser.CreateSubKey(KeyName)
+        ' Every message box is answered with its first button (Yes / OK) and its text kept.
+        AddHandler answer.Tick,
+            Sub()
+                For Each box As frmDialog In Application.OpenForms.OfType(Of frmDialog)().ToList()
+                    dialogs.Add(box.DisplayString.Text)
+                    Click(box.Button1)
+                Next
+            End Sub
+        answer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        answer.Dispose()
+        For Each f As Form In Application.OpenForms.OfType(Of frmExplain)().ToList()
+            f.Close()
+        Next
+        main.Dispose()
+        Registry.CurrentUser.DeleteSubKeyTree(KeyName, False)
+    End Sub
+
+    Private Shared Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Run(ByVal target As Object, ByVal name As String, ParamArray args As Object())
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Sub
+
+    ''' <summary>Opens Options on the Problem tab, lets change set its controls, and presses OK.</summary>
+    Private Shared Function OkWith(ByVal change As Action(Of frmOptions)) As frmOptions
+        Dim options As New frmOptions With {.WhichOption = 1}
+        options.Show()
+        change(options)
+        Click(options.ButtonOK)
+        Return options
+    End Function
+
+    <Fact>
+    Public Sub OkAppliesTheProblemOptionsAndTheySurviveARestart()
+        gStepDetail = 1 : gRoundVar = 2 : gShowAnswerOnly = False : gShowStepByStep = True : gProblemFontSize = 0
+        Dim options As frmOptions = OkWith(
+            Sub(o)
+                o.DetailCombo.SelectedIndex = 2
+                o.RoundVarText.Text = "4"
+                o.PaperFontSizeCombo.SelectedIndex = 1
+                o.CheckShowAnswerOnly.Checked = True
+            End Sub)
+        Assert.True(options.ClickOk)
+        Assert.Empty(dialogs)
+        ' Answer only clears step-by-step, so both are applied together.
+        Assert.Equal({2, 4, 1}, {gStepDetail, gRoundVar, gProblemFontSize})
+        Assert.True(gShowAnswerOnly)
+        Assert.False(gShowStepByStep)
+
+        ' Closing the main window writes them; the next start reads them back.
+        Run(main, "frmMainSolved_Closed", main, EventArgs.Empty)
+        gStepDetail = 1 : gRoundVar = 2 : gShowAnswerOnly = False : gShowStepByStep = True : gProblemFontSize = 0
+        regKey = Registry.CurrentUser.OpenSubKey(KeyName, True)
+        Run(main, "LoadSettings")
+        Assert.Equal({2, 4, 1}, {gStepDetail, gRoundVar, gProblemFontSize})
+        Assert.True(gShowAnswerOnly)
+        Assert.False(gShowStepByStep)
+    End Sub
+
+    <Theory>
+    <InlineData("9", True)>
+    <InlineData("10", False)>
+    <InlineData("2.5", False)>
+    <InlineData("-1", False)>
+    <InlineData("x+", False)>
+    Public Sub RoundingDigitsMustBeAWholeNumberFrom0To9(ByVal digits As String, ByVal accepted As Boolean)
+        gRoundVar = 2
+        Dim options As frmOptions = OkWith(Sub(o) o.RoundVarText.Text = digits)
+        Assert.Equal(accepted, options.ClickOk)
+        Assert.Equal(If(accepted, CInt(digits), 2), gRoundVar)
+        If accepted Then
+            Assert.Empty(dialogs)
+        Else
+            ' Nothing is applied, the reason is shown, and the dialog stays open.
+            Assert.Equal({"Rounding Digits must be an integer greater than or equal to 0, and less than 10."}, dialogs.ToArray())
+            Assert.True(options.Visible)
+            options.Close()
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub ResetQuickTipsShowsEveryTipAgain()
+        regKey.SetValue("QuickTipDivision", True)
+        regKey.SetValue("QuickTipNewProb", True)
+        regKey.SetValue("ShowPencil", True)
+        Dim options As New frmOptions With {.WhichOption = 0}
+        options.Show()
+        Click(options.QuickTipsButton)
+        options.Close()
+        Assert.Single(dialogs)
+        ' The tips read False as "not shown yet"; other settings stay as they were.
+        Assert.Equal(False, CBool(regKey.GetValue("QuickTipDivision")))
+        Assert.Equal(False, CBool(regKey.GetValue("QuickTipNewProb")))
+        Assert.Equal(True, CBool(regKey.GetValue("ShowPencil")))
+    End Sub
+
+    Private Sub LoadGlossary()
+        GlossaryText = Split(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", "glossary.txt")), vbCrLf)
+        Run(main, "PopIndex")
+    End Sub
+
+    <Theory>
+    <InlineData("poly", "polynomial", "Polynomial")>
+    <InlineData("QUAD", "QUADratic Equation", "Quadratic Equation")>
+    <InlineData("zz", "zz", Nothing)>
+    Public Sub TypingInTheGlossaryBoxCompletesTheTerm(ByVal typed As String, ByVal shown As String, ByVal selected As String)
+        LoadGlossary()
+        main.TextBox2.Text = typed
+        main.FindInList()
+        Assert.Equal(shown, main.TextBox2.Text)
+        Assert.Equal(selected, CStr(main.ListBox1.SelectedItem))
+        ' The completed tail is selected, so the next key replaces it.
+        Assert.Equal(shown.Length - typed.Length, main.TextBox2.SelectionLength)
+    End Sub
+
+    <Fact>
+    Public Sub TheDefinitionFitsItsWindowAndItsGlossaryWordsOpenTheirOwn()
+        LoadGlossary()
+        main.TextBox2.Text = "polynomial"
+        main.FindInList()
+        main.ClickGlossary()
+        Dim definition As frmExplain = Application.OpenForms.OfType(Of frmExplain)().Single()
+        Assert.Contains("POLYNOMIAL:", definition.ExplainText)
+        ' The text is wrapped to the window it is shown in.
+        Assert.InRange(definition.ExplainArea.Width, 1, definition.ClientSize.Width)
+
+        Dim link As LinkLabel = definition.ExplainArea.Controls.OfType(Of LinkLabel)().First(Function(l) CStr(l.Tag).ToLower = "monomial")
+        Dim clicked As New LinkLabel.Link()
+        link.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(clicked)})
+        Assert.Contains(Application.OpenForms.OfType(Of frmExplain)(), Function(f) f.ExplainText.Contains("MONOMIAL:"))
+        Assert.Empty(dialogs)
+    End Sub
+
+End Class
