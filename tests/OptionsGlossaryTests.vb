@@ -25,8 +25,8 @@ Public Class OptionsGlossaryTests
         AddHandler answer.Tick,
             Sub()
                 For Each box As frmDialog In Application.OpenForms.OfType(Of frmDialog)().ToList()
-                    dialogs.Add(box.DisplayString.Text)
-                    Click(box.Button1)
+                    dialogs.Add(CType(Ctl(box, "DisplayString"), Label).Text)
+                    Click(CType(Ctl(box, "Button1"), Control))
                 Next
             End Sub
         answer.Start()
@@ -45,6 +45,11 @@ Public Class OptionsGlossaryTests
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>A control of a form, reached through its Friend WithEvents property.</summary>
+    Private Shared Function Ctl(ByVal owner As Object, ByVal name As String) As Object
+        Return owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+    End Function
+
     Private Shared Sub Run(ByVal target As Object, ByVal name As String, ParamArray args As Object())
         target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
@@ -54,7 +59,7 @@ Public Class OptionsGlossaryTests
         Dim options As New frmOptions With {.WhichOption = 1}
         options.Show()
         change(options)
-        Click(options.ButtonOK)
+        Click(CType(Ctl(options, "ButtonOK"), Control))
         Return options
     End Function
 
@@ -63,10 +68,10 @@ Public Class OptionsGlossaryTests
         gStepDetail = 1 : gRoundVar = 2 : gShowAnswerOnly = False : gShowStepByStep = True : gProblemFontSize = 0
         Dim options As frmOptions = OkWith(
             Sub(o)
-                o.DetailCombo.SelectedIndex = 2
-                o.RoundVarText.Text = "4"
-                o.PaperFontSizeCombo.SelectedIndex = 1
-                o.CheckShowAnswerOnly.Checked = True
+                Ctl(o, "DetailCombo").SelectedIndex = 2
+                Ctl(o, "RoundVarText").Text = "4"
+                Ctl(o, "PaperFontSizeCombo").SelectedIndex = 1
+                Ctl(o, "CheckShowAnswerOnly").Checked = True
             End Sub)
         Assert.True(options.ClickOk)
         Assert.Empty(dialogs)
@@ -93,7 +98,7 @@ Public Class OptionsGlossaryTests
     <InlineData("x+", False)>
     Public Sub RoundingDigitsMustBeAWholeNumberFrom0To9(ByVal digits As String, ByVal accepted As Boolean)
         gRoundVar = 2
-        Dim options As frmOptions = OkWith(Sub(o) o.RoundVarText.Text = digits)
+        Dim options As frmOptions = OkWith(Sub(o) Ctl(o, "RoundVarText").Text = digits)
         Assert.Equal(accepted, options.ClickOk)
         Assert.Equal(If(accepted, CInt(digits), 2), gRoundVar)
         If accepted Then
@@ -113,7 +118,7 @@ Public Class OptionsGlossaryTests
         regKey.SetValue("ShowPencil", True)
         Dim options As New frmOptions With {.WhichOption = 0}
         options.Show()
-        Click(options.QuickTipsButton)
+        Click(CType(Ctl(options, "QuickTipsButton"), Control))
         options.Close()
         Assert.Single(dialogs)
         ' The tips read False as "not shown yet"; other settings stay as they were.
@@ -133,26 +138,28 @@ Public Class OptionsGlossaryTests
     <InlineData("zz", "zz", Nothing)>
     Public Sub TypingInTheGlossaryBoxCompletesTheTerm(ByVal typed As String, ByVal shown As String, ByVal selected As String)
         LoadGlossary()
-        main.TextBox2.Text = typed
+        Dim box As TextBox = CType(Ctl(main, "TextBox2"), TextBox)
+        box.Text = typed
         main.FindInList()
-        Assert.Equal(shown, main.TextBox2.Text)
-        Assert.Equal(selected, CStr(main.ListBox1.SelectedItem))
+        Assert.Equal(shown, box.Text)
+        Assert.Equal(selected, CStr(CType(Ctl(main, "ListBox1"), ListBox).SelectedItem))
         ' The completed tail is selected, so the next key replaces it.
-        Assert.Equal(shown.Length - typed.Length, main.TextBox2.SelectionLength)
+        Assert.Equal(shown.Length - typed.Length, box.SelectionLength)
     End Sub
 
     <Fact>
     Public Sub TheDefinitionFitsItsWindowAndItsGlossaryWordsOpenTheirOwn()
         LoadGlossary()
-        main.TextBox2.Text = "polynomial"
+        CType(Ctl(main, "TextBox2"), TextBox).Text = "polynomial"
         main.FindInList()
         main.ClickGlossary()
         Dim definition As frmExplain = Application.OpenForms.OfType(Of frmExplain)().Single()
         Assert.Contains("POLYNOMIAL:", definition.ExplainText)
         ' The text is wrapped to the window it is shown in.
-        Assert.InRange(definition.ExplainArea.Width, 1, definition.ClientSize.Width)
+        Dim area As PictureBox = CType(Ctl(definition, "ExplainArea"), PictureBox)
+        Assert.InRange(area.Width, 1, definition.ClientSize.Width)
 
-        Dim link As LinkLabel = definition.ExplainArea.Controls.OfType(Of LinkLabel)().First(Function(l) CStr(l.Tag).ToLower = "monomial")
+        Dim link As LinkLabel = area.Controls.OfType(Of LinkLabel)().First(Function(l) CStr(l.Tag).ToLower = "monomial")
         Dim clicked As New LinkLabel.Link()
         link.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(clicked)})
         Assert.Contains(Application.OpenForms.OfType(Of frmExplain)(), Function(f) f.ExplainText.Contains("MONOMIAL:"))
