@@ -17,6 +17,8 @@ Public Class OptionsGlossaryTests
     Private ReadOnly dialogs As New List(Of String)
     Private ReadOnly answer As New Timer With {.Interval = 100}
     Private Const KeyName As String = "SOFTWARE\Galmevex\OptionsGlossaryTests"
+    ' The program's own settings and key, given back when the test ends.
+    Private ReadOnly saved As Object() = {regKey, gStepDetail, gRoundVar, gShowAnswerOnly, gShowStepByStep, gProblemFontSize}
 
     Public Sub New()
         MainForm = main
@@ -39,6 +41,7 @@ Public Class OptionsGlossaryTests
         Next
         main.Dispose()
         Registry.CurrentUser.DeleteSubKeyTree(KeyName, False)
+        regKey = saved(0) : gStepDetail = saved(1) : gRoundVar = saved(2) : gShowAnswerOnly = saved(3) : gShowStepByStep = saved(4) : gProblemFontSize = saved(5)
     End Sub
 
     Private Shared Sub Click(ByVal c As Control)

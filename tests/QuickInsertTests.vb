@@ -32,10 +32,7 @@ Public Class QuickInsertTests
     ''' closed (answering No) and its text collected in messages.
     ''' </summary>
     Private Shared Sub RunOnProblemPage(ByVal body As Action(Of Form, frmPaper, Func(Of String)))
-        Dim appType As Type = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.My.MyApplication")
-        Dim app As Object = Activator.CreateInstance(appType, True)
-        appType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
-        Dim main As Form = CType(appType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), Form)
+        Dim main As Form = CType(StartTests.CreateMainForm(), Form)
         Dim messages As String = ""
         Dim answer As New Timer With {.Interval = 100}
         AddHandler answer.Tick,

@@ -101,10 +101,7 @@ Public Class SolveTests
     ''' boxes are read and closed; whileCalculating runs while the Calculating dialog is up.
     ''' </summary>
     Private Shared Sub OnPage(ByVal body As Action(Of frmMainSolved, frmPaper, List(Of String)), Optional ByVal whileCalculating As Action(Of frmDialog) = Nothing)
-        Dim appType As Type = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.My.MyApplication")
-        Dim app As Object = Activator.CreateInstance(appType, True)
-        appType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
-        Dim main As frmMainSolved = CType(appType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), frmMainSolved)
+        Dim main As frmMainSolved = CType(StartTests.CreateMainForm(), frmMainSolved)
         Dim messages As New List(Of String)
         Dim answer As New Timer With {.Interval = 100}
         AddHandler answer.Tick,

@@ -28,11 +28,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartOpensTheMainWindowAndAProblemPage()
-        ' The startup object creates the main form as the framework does (OnCreateMainForm).
-        Dim appType As Type = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.My.MyApplication")
-        Dim app As Object = Activator.CreateInstance(appType, True)
-        appType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
-        Dim main As Form = CType(appType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), Form)
+        Dim main As Form = CreateMainForm()
         Assert.IsType(Of frmMainSolved)(main)
 
         ' The dialogs that the start opens modally are answered from a timer: the new-notebook
@@ -90,5 +86,19 @@ Public Class StartTests
             main.Close()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The startup object creates the main form as the framework does (OnCreateMainForm). Each
+    ''' start stands for a new process: the shared pencil window that an earlier main window
+    ''' closed with itself is made again.
+    ''' </summary>
+    Friend Shared Function CreateMainForm() As Form
+        Dim pencil As FieldInfo = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.SolvedSpecific").GetField("ChildPencil")
+        If CType(pencil.GetValue(Nothing), Form).IsDisposed Then pencil.SetValue(Nothing, New frmPencil)
+        Dim appType As Type = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.My.MyApplication")
+        Dim app As Object = Activator.CreateInstance(appType, True)
+        appType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        Return CType(appType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), Form)
+    End Function
 
 End Class
