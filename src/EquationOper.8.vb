@@ -49,7 +49,7 @@ Partial Public Class EquationOper
             If solveStep.last <> "" Then
                 cEqTxt = New EquationStr(solveStep.last)
             End If
-            ' Here no variable is left and the text is a double inequality, with no "Real :"
+            ' Here the text is not solved for var and is a double inequality, with no "Real :"
             ' marker and no "or". If checkSubSolve cannot finish it, no algebraic solution is
             ' reported.
             If cEqTxt.hasVar(var) = False And InStr(cEqTxt.str, "Real :" + var) <= 0 And InStr(cEqTxt.str, "or") <= 0 And New MultiIneqStr(cEqTxt.str).equal2 <> "" Then

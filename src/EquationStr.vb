@@ -101,10 +101,10 @@ Public Class EquationStr : Inherits AlgStr
     End Function
 
     ''' <summary>
-    ''' True when either side contains var.
+    ''' True when the equation is solved for var (the same test as the default member).
     ''' </summary>
     Public Function hasVar(ByVal var As String) As Boolean
-        Return leftSide.hasVariable(var) Or rightSide.hasVariable(var)
+        Return isSolved(var)
     End Function
 
     Public Function hasVarInDenom() As Boolean

@@ -8,11 +8,6 @@ Imports algebra2Solved06
 <Collection("SolveTests")>
 Public Class EngineLinesSystemsTests
 
-    ' These answers go through EquationOper.solve, which solves nothing yet: EquationStr.hasVar
-    ' answers "has the variable" where the solver asks "is solved for the variable". Remove the
-    ' Skip once the string layer has that.
-    Private Const Waits As String = "waits for EquationStr.hasVar (solved for var)"
-
     Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
         Dim subj As New Subject(id, False, Nothing)
         subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
@@ -24,9 +19,9 @@ Public Class EngineLinesSystemsTests
     <Theory>
     <InlineData("802", "(1,2),(3,4)", "m=1")>
     <InlineData("802", "(2,1),(2,5)", "m=Undefined")>
-    <InlineData("801", "(1,2),(3,-4)", "y=-3x+5", Skip:=Waits)>
-    <InlineData("103", "(1,2),m=3", "y=3x-1", Skip:=Waits)>
-    <InlineData("808", "(1,2),y=3x+1", "y=3x-1", Skip:=Waits)>
+    <InlineData("801", "(1,2),(3,-4)", "y=-3x+5")>
+    <InlineData("103", "(1,2),m=3", "y=3x-1")>
+    <InlineData("808", "(1,2),y=3x+1", "y=3x-1")>
     <InlineData("809", "(1,2),x=3", "y=2")>
     Public Sub LinesThroughPoints(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
@@ -43,11 +38,11 @@ Public Class EngineLinesSystemsTests
     <InlineData("1310", "2x+3y=12,x-y=1", "x=3<N>y=2<n>")>
     <InlineData("1310", "x+y+z=6,x-y=1,2x+z=7", "Always True")>
     <InlineData("1310", "x+y=5,x+y=7", "No Solution")>
-    <InlineData("700", "x+y=5,x-y=1", "x=3<N>y=2<n>", Skip:=Waits)>
-    <InlineData("701", "2x+3y=12,x-y=1", "x=3<N>y=2<n>", Skip:=Waits)>
-    <InlineData("701", "x+y=5,x+y=7", "No Solution", Skip:=Waits)>
-    <InlineData("704", "x+y=5,2x+2y=10", "Always True", Skip:=Waits)>
-    <InlineData("703", "x+y=5,2x+2y=7", "No Solution", Skip:=Waits)>
+    <InlineData("700", "x+y=5,x-y=1", "x=3<N>y=2<n>")>
+    <InlineData("701", "2x+3y=12,x-y=1", "x=3<N>y=2<n>")>
+    <InlineData("701", "x+y=5,x+y=7", "No Solution")>
+    <InlineData("704", "x+y=5,2x+2y=10", "Always True")>
+    <InlineData("703", "x+y=5,2x+2y=7", "No Solution")>
     Public Sub SystemsEndInTheirSolution(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
@@ -64,7 +59,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("-3<2x+1<7", "-2<x<3")>
     <InlineData("1<=-2x+3<5", "-1<x<=1")>
     <InlineData("x>1<Z>X<z>x<5", "1<x<5")>
-    <InlineData("2x+1<-1<Z>U<z>x-3>0", "x<-1 or x>3", Skip:=Waits)>
+    <InlineData("2x+1<-1<Z>U<z>x-3>0", "x<-1 or x>3")>
     Public Sub CompoundInequalities(ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve("6", typed)
         Assert.True(prob.success)
@@ -75,7 +70,7 @@ Public Class EngineLinesSystemsTests
     ''' SolutionSet reads a two-sided inequality through MultiInequalityOper.solve(False): the
     ''' quadratic inequality's interval and the solved form left as it is.
     ''' </summary>
-    <Fact(Skip:=Waits)>
+    <Fact>
     Public Sub QuadraticInequalityGivesTheInterval()
         Assert.Equal("2<x<3", Solve("301", "x<E>2<e>-5x+6<0").results.answer)
     End Sub
@@ -92,7 +87,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("450", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,(f+g)(x)", "(f+g)(x)=x<E>2<e>+2x+3")>
     <InlineData("1202", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,f(g(x))", "f(g(x))=2x<E>2<e>+3")>
     <InlineData("1201", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,f(g(2))", "f(g(2))=11")>
-    <InlineData("420", "<O>f,x<o>=2x+3", "<O>f<E>-1<e>,x<o>=<F>x-3/2<f>", Skip:=Waits)>
+    <InlineData("420", "<O>f,x<o>=2x+3", "<O>f<E>-1<e>,x<o>=<F>x-3/2<f>")>
     Public Sub Functions(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)

@@ -47,9 +47,9 @@ Public Class SolveTests
     <InlineData("6", "-3<2x+1<5", "-2<x<2")>
     <InlineData("1303", "<M>1,2:3,4<m>", "-2")>
     <InlineData("1001", "x<E>2<e>+y<E>2<e>=25", "center (0,0), radius 5")>
-    <InlineData("107", "|2x-1|=5", "x=3,-2", Skip:=Waits)>
+    <InlineData("107", "|2x-1|=5", "x=3,-2")>
     <InlineData("100", "x<E>2<e>-5x+6=0", "x=3,2", Skip:=Waits)>
-    <InlineData("303", "2x+3>7", "x>2", Skip:=Waits)>
+    <InlineData("303", "2x+3>7", "x>2")>
     <InlineData("1500", "(2+3i)(1-i)", "5+i", Skip:=Waits)>
     Public Sub EachChaptersTopicSolvesItsProblem(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
