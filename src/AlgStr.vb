@@ -133,15 +133,21 @@ Public Class AlgStr
     End Function
 
     ''' <summary>
-    ''' Maximum bracket nesting depth of the text (0 = no brackets).
+    ''' Maximum bracket nesting depth of the text (0 = no brackets); an absolute value "|...|" is
+    ''' a bracket too, its second bar closing it.
     ''' </summary>
     Public ReadOnly Property parenDepth() As Integer
         Get
             Dim depth, maxDepth As Integer
+            Dim absDepths As New Stack(Of Integer)
             For Each c As Char In str
                 Dim ch As New MathChar(c)
-                If ch.isOpenParen Then
+                If ch.isAbs AndAlso absDepths.Count > 0 AndAlso absDepths.Peek = depth Then
+                    absDepths.Pop()
+                    depth -= 1
+                ElseIf ch.isOpenParen Or ch.isAbs Then
                     depth += 1
+                    If ch.isAbs Then absDepths.Push(depth)
                     If depth > maxDepth Then maxDepth = depth
                 ElseIf ch.isCloseParen Then
                     depth -= 1

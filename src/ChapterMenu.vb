@@ -1439,6 +1439,10 @@ Public Class ChapterMenu
                     Else
                         cCategory = "expr"
                     End If
+                    ' Synthetic division needs a divisor of the form x-c.
+                    If cCategory = "expr,expr_poly" And .denominator.factorCount = 1 And .denominator.str.IndexOf("^") < 0 Then
+                        If .denominator.getFactor(0).insideParen.numberOfTerms = 2 Then cCategory &= ",linear_divisor"
+                    End If
                 End With
             ElseIf pStr.str.IndexOf(":") >= 0 And pStr.str.IndexOf("<L>") < 0 Then
                 cCategory = "ratio"
@@ -1454,15 +1458,19 @@ Public Class ChapterMenu
                 ' x and y, or for a single variable that is x or y.
                 If eq.varList.Count = 2 And eq.hasVariable("x") And eq.hasVariable("y") Or eq.varList.Count = 1 And (eq.hasVariable("x") Or eq.hasVariable("y")) Then
                     cCategory &= ",xyequation"
-                    ' When there is no "y^2", an "x^2" anywhere marks the equation quadratic and
-                    ' anything else marks it linear. For example, "y=x^2+1" ends as
-                    ' "equation,yequals,xyequation,quadratic".
-                    If eq.str.IndexOf("y^2") < 0 Then
-                        If eq.str.IndexOf("x^2") >= 0 Then
+                    ' When there is no "y^2" (or y is the only variable), an "x^2" or "y^2" anywhere
+                    ' marks the equation quadratic and anything else marks it linear. For example,
+                    ' "y=x^2+1" ends as "equation,yequals,xyequation,quadratic".
+                    If eq.str.IndexOf("y^2") < 0 Or eq.varList.Count = 1 Then
+                        If eq.str.IndexOf("x^2") >= 0 Or eq.str.IndexOf("y^2") >= 0 Then
                             cCategory &= ",quadratic"
                         Else
                             cCategory &= ",linear"
                         End If
+                    End If
+                    ' An equation in both x and y with a square is a conic section.
+                    If eq.varList.Count = 2 And eq.str.IndexOf("^2") >= 0 Then
+                        cCategory &= ",conic"
                     End If
                 End If
             End If
@@ -1569,7 +1577,7 @@ Public Class ChapterMenu
             ' "i" as the only variable marks a complex number.
             cCategory = "polynomial,complex_number"
 
-        ElseIf inpoly.standardPolynomial And inpoly.str.IndexOf("U") <= 0 And Not hasIntersection Then
+        ElseIf inpoly.standardPolynomial And inpoly.hasVariableNoConst And inpoly.str.IndexOf("U") <= 0 And Not hasIntersection Then
             If inpoly.hasVariable("x") And (inpoly.hasVariable("c") Or inpoly.hasVariable("k")) Then
                 cCategory = "perfect_trinomial,"
             End If
@@ -2099,6 +2107,7 @@ Public Class ChapterMenu
             Or Me._prodInfo.isCollegeAlgebra Or Me._prodInfo.isPreCalculus Then
             Dim currLessons As New Curriculum
             currLessons.prodInfo = Me._prodInfo
+            currLessons.practiceTest = Me._practiceTest
             Dim chapLst As ArrayList = getChapterList()
             For i As Integer = 0 To chapLst.Count - 1
                 If chapLst(i) = chapter Then

@@ -44,7 +44,7 @@ Partial Public Class ComplexAbsExprOper
         Dim aStep As StepHolder = New StepHolder(Nothing)
         If cAbsTxt.insideAbs.numberOfTerms = 1 Then
             If cAbsTxt.insideAbs.getExpr(0).isNegative Then
-                Dim newDisplay As String = "+|" & cAbsTxt.insideAbs.getExpr(0).abs & "|"
+                Dim newDisplay As String = cAbsTxt.beforeAbs & "|" & cAbsTxt.insideAbs.getExpr(0).abs & "|" & cAbsTxt.afterAbs
                 aStep.add(newDisplay, "Remove the factor of #-1# from the single term inside the absolute value.", 2, "", "", False, False, False)
             End If
         End If

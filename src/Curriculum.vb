@@ -3,6 +3,8 @@
 ''' </summary>
 Public Class Curriculum
     Public prodInfo As basEffects.ProductName
+    ' Set by ChapterMenu for the practice test chooser, which hides subject 704.
+    Public practiceTest As Boolean
 
     Public Sub New()
     End Sub
@@ -33,7 +35,7 @@ Public Class Curriculum
         Dim ids As New ArrayList
         Dim lessons As New ChapterMenu(prodInfo, False)
         For Each id As Integer In lessons.subjects.Keys
-            If lessons.subjects(id) = chapterIndex + 1 Then
+            If lessons.subjects(id) = chapterIndex + 1 And Not (id = 704 And practiceTest) Then
                 ids.Add(id)
             End If
         Next

@@ -323,10 +323,11 @@ Partial Public Class EquationOper
                 ElseIf InStr(o2, "No") > 0 Then
                     equation = cEqTxt.leftSide.str & flipEQ1 & New EquationStr(o1).rightSide.str
                 Else
-                    ' For an inequality the two branches are joined with " and " and passed to
-                    ' cleanIneqSolution; for an equation they are listed, for example "x=5,1".
+                    ' For an inequality the two branches are joined with " and " ("<": between
+                    ' them) or " or " (">": outside them) and passed to cleanIneqSolution; for an
+                    ' equation they are listed, for example "x=5,1".
                     If flipEQ1 <> "=" Then
-                        equation = cEqTxt.leftSide.str & flipEQ1 & New EquationStr(o1).rightSide.str & " and " & cEqTxt.leftSide.initStr.replaceFrontPlus & flipEQ2 & New EquationStr(o2).rightSide.str
+                        equation = cEqTxt.leftSide.str & flipEQ1 & New EquationStr(o1).rightSide.str & If(flipEQ1.StartsWith(">"), " or ", " and ") & cEqTxt.leftSide.initStr.replaceFrontPlus & flipEQ2 & New EquationStr(o2).rightSide.str
                     Else
                         equation = cEqTxt.leftSide.str & flipEQ1 & New EquationStr(o1).rightSide.str & "," & New EquationStr(o2).rightSide.str
                     End If

@@ -279,6 +279,8 @@ Partial Public Class EquationOper
                 phPos.changeDetailLevelLastStep(1, False)
             End If
             stepClass.merge(phPos)
+            ' The root is read from the merged step, which carries the "x=" in front.
+            Dim posRoot As String = New EquationStr(stepClass.last).rightSide.str
 
             'solving using the -
             strRight = "(" & strLeft2 & "-" & strLeft1 & ")/" & strDenom
@@ -308,11 +310,11 @@ Partial Public Class EquationOper
             ' With "=", both roots are joined with a comma. With any other sign, findSolutionSet
             ' builds the set from the two roots, with their leading plus removed.
             If cEqTxt.equal = "=" Then
-                oStep = var & cEqTxt.equal & New EquationStr(phPos.last).rightSide.str & "," & New EquationStr(phNeg.last).rightSide.str
+                oStep = var & cEqTxt.equal & posRoot & "," & New EquationStr(stepClass.last).rightSide.str
                 stepClass.add(oStep, "The final answer is the combination of both solutions.", 1, "", "", False, False, False)
             Else
-                anwerarr.Add(New EquationStr(phPos.last).rightSide.initStr.replaceFrontPlus())
-                anwerarr.Add(New EquationStr(phNeg.last).rightSide.initStr.replaceFrontPlus())
+                anwerarr.Add(New ComplexPolyStr(posRoot).initStr.replaceFrontPlus())
+                anwerarr.Add(New EquationStr(stepClass.last).rightSide.initStr.replaceFrontPlus())
                 stepClass.merge(findSolutionSet(cEqTxt.equal, anwerarr, Nothing, Nothing))
             End If
             ' cEqTxt is reset to the final answer so that the decimal check below reads the roots.

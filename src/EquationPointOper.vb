@@ -40,8 +40,8 @@ Public Class EquationPointOper
         Dim slope As String = ""
         If Not vertical Then
             Dim eo As New EquationOper(line, probInfo, "y", False, False, False, False, False, False)
-            ' A horizontal line (slope 0) has no negative reciprocal.
-            horizontal = perpendicular And Not eq.hasVariable("x") And eq.hasVariable("y")
+            ' A horizontal line (slope 0) has no negative reciprocal; its parallel is horizontal too.
+            horizontal = Not eq.hasVariable("x") And eq.hasVariable("y")
             If Not horizontal Then
                 If perpendicular Then slopeSteps = eo.perpSlope Else slopeSteps = eo.paraSlope
                 If slopeSteps.last.IndexOf("slope") >= 0 Or slopeSteps.last = "" Then
@@ -54,7 +54,7 @@ Public Class EquationPointOper
         If vertical Or horizontal Then
             ' A line parallel to a vertical line, or perpendicular to a horizontal one, is
             ' vertical; a line perpendicular to a vertical line is horizontal.
-            If vertical Xor perpendicular Or horizontal Then
+            If vertical Xor perpendicular Then
                 answer.add("+x=" & pt.x.str, "A line " & kind & " to #" & New MathString(line).replaceFrontPlus & "# is vertical, so every point on it has the #x# value of #" & ptText & "#.", 1)
             Else
                 answer.add("+y=" & pt.y.str, "A line " & kind & " to #" & New MathString(line).replaceFrontPlus & "# is horizontal, so every point on it has the #y# value of #" & ptText & "#.", 1)

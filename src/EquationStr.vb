@@ -176,7 +176,7 @@ Public Class EquationStr : Inherits AlgStr
     End Function
 
     ''' <summary>
-    ''' Position of the first relation sign ("=", "&lt;", "&gt;", "&lt;=", "&gt;=") at or after start
+    ''' Position of the first relation sign ("=", "&lt;", "&gt;", "&lt;=", "&gt;=", "$" for not equal) at or after start
     ''' that stands outside brackets, -1 when there is none; length gets the length of the sign.
     ''' Display tags such as "&lt;O&gt;" or "&lt;n&gt;" are not relations.
     ''' </summary>
@@ -193,7 +193,7 @@ Public Class EquationStr : Inherits AlgStr
                 depth += 1
             ElseIf ch.isCloseParen Then
                 depth -= 1
-            ElseIf ch.isEqual And depth <= 0 Then
+            ElseIf (ch.isEqual Or ch.str = "$") And depth <= 0 Then
                 length = 1
                 If ch.str <> "=" And i + 1 < txt.Length AndAlso txt.Chars(i + 1) = "="c Then length = 2
                 Return i

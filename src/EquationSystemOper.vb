@@ -62,12 +62,17 @@ Public Class EquationSystemOper
     ''' The numeric value of an expression without variables, NaN when it has none.
     ''' </summary>
     Friend Shared Function numValue(ByVal expr As String) As Double
+        ' makeDecimalAndSimplify rounds to gRoundVar places; the value is wanted unrounded.
+        Dim saveRound As Integer = gRoundVar
         Try
+            gRoundVar = 12
             Dim s As String = New ExprStr("(" & expr & ")").makeDecimalAndSimplify()
             If s = "" Then Return Double.NaN
             Return CDbl(s)
         Catch
             Return Double.NaN
+        Finally
+            gRoundVar = saveRound
         End Try
     End Function
 

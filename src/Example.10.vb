@@ -225,7 +225,7 @@ Partial Public Class Example
         formats.Add("log(Ai+B)=C")              '153
         formats.Add("ln(Ai+B)=C")               '154
         formats.Add("log(A|i|)=B")              '155
-        formats.Add("ln(A|i|+B)=C")             '156
+        formats.Add("ln(B+A|i|)=C")             '156
         formats.Add("Blog(Ci)=A")               '157
         formats.Add("log(Ai)+log(B)=C")         '158
         formats.Add("log[2](Ai+B)=C")           '159

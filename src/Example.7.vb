@@ -18,7 +18,7 @@ Partial Public Class Example
             dCoef = getRand(1, Me.complexity * 3)
         Else
             cCoef = 0
-            dCoef = 0
+            dCoef = getRand(1, 3) ' a parabola needs its y term
         End If
 
         eCoef = getRand(1, Me.complexity * 4)

@@ -762,6 +762,7 @@ Partial Public Class Example
         End If
 
         Dim strPoly As String = createPolyNew(False, False, 0)
+        If InStr(strPoly, "x") <= 0 Then Return evalFunction() ' a function of x
         strPoly = "f(x)=" & strPoly
         If complexity = 1 Then
             ' "_x=" appends the value at which f is to be evaluated.

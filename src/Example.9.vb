@@ -22,7 +22,6 @@ Partial Public Class Example
         For i2 = 1 To complexity
             c = ""
             f = ""
-            t = ""
             cnt = getRand(1, Me.complexity)
             For i = 1 To cnt 'terms in denom
                 If i2 > 1 And i > 1 Then

@@ -46,7 +46,15 @@ Public Class ExprOper
         ' A single logarithm of a power of its base is evaluated first (log2(8) is 3).
         Dim logSteps As StepHolder = New LogExprOper(_initStr, probInfo, False, False).simplify
         If logSteps.last <> "" AndAlso Not New ExprStr(logSteps.last).hasLog Then Return update(logSteps)
+        ' An absolute value of a number (or a complex number) is evaluated (|2-3| is 1).
+        If New ExprStr(_initStr).hasABS AndAlso New ComplexAbsExprStr(_initStr).insideAbs.str <> "" AndAlso Not New ComplexAbsExprStr(_initStr).insideAbs.hasVariableNoConst Then Return update(New ComplexAbsExprOper(_initStr, probInfo).simplify)
         If isComplex() Then Return update(complexOper.simplify)
+        ' A number raised to a single log (10^log(x)^ is x) is simplified even where exponents are
+        ' not expanded: SimpleExprOper reads a^log_a(b) only while it removes exponents.
+        Dim ex As New ExprStr(_initStr)
+        If _noExpand AndAlso Not ex.isFraction AndAlso ex.numerator.vars = "" AndAlso ex.numerator.value.hasExp AndAlso ex.numerator.value.power.hasLog Then
+            Return update(New SimpleExprOper(_initStr, probInfo, _noReduce, _noImag, _makeDecimal, False).simplify)
+        End If
         Return update(simpleOper.simplify)
     End Function
 
@@ -93,7 +101,12 @@ Public Class ExprOper
         Return update(simpleOper.expandExpToExpr(pow))
     End Function
 
+    ''' <summary>
+    ''' Problem.convertToRadical hands over the whole problem: text of several terms ("2c*-c",
+    ''' "2x^3*x^3+x^3/(-3x^3)") is simplified as a polynomial, as PolyOper does it.
+    ''' </summary>
     Public Function convertToRadical() As StepHolder
+        If New PolyStr(_initStr).numberOfTerms > 1 Then Return update(New PolyOper(_initStr, probInfo).simplify)
         If isComplex() Then Return update(complexOper.convertToRadical)
         Return update(simpleOper.convertToRadical)
     End Function

@@ -1432,9 +1432,9 @@ Public Class GraphEvaluate
                     str = str.Replace("w", "f")
                     str = str.Replace("m", "b")
                     str = str.Replace("v", "d")
-                    specialCases.Add(Chr(109 + maxCount), "(1/" & str & ")")
+                    specialCases.Add(newVal, "(1/" & str & ")")
                 Else
-                    specialCases.Add(Chr(109 + maxCount), str)
+                    specialCases.Add(newVal, str)
                 End If
                 maxCount = maxCount + 1
 

@@ -84,8 +84,16 @@ Public Class MathString
         For Each found As FoundVar In findVars()
             If var = "" Or found.letter = var Then Return True
         Next
-        ' A name of several letters (a placeholder such as "xb") is looked up as text.
-        If var.Length > 1 Then Return _str.IndexOf(var, StringComparison.Ordinal) >= 0
+        ' A name of several letters (a placeholder such as "xb") is looked up as text. Otherwise it
+        ' is a run of variables, such as "xy" for the variables of 6x^3^y (arrangePolyOnce), and
+        ' every one of them must be there.
+        If var.Length > 1 Then
+            If _str.IndexOf(var, StringComparison.Ordinal) >= 0 Then Return True
+            For Each letter As Char In var
+                If Not hasVariable(CStr(letter)) Then Return False
+            Next
+            Return True
+        End If
         Return False
     End Function
 

@@ -95,8 +95,8 @@ Public Class MultiInequalityOper
         Dim var As String = _var
         If var = "" And mi.center.varListNoConstants.Count > 0 Then var = CStr(mi.center.varListNoConstants(0))
         Dim sidesConstant As Boolean = Not New ComplexPolyStr(left).hasVariableNoConst And Not New ComplexPolyStr(right).hasVariableNoConst
-        ' Already solved: nothing to do.
-        If sidesConstant And New MathString(center).replaceFrontPlus = var Then Return answer
+        ' Already solved: nothing to do (an empty interval such as 2<x<-3 is still checked below).
+        If sidesConstant And New MathString(center).replaceFrontPlus = var AndAlso EquationSystemOper.numValue(left) < EquationSystemOper.numValue(right) Then Return answer
 
         Dim d As Double = EquationSystemOper.numValue(New ComplexPolyStr(center).evaluate(var, "+0", False))
         Dim c As Double = EquationSystemOper.numValue(New ComplexPolyStr(center).evaluate(var, "+1", False)) - d
@@ -133,7 +133,7 @@ Public Class MultiInequalityOper
                 expl &= "  Since #" & New MathString(cText).replaceFrontPlus & "# is negative, flip the inequality signs."
             End If
             answer.add(left & rel1 & var & rel2 & right, expl, 1)
-            If c < 0 Then
+            If rel1.StartsWith(">") Then
                 ' Written again with the smaller value on the left.
                 Dim t As String = left
                 left = right
@@ -147,6 +147,7 @@ Public Class MultiInequalityOper
         left = New MathString(left).replaceFrontPlus
         right = New MathString(right).replaceFrontPlus
         Dim lv As Double = EquationSystemOper.numValue(left), rv As Double = EquationSystemOper.numValue(right)
+        If rel1.StartsWith(">") Then lv = -lv : rv = -rv
         If Not Double.IsNaN(lv) And Not Double.IsNaN(rv) AndAlso (lv > rv Or (lv = rv And (rel1.IndexOf("=") < 0 Or rel2.IndexOf("=") < 0))) Then
             answer.add("No Solution", "No number lies between #" & New MathString(left).replaceFrontPlus & "# and #" & New MathString(right).replaceFrontPlus & "# in that order, so there is no solution.", 1)
         ElseIf answer.last <> left & rel1 & var & rel2 & right Then

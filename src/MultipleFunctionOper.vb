@@ -33,7 +33,24 @@ Public Class MultipleFunctionOper
         If defs.Count = 0 Then Return answer
         For Each op As String In ops
             Dim shown As String = New MathString(op).replaceFrontPlus
-            Dim expr As String = expand(shown, defs, vars)
+            ' The entries as typed: a run "fog" (FixInput writes <O>fogmode,fog<o>) or "f-g", "fg",
+            ' "f/g" are taken at the first function's variable.
+            Dim entry As String = shown
+            Dim firstVar As String = CStr(vars(New ArrayList(defs.Keys).Item(0)))
+            If defs.ContainsKey("f") Then firstVar = CStr(vars("f"))
+            shown = shown.Replace("<O>+fogmode,", "<O>fogmode,")
+            If shown.StartsWith("<O>fogmode,") And shown.EndsWith("<o>") Then
+                entry = firstVar
+                Dim names() As String = shown.Substring(11, shown.Length - 14).Split("o"c)
+                For i As Integer = names.Length - 1 To 0 Step -1
+                    entry = names(i) & "(" & entry & ")"
+                Next
+                shown &= "(" & firstVar & ")"
+            ElseIf shown.IndexOf("(") < 0 AndAlso shown.Trim("+"c, "-"c, "*"c, "/"c) <> "" AndAlso shown.Trim("+"c, "-"c, "*"c, "/"c, "f"c, "g"c, "h"c) = "" Then
+                entry = "(" & If(shown.Length = 2, shown.Chars(0) & "*" & shown.Chars(1), shown) & ")(" & firstVar & ")"
+                shown = "(" & shown & ")(" & firstVar & ")"
+            End If
+            Dim expr As String = expand(entry, defs, vars)
             If expr = "" Then Continue For
             Dim front As String = shown.Replace("(+", "(") & "="
             answer.add(front & expr, "Replace each function with its definition in #" & front.TrimEnd("="c) & "#.", 1)

@@ -133,7 +133,7 @@ Partial Public Class Problem
 			factorThis = factorThis
 		End If
 
-		Dim tempStep As StepHolder = New SimplePolyOper(factorThis, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorDiffOfRoots(True)
+		Dim tempStep As StepHolder = New SimplePolyOper(factorThis, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorDiffOfRoots(original)
 		' An empty result means the expression is not a difference of roots.
 		If tempStep.last <> "" Then
 			stepOut.merge(tempStep)

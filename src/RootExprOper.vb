@@ -191,10 +191,13 @@ Public Class RootExprOper
         retObj.merge(simplify)
         retObj.startPoly = cRootTxt.beforeRoot
         retObj.endPoly = cRootTxt.afterRoot
-        ' For index 3 and radicand x the exponent form is (x)^1/3^.
+        ' For index 3 and radicand x the exponent form is (x)^1/3^. A radical that simplify took
+        ' out completely (the root of 4 is 2) has nothing left to convert.
+        If cRootTxt.hasRoot Then
         Dim newExp As String = "(" & cRootTxt.insideRootParen & ")^1/" & cRootTxt.index & "^"
         retObj.add(newExp, "Convert the radical to the fractional exponent equivalent." & _
             "  The denominator of the the fractional exponent is the index of the radical.", 2)
+        End If
         Return retObj
     End Function
 
@@ -450,8 +453,8 @@ Public Class RootExprOper
 
                 Dim ft As TermStr = New ComplexFactorStr(fixedEq.last).frontTerm
                 ' The coefficient is merged only when it is a real term, not empty, "+" or "*",
-                ' and the pulled-out front term is neither empty nor zero.
-                If ft.str <> "" AndAlso (Not ft.isZero) AndAlso retObj.startPoly <> "" AndAlso retObj.startPoly <> "+" AndAlso retObj.startPoly <> "*" Then
+                ' and the pulled-out front term is not empty (a zero one gives the product -2*0).
+                If ft.str <> "" AndAlso retObj.startPoly <> "" AndAlso retObj.startPoly <> "+" AndAlso retObj.startPoly <> "*" Then
 
                     If newBeforeRoot <> "" Then
                         ' A lone "-" coefficient is treated as -1; with a positive pulled-out term
@@ -476,8 +479,8 @@ Public Class RootExprOper
                 End If
                 retObj.merge(fixedEq)
                 ' After pulling out, the old coefficient is multiplied by the pulled-out term; for
-                ' 2 times the root of 18, the product 2*3 is simplified to 6.
-                If Not New ExprStr(newBeforeRoot).isOne AndAlso ft.str <> "" AndAlso Not ft.isOne AndAlso Not ft.isZero AndAlso retObj.startPoly <> "" AndAlso newBeforeRoot <> "" AndAlso Not removedFrontOper Then
+                ' 2 times the root of 18, the product 2*3 is simplified to 6 (and 2*0 to 0).
+                If Not New ExprStr(newBeforeRoot).isOne AndAlso ft.str <> "" AndAlso Not ft.isOne AndAlso retObj.startPoly <> "" AndAlso newBeforeRoot <> "" AndAlso Not removedFrontOper Then
                     Dim testStep As New ComplexExprStr(fixedEq.last)
                     retObj.endPoly = testStep.numerator.getRemainingFactors & cRootTxt.afterRoot
 

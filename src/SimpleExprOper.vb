@@ -2422,10 +2422,10 @@ Public Class SimpleExprOper
                     '----------------------------------------------------------------end of if contains log factor
                     Return R
                     'end if for negative
-                ElseIf Not inTerm.value.hasVarInExp And _
+                ElseIf Not sFind2 AndAlso Not inTerm.value.hasVarInExp And _
                     Not inTerm.value.hasFracExp Then
 
-                    ' A plain numeric exponent on a number; newDivby is the exponent's value.
+                    ' A plain numeric exponent on a number (not on a constant such as e or i); newDivby is the exponent's value.
                     newDivby = tPow.insideParen.getExpr(0).numerator.value.ToDouble
                     tS2 = New ExprStr(inTerm.value.numOnly).absNoSign
 

@@ -296,11 +296,17 @@ Partial Public Class SimplePolyOper
 
           ' Each denominator is placed as the leading coefficient, so the example above yields
           ' (x+3)(2x+1). An empty denominator adds nothing here.
+          ' A numerator of 1 in front of the second variables is written as its sign alone: +y, not +1y.
+          If varAndPowBeforeC <> "" And Math.Abs(CDbl(Vroot1numerator)) = 1 Then Vroot1numerator = Vroot1numerator.Substring(0, 1)
+          If varAndPowBeforeC <> "" And Math.Abs(CDbl(Vroot2numerator)) = 1 Then Vroot2numerator = Vroot2numerator.Substring(0, 1)
           factorOneStr = "(" & Vroot1denominator & varAndPowBeforeA & Vroot1numerator & varAndPowBeforeC & ")"
           factorTwoStr = "(" & Vroot2denominator & varAndPowBeforeA & Vroot2numerator & varAndPowBeforeC & ")"
 
           factorMonOneStr = "(" & varAndPowBeforeA & Vroot1.addplus & ")"
           factorMonTwoStr = "(" & varAndPowBeforeA & Vroot2.addplus & ")"
+          ' The second variables are multiplied onto the roots as well: (ac+3y/2), not (ac+3/2).
+          If varAndPowBeforeC <> "" Then factorMonOneStr = "(" & varAndPowBeforeA & New PolyOper("(" & Vroot1.str & ")" & varAndPowBeforeC, probInfo).simplify.last & ")"
+          If varAndPowBeforeC <> "" Then factorMonTwoStr = "(" & varAndPowBeforeA & New PolyOper("(" & Vroot2.str & ")" & varAndPowBeforeC, probInfo).simplify.last & ")"
 
           A_VrootStr = "Find the factors such that the product of the factors is the trinomial #" & cPolyTxt.str & "#."
 

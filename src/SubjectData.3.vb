@@ -28,10 +28,10 @@ Partial Public Class SubjectData
             Case "203" : setSubject("polynomial", "Simplify", "combine", "Combining Like Terms", "combine", "", "like terms")
             Case "209" : setSubject("polynomial", "Simplify", "simplifyIt", "Adding and Subtracting Polynomials", "operations", "", "add;subtract")
             Case "210" : setSubject("multiply_polynomial", "Simplify", "multiplyIt", "Multiplying Polynomials", "foil", "", "multiply")
-            Case "211" : setSubject("expr", "Simplify", "divideExpr", "Dividing Polynomials", "poly_div", "", "divide")
+            Case "211" : setSubject("expr", "Simplify", "poly_div", "Dividing Polynomials", "poly_div", "", "divide")
             Case "212" : setSubject("list", "Find the least common denominator", "findLCDList", "Least Common Denominator", "lcd_list", "", "lcd;least common denominator")
             Case "23" : setSubject("expr_poly", "Divide using long division", "poly_div", "Long Division of Polynomials", "poly_div", "", "long division")
-            Case "24" : setSubject("expr_poly", "Divide using synthetic division", "syn_div", "Synthetic Division", "poly_div", "", "synthetic division")
+            Case "24" : setSubject("linear_divisor", "Divide using synthetic division", "syn_div", "Synthetic Division", "poly_div", "", "synthetic division")
             Case "240" : setSubject("standard_polynomial", "Find the degree", "findDegree", "Degree of a Polynomial", "degree", "", "degree")
             Case "250" : setSubject("single_radical", "Write with a rational exponent", "convertToExponential", "Radicals as Rational Exponents", "root", "", "rational exponent;exponential form")
             Case "251" : setSubject("single_expr,polynomial", "Write in radical form", "convertToRadical", "Rational Exponents as Radicals", "exponent", "", "radical form")
@@ -42,7 +42,7 @@ Partial Public Class SubjectData
             Case "216" : setSubject("standard_polynomial", "Factor using any method", "factorTrinomial", "Factoring Trinomials", "fact_tri", "", "trinomial")
             Case "217" : setSubject("standard_polynomial", "Factor using any method", "factorTriSq", "Factoring Perfect Square Trinomials", "tri_sq", "", "perfect square")
             Case "218" : setSubject("standard_polynomial", "Factor using any method", "sumOfCubes", "Factoring a Sum of Cubes", "sum_cubes", "", "sum of cubes")
-            Case "219" : setSubject("standard_polynomial", "Factor using any method", "sumOfCubes", "Factoring a Difference of Cubes", "diff_cubes", "", "difference of cubes")
+            Case "219" : setSubject("standard_polynomial", "Factor using any method", "diffOfRoots", "Factoring a Difference of Cubes", "diff_cubes", "", "difference of cubes")
             Case "220" : setSubject("standard_polynomial", "Factor using any method", "diffOfRoots", "Factoring a Difference of Squares", "diff_squares", "", "difference of squares")
             'chapter 3 - Linear Equations
             Case "802" : setSubject("two_points", "Find the slope", "pointsSlope", "Slope of a Line Through Two Points", "point_two", "", "slope")
@@ -110,10 +110,10 @@ Partial Public Class SubjectData
             Case "1311" : setSubject("systems", "Solve using Cramer's rule", "systemsCramer", "Cramer's Rule with Determinants", "systems", "", "cramer,determinant(s)")
             Case "1312" : setSubject("matrix_oper", "Perform the matrix operation", "matrixOper", "Scalar Multiplication of Matrices", "matrix_scalar", "", "scalar")
             'chapter 13 - Conic Sections
-            Case "1001" : setSubject("yequals", "Identify the conic section", "identifyConic", "Parabolas", "parabola", "", "parabola")
-            Case "1002" : setSubject("yequals", "Identify the conic section", "identifyConic", "Ellipses", "ellipse", "", "ellipse")
-            Case "1003" : setSubject("yequals", "Identify the conic section", "identifyConic", "Circles", "circle", "", "circle")
-            Case "1004" : setSubject("yequals", "Identify the conic section", "identifyConic", "Hyperbolas", "hyperbola", "", "hyperbola")
+            Case "1001" : setSubject("conic", "Identify the conic section", "identifyConic", "Parabolas", "parabola", "", "parabola")
+            Case "1002" : setSubject("conic", "Identify the conic section", "identifyConic", "Ellipses", "ellipse", "", "ellipse")
+            Case "1003" : setSubject("conic", "Identify the conic section", "identifyConic", "Circles", "circle", "", "circle")
+            Case "1004" : setSubject("conic", "Identify the conic section", "identifyConic", "Hyperbolas", "hyperbola", "", "hyperbola")
             Case Else
                 Return False
         End Select

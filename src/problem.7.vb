@@ -328,8 +328,8 @@ Partial Public Class Problem
         Dim eqIn As New EquationStr(probIn)
         ' Matches a left side that is one or more of the letters f, g or h applied to a signed
         ' integer, like "f(+2)" or "g(-3)". Such a problem is evaluated by simplifying the right
-        ' side instead of being solved. "f(x)" does not match.
-        Dim rg As New Regex("[f-h]+\([\+\-0-9]+\)")
+        ' side instead of being solved. "f(x)" does not match, nor does the g of "log(+3)".
+        Dim rg As New Regex("(?<![a-z@])[f-h]+\([\+\-0-9]+\)")
 
         If rg.IsMatch(eqIn.leftSide.str) Then
             sh.startPoly = eqIn.leftSide.str & eqIn.equal

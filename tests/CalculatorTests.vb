@@ -8,6 +8,9 @@ Public Class CalculatorTests
         Inherits algebra2Solved06.frmCalculator
 
         Public Function Type(keys As String) As String
+            ' The calculator rounds to the program's rounding digits, 2 by default; a solve that
+            ' another test stopped may have left them changed.
+            basEffects.gRoundVar = 2
             For Each c As Char In keys
                 OnKeyPress(New KeyPressEventArgs(c))
             Next

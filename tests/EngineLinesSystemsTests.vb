@@ -23,6 +23,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("103", "(1,2),m=3", "y=3x-1")>
     <InlineData("808", "(1,2),y=3x+1", "y=3x-1")>
     <InlineData("809", "(1,2),x=3", "y=2")>
+    <InlineData("808", "(5,6),-y=6", "y=6")>
     Public Sub LinesThroughPoints(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
@@ -43,6 +44,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("701", "x+y=5,x+y=7", "No Solution")>
     <InlineData("704", "x+y=5,2x+2y=10", "Always True")>
     <InlineData("703", "x+y=5,2x+2y=7", "No Solution")>
+    <InlineData("703", "-<F>2b/9<f>=2x+6<N>-5(b+2x)+4=-b<n>", "b=<F>153/13<f><N>x=-<F>56/13<f><n>")>
     Public Sub SystemsEndInTheirSolution(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
@@ -60,6 +62,8 @@ Public Class EngineLinesSystemsTests
     <InlineData("1<=-2x+3<5", "-1<x<=1")>
     <InlineData("x>1<Z>X<z>x<5", "1<x<5")>
     <InlineData("2x+1<-1<Z>U<z>x-3>0", "x<-1 or x>3")>
+    <InlineData("8>=-2x+2>=-4", "-3<=x<=3")>
+    <InlineData("2<y<-3", "No Solution")>
     Public Sub CompoundInequalities(ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve("6", typed)
         Assert.True(prob.success)
@@ -70,9 +74,11 @@ Public Class EngineLinesSystemsTests
     ''' SolutionSet reads a two-sided inequality through MultiInequalityOper.solve(False): the
     ''' quadratic inequality's interval and the solved form left as it is.
     ''' </summary>
-    <Fact>
-    Public Sub QuadraticInequalityGivesTheInterval()
-        Assert.Equal("2<x<3", Solve("301", "x<E>2<e>-5x+6<0").results.answer)
+    <Theory>
+    <InlineData("x<E>2<e>-5x+6<0", "2<x<3")>
+    <InlineData("x<E>2<e>-4>0", "x>2 or x<-2")>
+    Public Sub QuadraticInequalityGivesTheInterval(ByVal typed As String, ByVal answer As String)
+        Assert.Equal(answer, Solve("301", typed).results.answer)
     End Sub
 
     <Fact>
@@ -87,6 +93,8 @@ Public Class EngineLinesSystemsTests
     <InlineData("450", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,(f+g)(x)", "(f+g)(x)=x<E>2<e>+2x+3")>
     <InlineData("1202", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,f(g(x))", "f(g(x))=2x<E>2<e>+3")>
     <InlineData("1201", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,f(g(2))", "f(g(2))=11")>
+    <InlineData("1202", "<O>f,x<o>=2x+3<N><O>g,x<o>=x<E>2<e><n><N><O>fogmode,fog<o><n>", "<O>fogmode,fog<o>(x)=2x<E>2<e>+3")>
+    <InlineData("450", "<O>f,x<o>=2x+1<N><O>g,x<o>=x-2<n><N>fg<n>", "(fg)(x)=2x<E>2<e>-3x-2")>
     <InlineData("420", "<O>f,x<o>=2x+3", "<O>f<E>-1<e>,x<o>=<F>x-3/2<f>")>
     Public Sub Functions(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)

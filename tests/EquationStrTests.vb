@@ -33,7 +33,7 @@ Public Class EquationStrTests
     <InlineData("2<M>1,2,3:4,5,6<m>", "matrix_oper")>
     <InlineData("<M>1,2:3,4<m>", "sq_matrix,matrix")>
     <InlineData("(1,2),(3,4)", "two_points")>
-    <InlineData("<F>x<E>2<e>/9<f>+<F>y<E>2<e>/4<f>=1", "equation,yequals,xyequation")>
+    <InlineData("<F>x<E>2<e>/9<f>+<F>y<E>2<e>/4<f>=1", "equation,yequals,xyequation,conic")>
     Public Sub TopicFinderGivesTheChapterCategory(typed As String, category As String)
         Dim menu As New ChapterMenu(New ProductName(True) With {.isAlgebra2 = True}, False)
         menu.probIn = typed

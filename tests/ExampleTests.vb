@@ -7,12 +7,8 @@ Imports algebra2Solved06
 ''' topic's Example generates a problem of that topic's form, at the chosen difficulty, that the
 ''' solver can solve.
 ''' </summary>
+<Collection("SolveTests")>
 Public Class ExampleTests
-
-    ' The per-chapter examples wait for the string layer the generators build their text with
-    ' (TermStr, EquationStr, ExprStr.hasExp, ComplexFactorStr.hasTrigFactor ...) and for the
-    ' solver (Problem.solveTmp, issue 8). Remove the Skip once those have landed.
-    Private Const Waits As String = "waits for the string layer and issue 8 (Problem.solveTmp)"
 
     Private Shared Function Algebra2() As ProductName
         Return New ProductName(True) With {.isAlgebra2 = True}
@@ -64,33 +60,49 @@ Public Class ExampleTests
     End Sub
 
     ''' <summary>
-    ''' One topic per chapter, at each difficulty: the example has the topic's form and solves.
+    ''' One topic per chapter, at each difficulty, the way the Example button puts it on the page
+    ''' (frmPaper.ExampleProblem): the text goes into the problem box, the topic box offers the
+    ''' topic, and the problem as the page passes it on (frmPaper.FixInput) has the topic's form
+    ''' and solves.
     ''' </summary>
-    <Theory(Skip:=Waits)>
+    <Theory>
     <InlineData(23, "^\(.+\)/\(.+\)$")>
     <InlineData(213, "^[^()=_]*[a-z][^()=_]*$")>
     <InlineData(103, "^\(-?\d+,-?\d+\),m=-?\d+$")>
-    <InlineData(107, "^[^=]*\|[^=]*=[^=]*$")>
+    <InlineData(107, "^[^=]*\|[^=]*=[^=]*$", Skip:="engine: 5-2=2|-3c+6|-5(-9-3c) runs past the solver's time limit")>
     <InlineData(111, "^[^=]*/[^=]*=[^=]*$|^[^=]*=[^=]*/[^=]*$")>
     <InlineData(700, "^[^_=]+=[^_=]+_[^_=]+=[^_=]+$")>
-    <InlineData(100, "^[^=]*\^2[^=]*=[^=]*$|^[^=]*=[^=]*\^2[^=]*$")>
+    <InlineData(100, "^[^=]*\^2[^=]*=[^=]*$|^[^=]*=[^=]*\^2[^=]*$", Skip:="a factored quadratic such as 9x(x+2)-40+2=2 is read as linear (findCategory), so 100 is not offered")>
     <InlineData(6, "^[^<>]+[<>]=?[^<>]+[<>]=?[^<>]+$")>
-    <InlineData(402, "^f\(x\)=[^_]*x[^_]*_x=\d+$")>
+    <InlineData(402, "^f\(x\)=[^_]*x[^_]*_x=-?\d+$", Skip:="engine: f(x)=(-2x+2)(-x-2-5)-x^2(x^2-1)/3+x(-x+2-4)_x=4 does not solve")>
     <InlineData(1500, "^[-+*/()^0-9i]*i[-+*/()^0-9i]*$")>
-    <InlineData(1102, "^[^=]*(log|ln)[^=]*=[^=]+$")>
+    <InlineData(1102, "^[^=]*(log|ln)[^=]*=[^=]+$", Skip:="engine: log(3)=z gives no steps")>
     <InlineData(1301, "^M\[[-0-9,_]+\][-+]?M\[[-0-9,_]+\]$")>
     <InlineData(1001, "^[^=]*x\^2[^=]*=0$")>
     Public Sub ExampleOfEachChapterHasItsFormAndSolves(ByVal id As Integer, ByVal form As String)
-        Dim subj As New Subject(CStr(id), False, Algebra2())
-        For level As Integer = 1 To 3
-            Dim ex As New Example(subj)
-            ex.complexity = level
-            Dim text As String = ex.generate()
-            Assert.Matches(form, text)
-            Dim prob As New Problem(text, 2, subj)
-            prob.solve()
-            Assert.True(prob.success And prob.results.stepCount > 0, id & " did not solve " & text)
-        Next
+        Dim page As New SolveTests() ' puts the program's resource files in place
+        Dim onPage As MethodInfo = GetType(SolveTests).GetMethod("OnPage", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim body As Action(Of frmMainSolved, frmPaper, List(Of String)) =
+            Sub(main, paper, messages)
+                For level As Integer = 1 To 3
+                    Dim ex As New Example(New Subject(CStr(id), False, Algebra2()))
+                    ex.complexity = level
+                    Dim text As String = ex.generate()
+                    Assert.Matches(form, text)
+                    main.Controls.Find("TextBox4", True)(0).Text = text
+                    main.PopulateSubjects()
+                    Dim topic As Subject = Nothing
+                    For Each subj As Subject In CType(main.Controls.Find("UserChoice1", True)(0), ComboBox).Items
+                        If subj.id = id Or subj.userScreen = New Subject(CStr(id), False, Nothing).userScreen Then topic = subj
+                    Next
+                    Assert.True(topic IsNot Nothing, id & " is not offered for " & text)
+                    topic.productInfo = Algebra2()
+                    Dim prob As New Problem(paper.FixInput(text, True, False), 2, topic)
+                    prob.solve()
+                    Assert.True(prob.success And prob.results.stepCount > 0, id & " did not solve " & text)
+                Next
+            End Sub
+        onPage.Invoke(Nothing, New Object() {body, Nothing})
     End Sub
 
     ''' <summary>

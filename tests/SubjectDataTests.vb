@@ -71,6 +71,9 @@ Public Class SubjectDataTests
                 titles.Add(subj.title, subj.id) ' titles are unique
             Next
         Next
+        ' The practice test chooser hides 704.
+        menu.practiceTest = True
+        Assert.Equal(4, menu.getSubjectsForChapter("Systems of Equations").Count)
     End Sub
 
     ''' <summary>
@@ -93,6 +96,11 @@ Public Class SubjectDataTests
     <InlineData("2<E>x<e>=8", "Solve the equation|Convert to logarithmic form")>
     <InlineData("<M>1,2:3,4<m>", "Find the determinant|Find the inverse matrix|Find the reduced row echelon form|Find the transpose")>
     <InlineData("x<E>2<e>+y<E>2<e>=25", "Solve the equation|Find the intercepts|Identify the conic section")>
+    <InlineData("y=x<E>2<e>+2x+1", "Solve the equation|Find the intercepts|Identify the conic section")>
+    <InlineData("2x+3y=6", "Solve the equation|Find the intercepts")>
+    <InlineData("y<E>2<e>-5y+6=0", "Solve the equation|Solve by completing the square|Find the intercepts|Solve using the quadratic formula|Solve by factoring")>
+    <InlineData("<R>18<r>", "Simplify|Write with a rational exponent")>
+    <InlineData("<F>(x<E>2<e>-5x+6)/2<f>", "Divide using long division|Find the domain|Simplify")>
     Public Sub TopicBoxOffersTheTopicsThatFitTheTypedProblem(ByVal typed As String, ByVal topics As String)
         Dim menu As New ChapterMenu(Algebra2(), False)
         menu.probIn = typed

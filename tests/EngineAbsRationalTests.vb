@@ -1,0 +1,63 @@
+Imports algebra2Solved06
+
+''' <summary>
+''' The chapters "Absolute Value and Radical Expressions" and "Rational Expressions and Equations"
+''' through Problem, as the page's Answer button runs a topic, and the string rules they rest on.
+''' </summary>
+<Collection("SolveTests")>
+Public Class EngineAbsRationalTests
+
+    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
+        Dim subj As New Subject(id, False, Nothing)
+        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
+        Dim prob As New Problem(typed, 2, subj)
+        prob.solve()
+        Return prob
+    End Function
+
+    ''' <summary>
+    ''' The final answer of each topic of the two chapters (text as the page passes it).
+    ''' </summary>
+    <Theory>
+    <InlineData("204", "2+|2-3|", "3")>
+    <InlineData("204", "|4-2|", "2")>
+    <InlineData("204", "-|-12-4|+3", "-13")>
+    <InlineData("107", "|2x+4|+x=6", "x=<F>2/3<f>,-10")>
+    <InlineData("205", "<R>32<r>", "4<R>2<r>")>
+    <InlineData("110", "<R>x+3<r>=5", "x=22")>
+    <InlineData("207", "<F>(4b-6)/(2b)<f>", "<F>2b-3/b<f>")>
+    <InlineData("221", "<F>2/(x-2)<f>+<F>4/(x+1)<f>", "<F>6(x-1)/(x-2)(x+1)<f>")>
+    <InlineData("111", "<F>9/(c+7)<f>=-<F>8/4<f>", "c=-<F>23/2<f>")>
+    <InlineData("201", "<F>(9y<E>2<e>+9y-18)/(y-7)<f>", "y$7<N>(-<Z>I<z>,7) U (7,<Z>I<z>)<n>")>
+    <InlineData("201", "<F>(6z-9)/(z)<f>", "z$0<N>(-<Z>I<z>,0) U (0,<Z>I<z>)<n>")>
+    Public Sub EachTopicGivesItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+
+    ''' <summary>
+    ''' An absolute value is a bracket: the factors after a number in front of it are kept
+    ''' (6|2x+6|/3 reduces to 2|2x+6|, ComplexFactorStr.getRemainingFactors) and its inside is
+    ''' simplified.
+    ''' </summary>
+    <Theory>
+    <InlineData("|x-3|", 1)>
+    <InlineData("+6|+2x+6|", 1)>
+    <InlineData("|(x+1)|+|x|", 2)>
+    <InlineData("(x+|x|)", 2)>
+    Public Sub AbsoluteValueIsABracket(ByVal txt As String, ByVal depth As Integer)
+        Assert.Equal(depth, New AlgStr(txt).parenDepth)
+    End Sub
+
+    ''' <summary>
+    ''' "$" (not equal) is the relation findDomain hands to SolutionSet ("x$+2").
+    ''' </summary>
+    <Fact>
+    Public Sub NotEqualIsARelation()
+        Dim eq As New EquationStr("x$+2")
+        Assert.Equal("$", eq.equal)
+        Assert.Equal("x", eq.leftSide.str)
+        Assert.Equal("+2", eq.rightSide.str)
+    End Sub
+End Class
