@@ -87,9 +87,9 @@ Partial Public Class ComplexExprOper
                 If Not fact.isRootFactor Then
                     simplifyInsideStep.startPoly = s & fact.beforeParen & fact.getOpenParenType
                     ' Powers are written between two carets ("^3^"). The numerator's closing text
-                    ' keeps the factor's power, the factors after it, and the unchanged
-                    ' denominator.
-                    simplifyInsideStep.endPoly = fact.getCloseParenType & "^" & fact.power.str & "^" & cExprTxt.numerator.getRemainingFactors(fact) & cExprTxt.numerator.getAfterFactors
+                    ' keeps the factor's power (or the "&" that closes a log), the factors after
+                    ' it, and the unchanged denominator.
+                    simplifyInsideStep.endPoly = fact.getCloseParenType & IIf(fact.afterParen.IndexOf("&") >= 0, fact.afterParen, "^" & fact.power.str & "^") & cExprTxt.numerator.getRemainingFactors(fact) & cExprTxt.numerator.getAfterFactors
                     If cExprTxt.isFraction Then simplifyInsideStep.endPoly &= "/" & cExprTxt.denominator.str
                     Dim forceOnlyDivide As Boolean 'only has effect if fact.insidParen.numberofTerms = 1
                     ' And binds tighter than Or, so this reads as (single term inside and a
@@ -136,7 +136,7 @@ Partial Public Class ComplexExprOper
                                 rootExpanded = True
                             End If
                         End If
-                        s = s & fact.getOpenParenType & inParenStep.last & fact.getCloseParenType
+                        s = s & fact.beforeParen & fact.getOpenParenType & inParenStep.last & fact.getCloseParenType & IIf(fact.afterParen.IndexOf("&") >= 0, fact.afterParen, "")
                         If fact.power.isNotOne And Not rootExpanded Then s &= "^" & fact.power.str & "^"
                         simplifyInsideStep.merge(inParenStep)
                     Else

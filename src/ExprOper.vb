@@ -116,7 +116,7 @@ Public Class ExprOper
     End Function
 
     Private Function complexOper() As ComplexExprOper
-        Return New ComplexExprOper(_initStr, probInfo, _dontMultiply, _divideIt, _forceToSingle, _noReduce, _dontFactor, _noReorder, _noExpand, _noDoubleTriple, _noMinimize, _hasMultipleTerms, _multiplyIt)
+        Return New ComplexExprOper(_initStr, probInfo, _dontMultiply And _noRational, _divideIt, _forceToSingle, _noReduce, _dontFactor, _noReorder, _noExpand, _noDoubleTriple, _noMinimize, _hasMultipleTerms, _multiplyIt)
     End Function
 
     Private Function simpleOper() As SimpleExprOper

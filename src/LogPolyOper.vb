@@ -315,9 +315,9 @@ Public Class LogPolyOper
             Dim base As String = baseOf(f)
             If base = "e" Then Continue For
             Dim ln As String = "@log" & ChrW(2) & "e" & ChrW(3)
-            Dim fr As String = MatrixOper.signed(MatrixOper.shown(front))
-            If fr = "+" Or fr = "-" Then fr &= "1"
-            terms(i) = fr & "*" & ln & "(" & f.insideParen.str & ")&/" & ln & "(+" & base & ")&"
+            Dim fr As String = MatrixOper.shown(front)
+            If fr = "" Or fr = "-" Then fr &= "1"
+            terms(i) = MatrixOper.signed(fr) & "*" & ln & "(" & f.insideParen.str & ")&/" & ln & "(+" & base & ")&"
             changed = True
         Next
         If changed Then sh.add(current, "Use the change of base formula, #log<S>b<s>(u)=ln(u)/ln(b)#, to write each logarithm with base #e#.", 1)

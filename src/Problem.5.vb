@@ -932,7 +932,7 @@ Partial Public Class Problem
         sh2 = New SimplePolyOper(prob, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorTrinomial(id)
         If sh2.last <> "" Then
             ' Successful
-            sh.merge(sh2)
+            mergeInside(sh, sh2)
         Else
             sh.merge(cannotFactor(""))
         End If
@@ -950,6 +950,26 @@ Partial Public Class Problem
         "The polynomial cannot be factored using the " & method & " method.  Try a different method, or if you aren't sure, choose 'Factor using any method.'", 1, "", "", False, False, False)
         Return sh
     End Function
+
+    ''' <summary>
+    ''' Merges the factoring steps of the inside of a front term's bracket (startPoly "3(", endPoly
+    ''' ")"). A step that is one product of bracketed factors keeps only its own brackets:
+    ''' "3(" &amp; "(3c+4)(c-2)" &amp; ")" is written 3(3c+4)(c-2), not 3((3c+4)(c-2)).
+    ''' </summary>
+    Private Sub mergeInside(ByVal sh As StepHolder, ByVal inside As StepHolder)
+        Dim first As Integer = sh.stepCount
+        sh.merge(inside)
+        If sh.startPoly = "" Or sh.endPoly = "" Then Return
+        For i As Integer = first To sh.stepCount - 1
+            Dim t As String = sh.stepTextUnformat(i)
+            If t.StartsWith(sh.startPoly) And t.EndsWith(sh.endPoly) And t.Length > sh.startPoly.Length + sh.endPoly.Length Then
+                Dim inner As String = New MathString(t.Substring(sh.startPoly.Length, t.Length - sh.startPoly.Length - sh.endPoly.Length)).replaceFrontPlus
+                If New PolyStr(inner).numberOfTerms = 1 And New ComplexFactorStr(inner).frontTerm.isOne And Not New ComplexExprStr(inner).isFraction Then
+                    sh.stepTextUnformat(i) = sh.startPoly.Substring(0, sh.startPoly.Length - 1) & inner
+                End If
+            End If
+        Next
+    End Sub
 
     Private Function factorGCF() As StepHolder
         Dim sh As New StepHolder(Nothing)
@@ -1008,7 +1028,7 @@ Partial Public Class Problem
         sh2 = New SimplePolyOper(prob, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorSumOfCubes(id)
         If sh2.last <> "" Then
             ' Successful
-            sh.merge(sh2)
+            mergeInside(sh, sh2)
         Else
             sh.merge(cannotFactor("sum of cubes"))
         End If
@@ -1057,7 +1077,7 @@ Partial Public Class Problem
         sh2 = New SimplePolyOper(prob, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorTrinomial(id)
         If sh2.last <> "" Then
             ' Successful
-            sh.merge(sh2)
+            mergeInside(sh, sh2)
         Else
             sh.merge(cannotFactor("perfect square trinomial"))
         End If
@@ -1104,7 +1124,7 @@ Partial Public Class Problem
         sh2 = New SimplePolyOper(prob, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorGrouping(id)
         If sh2.last <> "" Then
             ' Successful
-            sh.merge(sh2)
+            mergeInside(sh, sh2)
         Else
             sh.merge(cannotFactor("grouping"))
         End If

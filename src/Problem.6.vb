@@ -136,7 +136,7 @@ Partial Public Class Problem
 		Dim tempStep As StepHolder = New SimplePolyOper(factorThis, probInfo, False, False, False, False, False, False, False, False, False, False, False, False).factorDiffOfRoots(original)
 		' An empty result means the expression is not a difference of roots.
 		If tempStep.last <> "" Then
-			stepOut.merge(tempStep)
+			mergeInside(stepOut, tempStep)
 		Else
 			stepOut.merge(cannotFactor("difference of roots"))
 		End If

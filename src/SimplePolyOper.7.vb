@@ -212,7 +212,7 @@ Partial Public Class SimplePolyOper
           varAndPowBeforeC = varAndPowBeforeC & varPower
           ' The third term's power must halve to a whole number that matches the middle term's
           ' power for the same variable.
-          degOfVar2 = New ExprStr(New PolyOper(cPolyTxt.getExpr(2).numerator.getPower(varAndPowBeforeC, 1).str & "/2", probInfo).simplify.last)
+          degOfVar2 = New ExprStr(New PolyOper(cPolyTxt.getExpr(2).numerator.getPower(varPower, 1).str & "/2", probInfo).simplify.last)
           If degOfVar2.isFraction Then Exit Function
           If cPolyTxt.getExpr(1).numerator.getPower(varPower, 1).str <> degOfVar2.str Then Exit Function
           If Not degOfVar2.isOne Then varAndPowBeforeC = varAndPowBeforeC & "^" & degOfVar2.str & "^"

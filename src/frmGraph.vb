@@ -291,13 +291,18 @@ Partial Public Class frmGraph
     ''' <summary>
     ''' The entry as GraphEvaluate takes it. Terms without y on the left go over to the right, first:
     ''' GraphEvaluate reads the x terms of a conic from the right side, so x^2+y^2=9 is taken as
-    ''' y^2=-x^2+9 and drawn as the circle.
+    ''' y^2=-x^2+9 and drawn as the circle. A y side written on the right (x=(y+2)^2+2) changes
+    ''' places with the left, and polynomial sides are multiplied out with their like terms
+    ''' combined in descending order, as GraphEvaluate reads a conic's coefficients term by term:
+    ''' 9(x-9)^2+8(y-3)^2=9 is taken as 8y^2-48y+72=-9x^2+162x-720.
     ''' </summary>
     Private Function GraphString(ByVal text As String) As String
         Dim tagged As String = FixInput(text)
         Dim internal As String = New Problem("").addInitialPlusSigns(tagged)
         Dim eq As New EquationStr(internal)
         If eq.equal = "" Then Return tagged
+        Dim changed As Boolean = Not eq.leftSide.hasVariable("y") And eq.rightSide.hasVariable("y")
+        If changed Then eq = New EquationStr(eq.rightSide.str & eq.flipEqual & eq.leftSide.str)
         Dim yTerms As String = ""
         Dim moved As String = ""
         For Each term As ComplexExprStr In eq.leftSide.getExprAll
@@ -311,8 +316,17 @@ Partial Public Class frmGraph
                 moved &= "-" & term.str
             End If
         Next
-        If yTerms = "" Or moved = "" Then Return tagged
-        Return yTerms & eq.equal & moved & eq.rightSide.str
+        If yTerms = "" Then Return tagged
+        Dim rightSide As String = moved & eq.rightSide.str
+        If moved <> "" Then changed = True
+        If Regex.IsMatch(yTerms & rightSide, "^[0-9xy\+\-\^\(\)/\.]+$") Then
+            Dim simpler As String = New PolyOper(yTerms, New ProblemInfo).simplify().last
+            If simpler <> "" Then yTerms = simpler : changed = True
+            simpler = New PolyOper(rightSide, New ProblemInfo).simplify().last
+            If simpler <> "" Then rightSide = simpler : changed = True
+        End If
+        If Not changed Then Return tagged
+        Return yTerms & eq.equal & rightSide
     End Function
 
     ''' <summary>

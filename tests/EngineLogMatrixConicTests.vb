@@ -76,7 +76,20 @@ Public Class EngineLogMatrixConicTests
     <Theory>
     <InlineData("log<S>2<s>(8)", "3")>
     <InlineData("3log(x)+log(x)", "4log(x)")>
+    <InlineData("-2log(3z<E>2<e>x)", "-2log(3xz<E>2<e>)")>
     Public Sub SimplifyLogs(ByVal typed As String, ByVal expected As String)
         Assert.Equal(expected, Answer("1100", typed))
+    End Sub
+
+    ''' <summary>
+    ''' A log equation is solved, not read as a function value (the g of log(3)), and a power of
+    ''' 10 undoes a common log.
+    ''' </summary>
+    <Theory>
+    <InlineData("1102", "log(3)=b", "b=log(3)")>
+    <InlineData("1102", "log(x)+log(3)=4", "x=<F>10000/3<f>")>
+    <InlineData("1106", "log(a)=2", "a=100")>
+    Public Sub LogEquations(ByVal id As String, ByVal typed As String, ByVal expected As String)
+        Assert.StartsWith(expected, Answer(id, typed))
     End Sub
 End Class

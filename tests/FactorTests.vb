@@ -48,6 +48,14 @@ Public Class FactorTests
     End Sub
 
     ''' <summary>
+    ''' Each variable of the last term is halved on its own power: b^2^c^2^ gives bc.
+    ''' </summary>
+    <Fact>
+    Public Sub TrinomialWithTwoVariablesInTheLastTerm()
+        Assert.Equal("(a<E>3<e>+3bc)(a<E>3<e>+3bc)", Solve("217", "a<E>6<e>+6a<E>3<e>bc+9b<E>2<e>c<E>2<e>").results.answer)
+    End Sub
+
+    ''' <summary>
     ''' After the GCF is factored out, the difference is factored inside it; the formula steps of
     ''' the bare problem are not wrapped in the GCF.
     ''' </summary>
@@ -56,6 +64,21 @@ Public Class FactorTests
         Dim prob As Problem = Solve("220", "2x<E>2<e>-50")
         Assert.Contains("(x-5)(x+5)", prob.results.answer)
         Assert.DoesNotContain(Steps(prob), Function(s) s.Contains("=(a-b)(a+b)"))
+    End Sub
+
+    ''' <summary>
+    ''' A product factored inside the GCF's bracket keeps only its own brackets: 3(3c+4)(c-2), not
+    ''' 3((3c+4)(c-2)); a leading "+" of the product is not left between them.
+    ''' </summary>
+    <Theory>
+    <InlineData("216", "9c<E>2<e>-6c-24", "3(3c+4)(c-2)")>
+    <InlineData("215", "4c<E>3<e>-12c<E>2<e>+14c-42", "2(2c<E>2<e>+7)(c-3)")>
+    <InlineData("217", "2b<E>2<e>+8b+8", "2(b+2)(b+2)")>
+    <InlineData("220", "2x<E>2<e>-50", "2(x-5)(x+5)")>
+    Public Sub AProductInsideTheGCFKeepsOnlyItsOwnBrackets(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.Equal(answer, prob.results.answer)
+        Assert.DoesNotContain(Steps(prob), Function(s) s.Contains("(("))
     End Sub
 
     ''' <summary>

@@ -11,10 +11,6 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6.Support
 <Collection("SolveTests")>
 Public Class SolveTests
 
-    ' These answers wait for the string layer and engines under them (TermStr, PowStr, EquationStr,
-    ' EquationOper ...): they come out wrong today. Remove the Skip once those have landed.
-    Private Const Waits As String = "waits for the string layer under the engines"
-
     Private Shared Function Algebra2() As ProductName
         Return New ProductName(True) With {.isAlgebra2 = True}
     End Function
@@ -48,9 +44,9 @@ Public Class SolveTests
     <InlineData("1303", "<M>1,2:3,4<m>", "-2")>
     <InlineData("1001", "x<E>2<e>+y<E>2<e>=25", "center (0,0), radius 5")>
     <InlineData("107", "|2x-1|=5", "x=3,-2")>
-    <InlineData("100", "x<E>2<e>-5x+6=0", "x=3,2", Skip:=Waits)>
+    <InlineData("100", "x<E>2<e>-5x+6=0", "x=3,2")>
     <InlineData("303", "2x+3>7", "x>2")>
-    <InlineData("1500", "(2+3i)(1-i)", "5+i", Skip:=Waits)>
+    <InlineData("1500", "(2+3i)(1-i)", "5+i")>
     Public Sub EachChaptersTopicSolvesItsProblem(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
