@@ -1458,11 +1458,12 @@ Public Class ChapterMenu
                 ' x and y, or for a single variable that is x or y.
                 If eq.varList.Count = 2 And eq.hasVariable("x") And eq.hasVariable("y") Or eq.varList.Count = 1 And (eq.hasVariable("x") Or eq.hasVariable("y")) Then
                     cCategory &= ",xyequation"
-                    ' When there is no "y^2" (or y is the only variable), an "x^2" or "y^2" anywhere
-                    ' marks the equation quadratic and anything else marks it linear. For example,
+                    ' When there is no "y^2" (or y is the only variable), an "x^2" or "y^2" anywhere,
+                    ' or a square that multiplying out the brackets gives ("x(x+2)=3"), marks the
+                    ' equation quadratic and anything else marks it linear. For example,
                     ' "y=x^2+1" ends as "equation,yequals,xyequation,quadratic".
                     If eq.str.IndexOf("y^2") < 0 Or eq.varList.Count = 1 Then
-                        If eq.str.IndexOf("x^2") >= 0 Or eq.str.IndexOf("y^2") >= 0 Then
+                        If eq.str.IndexOf("x^2") >= 0 Or eq.str.IndexOf("y^2") >= 0 Or eq.str.IndexOf("(") >= 0 AndAlso Val(New ComplexFactorStr(eq.leftSide.str & "-(" & eq.rightSide.str & ")").order(If(eq.hasVariable("x"), "x", "y"))) = 2 Then
                             cCategory &= ",quadratic"
                         Else
                             cCategory &= ",linear"

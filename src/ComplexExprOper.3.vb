@@ -53,6 +53,13 @@ Partial Public Class ComplexExprOper
             ' Long division runs only when both sides have a variable. It is skipped when the
             ' numerator has a variable in an exponent but the denominator does not. Otherwise only
             ' the simplify steps are returned and the problem is not marked complete.
+            ' A divisor of one term (a number or a monomial) divides each term of the dividend, as
+            ' divideOutExpr does; long division is for divisors of two or more terms.
+            If polyss1.numberOfTerms > 1 And polyss2.numberOfTerms = 1 Then
+                _divideIt = True
+                stepH.merge(divideOutExpr)
+                Return stepH
+            End If
             If polyss1.hasVariable And polyss2.hasVariable And Not (polyss1.hasVarInExp And Not polyss2.hasVarInExp) Then
                 Dim var1 As String = polyss1.varListNoConstants(0)
                 Dim sortedStr As String

@@ -492,7 +492,8 @@ Partial Public Class ComplexExprOper
         If cExprTxt.numerator.factorCount > 0 And cExprTxt.isFraction Then
             'Only work to remove multiplied factors if there are
             'several factors or a factor raised to a power
-            If cExprTxt.numerator.factorCount >= 2 Or cExprTxt.numerator.getFactor(0).power.isNotOne Then
+            'or an imaginary front term, as 3i(1-i)
+            If cExprTxt.numerator.factorCount >= 2 Or cExprTxt.numerator.getFactor(0).power.isNotOne Or cExprTxt.numerator.frontTerm.hasImag Then
 
                 'Remove all the multiplied factors in the numerator
                 'but not the denominator
@@ -504,7 +505,7 @@ Partial Public Class ComplexExprOper
                     End If
 
                     If cExprTxt.numerator.factorCount < 2 And _
-                                Not cExprTxt.numerator.getFactor(0).power.isNotOne Then
+                                Not cExprTxt.numerator.getFactor(0).power.isNotOne And Not (cExprTxt.numerator.frontTerm.hasImag And cExprTxt.numerator.factorCount = 1) Then
                         Exit Do
                     End If
 
@@ -631,7 +632,7 @@ Partial Public Class ComplexExprOper
 
             If shB.last = "" Then
                 'no step added
-            ElseIf shB.last(0) = "-" Or shB.last(0) = "+" Then
+            ElseIf shB.last.Chars(0) = "-" Or shB.last.Chars(0) = "+" Then
                 ' When the factored numerator already starts with a sign, a "*" or "{" operator is
                 ' kept in front. Any other operator is dropped because the sign takes its place.
                 If cExprTxt.oper = "*" Or cExprTxt.oper = "{" Then
@@ -649,7 +650,7 @@ Partial Public Class ComplexExprOper
             If shB.last <> "" Then
 
                 'shB should only be one term.  
-                If shB.last(0) = "*" And sh.startPoly = "*" Then
+                If shB.last.Chars(0) = "*" And sh.startPoly = "*" Then
                     sh.startPoly = ""
                 End If
 

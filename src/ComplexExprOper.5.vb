@@ -645,6 +645,8 @@ Partial Public Class ComplexExprOper
             newMath2.changeDetailLevelLastStep(2, "Simplify the expression.")
             newMath2.changeDetailLevelLastStep(1, rationalExpo)
             hold.merge(newMath2)
+            ' The later steps of simplifyExpr work on the rationalized expression.
+            cExprTxt = New ComplexExprStr(hold.last)
 
         End If
 

@@ -95,7 +95,7 @@ Private Function reduceOnce() As StepHolder
      ' The factorWasMatched check means only the first matching numerator/denominator pair in a
      ' pass is canceled. Later matches are copied through unchanged and are left for the next
      ' call.
-     If numerFactor.insideParen.isEquivalentTo(denomFactor.insideParen) And Not factorWasMatched Then
+     If numerFactor.insideParen.isEquivalentTo(denomFactor.insideParen) And numerFactor.beforeParen = denomFactor.beforeParen And numerFactor.isAbsFactor = denomFactor.isAbsFactor And Not factorWasMatched Then
       factorWasMatched = True
       pow2 = numerFactor.power
       pow1 = denomFactor.power

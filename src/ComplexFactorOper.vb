@@ -1236,14 +1236,14 @@ Public Class ComplexFactorOper
     ''' <summary>
     ''' Unwraps a single-term factor with nested parentheses only when the front term is 1, the
     ''' power is 1, the term is not negative and has no fraction, so no sign or exponent has to
-    ''' move.
+    ''' move. A root keeps its radical sign.
     ''' </summary>
     Private Function removeExtraParenOnce() As StepHolder
         Dim tempholder As New StepHolder(Nothing)
         Dim tempPoly As String
         Dim changeMade As Boolean
         For Each factor As FactorStr In cFactTxt.getFactors
-            If factor.insideParen.hasParen And factor.insideParen.numberOfTerms = 1 And Not factor.power.isNotOne And Not factor.insideParen.getExpr(0).isNegative And cFactTxt.frontTerm.isOne And Not factor.insideParen.hasFraction Then
+            If factor.insideParen.hasParen And factor.insideParen.numberOfTerms = 1 And Not factor.power.isNotOne And Not factor.insideParen.getExpr(0).isNegative And cFactTxt.frontTerm.isOne And Not factor.insideParen.hasFraction And Not factor.isRootFactor Then
                 tempPoly &= factor.insideParen.initStr.replaceFrontPlus
                 changeMade = True
             Else

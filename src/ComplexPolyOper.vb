@@ -796,10 +796,13 @@ Public Class ComplexPolyOper
             poly = cPolyTxt.str
             For Each expr As ComplexExprStr In cPolyTxt.getExprAll
                 For Each fact As FactorStr In expr.numerator.getFactors
+                    ' A number in brackets such as (+12) is left alone: its inside "+1" of (+1) would
+                    ' also be replaced inside other numbers.
                     If fact.isTrigFactor = False And _
                     fact.isRootFactor = False And _
                     fact.isLogFactor = False And _
-                    fact.isSpecialFactor = False Then
+                    fact.isSpecialFactor = False And _
+                    fact.insideParen.hasVariable Then
                         letterStr = Nothing
                         Do
                             ' Chr(78) is "N". Letters are taken from N upward, skipping any
@@ -2008,6 +2011,8 @@ Public Class ComplexPolyOper
                     c1 = New ComplexFactorStr(newRational.last)
                     openParen = c1.getFactor(0).getOpenParenType()
                     closeParen = c1.getFactor(0).getCloseParenType()
+                    ' A plain LCD (a number or a single term) has no bracket of its own.
+                    If openParen = "" Then openParen = "(" : closeParen = ")"
                     For Each se As ComplexExprStr In cPolyTxt.getExprAll
                         If se.denominator.str <> "" Then
                             ' Dividing the LCD by this denominator gives the factor the term
@@ -2071,10 +2076,10 @@ Public Class ComplexPolyOper
                     For Each exp As ComplexExprStr In cPolyTxt.getExprAll
                         ' Each numerator is shown inside the LCD's bracket type and followed by
                         ' "/LCD". Later terms appear in their multiplied form.
-                        newExprStep.endPoly = c1.getFactor(0).getCloseParenType & _
+                        newExprStep.endPoly = closeParen & _
                         "/" & c1.str
                         newExprStep.startPoly = expStep & exp.oper & _
-                        c1.getFactor(0).getOpenParenType
+                        openParen
                         For Each expa As ComplexExprStr In cPolyTxt.getExprAll
                             If expa.id > exp.id Then newExprStep.endPoly &= _
                                 newExpr(expa.id)
@@ -2142,7 +2147,7 @@ Public Class ComplexPolyOper
 
         Dim simpStep As String
         Dim workPart As String
-        Dim ht As New Hashtable
+        Dim ht As New System.Collections.Specialized.OrderedDictionary
         Dim lcd As String
         Dim foundVar As Boolean
         Dim lanCD As String
@@ -2167,7 +2172,7 @@ Public Class ComplexPolyOper
                             ht(str) = fact.power.insideParen.str
                             foundVar = True
                             ' Leave the key loop straight after writing ht(str). Assigning through
-                            ' the Hashtable indexer while enumerating its Keys invalidates the
+                            ' the dictionary indexer while enumerating its Keys invalidates the
                             ' enumerator, so one more MoveNext would throw
                             ' InvalidOperationException.
                             Exit For
@@ -2202,8 +2207,7 @@ Public Class ComplexPolyOper
             closeType = "]"
         End If
 
-        ' The order of factors in the LCD follows Hashtable enumeration, which need not match the
-        ' order the denominators appear in.
+        ' The factors of the LCD come in the order the denominators give them.
         For Each poly3 As PolyStr In ht.Keys
             workPart &= openType & poly3.str & closeType & "^" & ht(poly3) & "^"
         Next

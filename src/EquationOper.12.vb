@@ -5,7 +5,7 @@ Partial Public Class EquationOper
         Dim stepHolder3 As New StepHolder
         Dim oneStep, holder, detLvlTwo, intervalSigns, sign, tmp, tmpMine, tmpMeasure, final, newEqual, arbitrary, oper As String
         Dim negOrPos As Boolean
-        Dim i As Integer
+        Dim i, kept As Integer
         ' Maps each boundary value's decimal text to its display form. The decimal text is what
         ' sorting and lookups use.
         Dim dict As New Hashtable
@@ -163,6 +163,7 @@ Partial Public Class EquationOper
                     intervalSigns = intervalSigns & "<N>" & tmpMeasure & " makes the expression <C><I>" & System.Drawing.Color.FromArgb(3, 33, 138).ToArgb & "<i>" & sign & "<c><n>"
                 End If
                 oper &= holder
+                If holder <> "" Then kept += 1
             Loop
         End If
 
@@ -203,7 +204,22 @@ Partial Public Class EquationOper
         End If
 
         ' Removes all spaces, including the one after ">=", then re-spaces only the joining words.
-        oper = oper.Replace(" ", "").Replace("or", " or ").Replace("and", " and ")
+        oper = oper.Replace(" ", "").Replace("or", " or ").Replace("and", " and ").Replace("NoSolution", "No Solution")
+        ' With the end points included, every interval kept is the whole line, and none kept leaves
+        ' only the values that make the expression 0 (the roots of a squared factor).
+        If InStr(equalIn, "=") > 0 And domain.Count = 0 Then
+            If kept = listOfSol.Count + 1 Then
+                oper = "All Real Numbers"
+                detLvlTwo = "The intervals together with their end points cover every real number."
+            ElseIf kept = 0 Then
+                oper = var & "="
+                For Each key As String In listOfSol
+                    oper &= dict(key) & ","
+                Next
+                oper = oper.TrimEnd(","c)
+                detLvlTwo = "No interval makes the inequality true, so only the values that make the expression #0# are solutions."
+            End If
+        End If
         stepHolder3.add(oper, detLvlTwo, 1, "", "", False, False, False)
 
         arbitrary = "  In this expression, #" & var & "$"
@@ -373,14 +389,14 @@ Partial Public Class EquationOper
                     End If
                 End If
 
-                ' For "<=" or ">=", checkEqual always adds a step here.
-                If cEqTxt.equal.IndexOf("=") >= 0 Then
+                ' For "<=" or ">=" not already true, checkEqual adds a step here.
+                If cEqTxt.equal.IndexOf("=") >= 0 And Not stepHolder.problemComplete Then
                     stepHolder.merge(Me.checkEqual(tmpLeft, tmpRight))
                 End If
 
                 tmp = cEqTxt.flipEqual()
                 ' For strict inequalities this is reached only when the comparison above failed.
-                If stepHolder.last = "" Then
+                If Not stepHolder.problemComplete Then
                     stepHolder.add("No Solution", "Since #" & cEqTxt.leftSide.str & tmp & cEqTxt.rightSide.str & "#, there are no solutions.", 1, "", "", False, False, False)
                     stepHolder.problemComplete = True
                 End If

@@ -45,9 +45,10 @@ Partial Public Class EquationOper
         Dim cEqTxtCopy As New EquationStr(cEqTxt.str)
 
 
-        ' Runs only for an equation in exactly x and y; any other input returns an empty
-        ' StepHolder.
-        If cEqTxt.varListNoConstants.Count = 2 And cEqTxt.hasVariable("x") And cEqTxt.hasVariable("y") Then
+        ' Runs only for an equation in x and y, or in one of them (a horizontal or vertical line);
+        ' any other input returns an empty StepHolder.
+        If (cEqTxt.varListNoConstants.Count = 2 And cEqTxt.hasVariable("x") And cEqTxt.hasVariable("y")) Or _
+            (cEqTxt.varListNoConstants.Count = 1 And (cEqTxt.hasVariable("x") Or cEqTxt.hasVariable("y"))) Then
             Dim oppEq As String = cEqTxt.evaluate("y", "0")
             Dim stepExp As String = "To find the " & "x-intercept, substitute in #0# for #y# and solve for #x#."
             oppSt.add(oppEq, stepExp, 1)
@@ -73,6 +74,9 @@ Partial Public Class EquationOper
 
 
             stepExp = "These are the x and y intercepts of the equation #" & fullEq.str & "#."
+            ' An equation already solved (y=5 with x=0) gives no solve steps: it is its own answer.
+            If oppMult.last = "" Then oppMult.add(oppEq, "Solve the equation.", 1)
+            If oppMult2.last = "" Then oppMult2.add(calEq2, "Solve the equation.", 1)
             Dim oppMult2b As String = New MathString(oppMult.last).replaceFrontPlus
             Dim oppMult3 As String = New MathString(oppMult2.last).replaceFrontPlus
             ' Any "i" in a solver's last step is read as a non-real result, and that intercept is

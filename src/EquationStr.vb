@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Holds an equation or inequality "left REL right" as a string (REL is "=", "&lt;", "&gt;",
-''' "&lt;=" or "&gt;="). Text without a relation is accepted; its right side is then empty.
+''' "&lt;=" or "&gt;="). Text without a relation is accepted; it is then all right side (findDomain
+''' reads the pieces of "x=2,-2" so: "-2" has an empty left side and the value on the right).
 ''' </summary>
 Public Class EquationStr : Inherits AlgStr
 
@@ -22,7 +23,7 @@ Public Class EquationStr : Inherits AlgStr
         Get
             Dim relLength As Integer
             Dim pos As Integer = findRelation(str, 0, relLength)
-            If pos < 0 Then Return New ComplexPolyStr(str)
+            If pos < 0 Then Return New ComplexPolyStr("")
             Return New ComplexPolyStr(str.Substring(0, pos))
         End Get
     End Property
@@ -34,7 +35,7 @@ Public Class EquationStr : Inherits AlgStr
         Get
             Dim relLength As Integer
             Dim pos As Integer = findRelation(str, 0, relLength)
-            If pos < 0 Then Return New ComplexPolyStr("")
+            If pos < 0 Then Return New ComplexPolyStr(str)
             Return New ComplexPolyStr(str.Substring(pos + relLength))
         End Get
     End Property

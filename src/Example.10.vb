@@ -114,7 +114,7 @@ Partial Public Class Example
         formats.Add("Ai^-B^j^C^")               '53
         formats.Add("A/(i^B^j^C^)")             '54
         '55-59: compound inequalities, "%" is the inequality sign
-        formats.Add("A%i%B")                    '55
+        formats.Add("A%i+B%C")                  '55
         formats.Add("A%Ci%B")                   '56
         formats.Add("A%Bi+C%D")                 '57
         formats.Add("A%Bi/C+D%E")               '58

@@ -268,6 +268,11 @@ Partial Public Class Example
 
         If getRandBool() Then
             extraTerm = createTermNew(New TermStr("A"), 0)
+            ' A constant names no variable: the list is narrowed to one drawn variable, so the
+            ' terms generated later share it.
+            Dim oneVar As String = getVar()
+            vars.Clear()
+            vars.Add(oneVar)
         Else
             extraTerm = createTermNew(New TermStr("Ai"), 0)
             ' In this branch the variable list is narrowed to the variable of extraTerm, so terms
@@ -813,6 +818,9 @@ Partial Public Class Example
         ElseIf intEq = 4 Then
             strPoly = strPoly.Replace("%", "<=")
         End If
+        ' A lone variable in the middle ("2<x<5", from a coefficient of 1) is already solved, so
+        ' another is drawn.
+        If System.Text.RegularExpressions.Regex.IsMatch(strPoly, "[<>]=?\+?[a-z][<>]") Then Return intervalIneq()
 
         Return strPoly
 

@@ -646,10 +646,11 @@ Partial Public Class Example
             End If
         Next
 
-        ' getCoefNew shortens ±1 to a bare sign. Where that sign lands before "/" or ")", the 1 is
-        ' restored. Signs right after "/" are removed, so denominators carry no sign.
+        ' getCoefNew shortens ±1 to a bare sign. Where that sign lands before "/" or ")" or at the
+        ' end, the 1 is restored. Signs right after "/" are removed, so denominators carry no sign.
         curExpr = newFormat.Replace("/-", "/").Replace("/+", "/").Replace("-/", "-1/").Replace("+/", "+1/")
         curExpr = curExpr.Replace("-)", "-1)").Replace("+)", "+1)") '-1s added before terms
+        If curExpr.EndsWith("-") Or curExpr.EndsWith("+") Then curExpr &= "1"
         curExpr = curExpr.Replace("~+", "~")
         curExpr = curExpr.Replace("++", "+").Replace("+-", "-").Replace("-+", "-").Replace("--", "+")
         'eg coefficient can be 1x to 1x and we are not prepredto show exponents and the coefficeint need to be taken out. Simplify

@@ -49,6 +49,11 @@ Public Class ExprOper
         ' An absolute value of a number (or a complex number) is evaluated (|2-3| is 1).
         If New ExprStr(_initStr).hasABS AndAlso New ComplexAbsExprStr(_initStr).insideAbs.str <> "" AndAlso Not New ComplexAbsExprStr(_initStr).insideAbs.hasVariableNoConst Then Return update(New ComplexAbsExprOper(_initStr, probInfo).simplify)
         If isComplex() Then Return update(complexOper.simplify)
+        ' Text of several terms (a sum, not a product) is not one expression: it is simplified as a
+        ' polynomial.
+        For Each term As ExprStr In New PolyStr(_initStr).getExprAll
+            If term.id > 0 And (term.oper = "+" Or term.oper = "-") Then Return update(New PolyOper(_initStr, probInfo).simplify)
+        Next
         ' A number raised to a single log (10^log(x)^ is x) is simplified even where exponents are
         ' not expanded: SimpleExprOper reads a^log_a(b) only while it removes exponents.
         Dim ex As New ExprStr(_initStr)
@@ -103,11 +108,12 @@ Public Class ExprOper
 
     ''' <summary>
     ''' Problem.convertToRadical hands over the whole problem: text of several terms ("2c*-c",
-    ''' "2x^3*x^3+x^3/(-3x^3)") is simplified as a polynomial, as PolyOper does it.
+    ''' "2x^3*x^3+x^3/(-3x^3)") is simplified as a polynomial, as PolyOper does it, and so is a
+    ''' complex term, whose brackets ("(2x^2)^3" gives "(8x^6)") PolyOper removes at the end.
     ''' </summary>
     Public Function convertToRadical() As StepHolder
         If New PolyStr(_initStr).numberOfTerms > 1 Then Return update(New PolyOper(_initStr, probInfo).simplify)
-        If isComplex() Then Return update(complexOper.convertToRadical)
+        If isComplex() Then Return update(New PolyOper(_initStr, probInfo).simplify)
         Return update(simpleOper.convertToRadical)
     End Function
 
@@ -115,6 +121,11 @@ Public Class ExprOper
         Return New ExprStr(_initStr).isComplex
     End Function
 
+    ''' <summary>
+    ''' ComplexExprOper has one flag, noMultiply, for multiplying out and for rationalizing. The
+    ''' per-term passes of ComplexPolyOper always say dontMultiply, so rationalizing (3/~2 is
+    ''' 3~2/2) is switched off only when noRational says so too.
+    ''' </summary>
     Private Function complexOper() As ComplexExprOper
         Return New ComplexExprOper(_initStr, probInfo, _dontMultiply And _noRational, _divideIt, _forceToSingle, _noReduce, _dontFactor, _noReorder, _noExpand, _noDoubleTriple, _noMinimize, _hasMultipleTerms, _multiplyIt)
     End Function

@@ -35,6 +35,23 @@ Public Class MultiInequalityOper
             answer.merge(solvePart(txt))
         Else
             answer.merge(solveTwoSided(mi))
+            ' An interval already solved for its variable is given in interval notation, with the
+            ' smaller value first.
+            If start And answer.stepCount = 0 Then
+                Dim l As String = New MathString(mi.leftside.str).replaceFrontPlus, r As String = New MathString(mi.rightSide.str).replaceFrontPlus
+                Dim r1 As String = mi.equal1, r2 As String = mi.equal2
+                If r1.StartsWith(">") Then
+                    Dim t As String = l
+                    l = r : r = t
+                    t = r1
+                    r1 = EquationStr.mirrorRelation(r2) : r2 = EquationStr.mirrorRelation(t)
+                End If
+                Dim interval As String = If(r1 = "<=", "[", "(") & l & "," & r & If(r2 = "<=", "]", ")")
+                answer.add(l & r1 & New MathString(mi.center.str).replaceFrontPlus & r2 & r & "<N>" & interval & "<n>", "The inequality is already solved.  In interval notation the solution is #" & interval & "#.", 1)
+                answer.graphInput = l & r1 & New MathString(mi.center.str).replaceFrontPlus & r2 & r
+                answer.graphExpl = "The solution set #" & answer.graphInput & "#."
+                Return answer
+            End If
         End If
         If start Then setGraph(answer)
         Return answer
@@ -95,8 +112,9 @@ Public Class MultiInequalityOper
         Dim var As String = _var
         If var = "" And mi.center.varListNoConstants.Count > 0 Then var = CStr(mi.center.varListNoConstants(0))
         Dim sidesConstant As Boolean = Not New ComplexPolyStr(left).hasVariableNoConst And Not New ComplexPolyStr(right).hasVariableNoConst
-        ' Already solved: nothing to do (an empty interval such as 2<x<-3 is still checked below).
-        If sidesConstant And New MathString(center).replaceFrontPlus = var AndAlso EquationSystemOper.numValue(left) < EquationSystemOper.numValue(right) Then Return answer
+        ' Already solved: nothing to do (an empty interval such as 2<x<-3 or -3>x>2 is still checked
+        ' below).
+        If sidesConstant And New MathString(center).replaceFrontPlus = var AndAlso EquationSystemOper.numValue(left) * If(rel1.StartsWith(">"), -1, 1) < EquationSystemOper.numValue(right) * If(rel1.StartsWith(">"), -1, 1) Then Return answer
 
         Dim d As Double = EquationSystemOper.numValue(New ComplexPolyStr(center).evaluate(var, "+0", False))
         Dim c As Double = EquationSystemOper.numValue(New ComplexPolyStr(center).evaluate(var, "+1", False)) - d
@@ -150,6 +168,8 @@ Public Class MultiInequalityOper
         If rel1.StartsWith(">") Then lv = -lv : rv = -rv
         If Not Double.IsNaN(lv) And Not Double.IsNaN(rv) AndAlso (lv > rv Or (lv = rv And (rel1.IndexOf("=") < 0 Or rel2.IndexOf("=") < 0))) Then
             answer.add("No Solution", "No number lies between #" & New MathString(left).replaceFrontPlus & "# and #" & New MathString(right).replaceFrontPlus & "# in that order, so there is no solution.", 1)
+        ElseIf Not Double.IsNaN(lv) And lv = rv Then
+            answer.add(var & "=" & left, "Both bounds are #" & left & "# and both include it, so #" & var & "# can only be #" & left & "#.", 1)
         ElseIf answer.last <> left & rel1 & var & rel2 & right Then
             answer.add(left & rel1 & var & rel2 & right, "The solution of the compound inequality.", 1)
         End If

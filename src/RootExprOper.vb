@@ -37,12 +37,12 @@ Public Class RootExprOper
         Return retObj
     End Function
     ''' <summary>
-    ''' A term written after the radical, other than an exponent, is moved in front of it and the
-    ''' result simplified.
+    ''' A term written after the radical, other than an exponent or a denominator, is moved in
+    ''' front of it and the result simplified.
     ''' </summary>
     Function cleanAfterRoot() As StepHolder
         Dim retObj As New StepHolder
-        If cRootTxt.afterRoot <> "" And Not cRootTxt.afterRoot.StartsWith("^") Then
+        If cRootTxt.afterRoot <> "" And Not cRootTxt.afterRoot.StartsWith("^") And Not cRootTxt.afterRoot.StartsWith("/") Then
             Dim fixedEq As String
             If cRootTxt.beforeRoot <> "" Then
                 fixedEq = cRootTxt.beforeRoot & "*" & cRootTxt.afterRoot
@@ -188,6 +188,35 @@ Public Class RootExprOper
 
     Public Function convertToExp() As StepHolder Implements IOperations.convertToExp
         Dim retObj As New StepHolder
+        ' Several radical terms (the examples of difficulty 3 make them) are simplified together as
+        ' a polynomial, and then each radical term is converted on its own.
+        Dim terms As New ArrayList
+        For Each term As ExprStr In New PolyStr(cRootTxt.initStr.str).getExprAll
+            terms.Add(New MathString(term.str).addplus)
+        Next
+        If terms.Count > 1 Then
+            retObj.merge(New PolyOper(cRootTxt.initStr.str, probInfo).simplify)
+            If retObj.last <> "" Then
+                terms.Clear()
+                For Each term As ExprStr In New PolyStr(retObj.last).getExprAll
+                    terms.Add(New MathString(term.str).addplus)
+                Next
+            End If
+            For k As Integer = 0 To terms.Count - 1
+                If New ExprStr(CStr(terms(k))).hasRoot Then
+                    Dim termSteps As StepHolder = New RootExprOper(CStr(terms(k)), probInfo, _noRational, _noMultiply, _forceReduce).convertToExp
+                    If termSteps.last <> "" Then
+                        retObj.startPoly = String.Join("", CType(terms.GetRange(0, k).ToArray(GetType(String)), String()))
+                        retObj.endPoly = String.Join("", CType(terms.GetRange(k + 1, terms.Count - k - 1).ToArray(GetType(String)), String()))
+                        retObj.merge(termSteps)
+                        terms(k) = New MathString(termSteps.last).addplus
+                    End If
+                End If
+            Next
+            retObj.startPoly = ""
+            retObj.endPoly = ""
+            Return retObj
+        End If
         retObj.merge(simplify)
         retObj.startPoly = cRootTxt.beforeRoot
         retObj.endPoly = cRootTxt.afterRoot

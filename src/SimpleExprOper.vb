@@ -1345,7 +1345,7 @@ Public Class SimpleExprOper
                         R.add(str5, "Since the #" & tNum & "# and #" & tDen & "# have the same exponent, they can be combined.")
                     End If
 
-                Else
+                ElseIf cExprTxt.numerator.value.numOnly = cExprTxt.denominator.value.numOnly Then
                     R.startPoly = ""
                     R.endPoly = ""
 
@@ -1502,14 +1502,14 @@ Public Class SimpleExprOper
                 End If
 
                 Return R
-            Else
+            ElseIf cExprTxt.numerator.value.numOnly = cExprTxt.denominator.value.numOnly Then
                 R.startPoly = ""
                 R.endPoly = ""
 
                 Dim varPower As String
-                ' Different exponents: varPower is the numerator exponent minus the denominator
-                ' exponent. A negative varPower moves the base down with -varPower, e.g. 2^3/2^5
-                ' gives 1/2^(2). A positive one keeps it on top, e.g. 2^5/2^3 gives 2^(2).
+                ' Different exponents on the same base: varPower is the numerator exponent minus the
+                ' denominator exponent. A negative varPower moves the base down with -varPower, e.g.
+                ' 2^3/2^5 gives 1/2^(2). A positive one keeps it on top, e.g. 2^5/2^3 gives 2^(2).
                 varPower = New PolyOper(cExprTxt.numerator.value.power().str & "-" & cExprTxt.denominator.value.power().str, probInfo).simplify.last
                 '----if the variables match then add the exponents subtract values after.
                 If Not New ExprStr(varPower).isZero Then
@@ -2252,9 +2252,9 @@ Public Class SimpleExprOper
             tPow.initStr.hasExponent() Then
 
                 ' Symbolic, multi-term, fractional or nested exponents are simplified step by step
-                ' inside base^...^.
+                ' inside base^...^, with the term's variables after it.
                 R.startPoly = tStr & "^"
-                R.endPoly = "^"
+                R.endPoly = "^" & inTerm.vars
                 If tPow.insideParen.numberOfTerms > 1 Then
                     'if more than one term add parentheses
                     R.startPoly &= "("
@@ -2370,7 +2370,7 @@ Public Class SimpleExprOper
                                 If probInfo.canConvertNumberToRadical OrElse _convertToRadical Then
                                     tS3 = "+(" & New ExprStr(inTerm.value.numOnly).absNoSign & ")^" & compExpr.numerator.str & "^"
                                     R.startPoly = inTerm.oper & "~;" & compExpr.denominator.str & ";("
-                                    R.endPoly = ")~"
+                                    R.endPoly = ")~" & inTerm.vars
                                     R.add(tS3, "An expression with a fractional exponent can be written as a radical with an index equal to the denominator of the exponent.")
                                     R.merge(New PolyOper(tS3, probInfo).simplify)
                                     Return R

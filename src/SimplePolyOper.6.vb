@@ -301,6 +301,8 @@ Partial Public Class SimplePolyOper
             ' Term 0 is taken as the leading term and the last term as the constant, so the terms
             ' must already be in descending order.
             q = New ExprStr(cPolyTxt.getExpr(0).getExprExceptVar(possibleRoot)).absNoSign
+            ' A leading coefficient of 1 comes back as a bare sign, which absNoSign leaves empty.
+            If q = "" Then q = "1"
             e2 = cPolyTxt.getExpr(cPolyTxt.numberOfTerms - 1)
             If e2.hasVariable(possibleRoot) = False Then
                 p = e2.absNoSign

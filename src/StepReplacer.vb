@@ -32,11 +32,12 @@ Public Class StepReplacer
     ''' Chr(8) to Chr(13): SimpleExprOper.arrangeExprOnce puts them at the end of a term and
     ''' SimplePolyOper.arrangePoly leaves their polynomial in its order. The others are
     ''' characters whose codes (Asc, code page 1252, as arrangeExprOnce sorts) come after "z", so
-    ''' that 5x with a radical stays written x first.
+    ''' that 5x with a radical stays written x first, and rise in the order they are handed out, so
+    ''' that factors replaced in turn keep their order.
     ''' </summary>
     Public Const TRIG_SUB_VARS As String = ChrW(8) & ChrW(9) & ChrW(10) & ChrW(11) & ChrW(12) & ChrW(13)
     Public Const ROOT_SUB_VARS As String = ChrW(&H81) & ChrW(&H8D) & ChrW(&H8F)
-    Public Const OTHER_SUB_VARS As String = ChrW(&H90) & ChrW(&H9D) & ChrW(127)
+    Public Const OTHER_SUB_VARS As String = ChrW(127) & ChrW(&H90) & ChrW(&H9D)
     Private Const TRIG_CODES As String = ",sin,cos,tan,cot,sec,csc,asi,aco,ata,act,ase,acs,sih,coh,tah,cth,seh,csh,cis,"
     ''' <summary>
     ''' Every text replaced so far and p3: their letters are not used as placeholders.
@@ -115,15 +116,19 @@ Public Class StepReplacer
 
     ''' <summary>
     ''' txt with each function group "@...&amp;", radical "~...~" and absolute value "|...|" (and
-    ''' with p1 each bracket group holding a variable) replaced by its placeholder. A trig function
+    ''' with p1 each bracket group holding a variable other than the constants i and e, so
+    ''' that a complex number such as (-2+4i) stays as it is) replaced by its placeholder. A trig function
     ''' leaves its power on the placeholder: "@sin^2^(x)&amp;" gives "P^2^" with P standing for
     ''' "@sin(x)&amp;", the form StepHolder.replaceVar puts back. With p2 or p4 only trig functions
-    ''' are replaced. The same text always gets the same placeholder.
+    ''' are replaced. The same text always gets the same placeholder. A function group that is not
+    ''' a trig function stays in an exponent, with its parts replaced, so that b to the power
+    ''' log_b(u) can still be worked out.
     ''' </summary>
     Private Function replaceOut(ByVal txt As String) As String
         Dim outStr As New System.Text.StringBuilder
         Dim i, j As Integer
         Dim group, code, pow, name As String
+        Dim inExp As Boolean
         _exclude &= txt & _p3
         i = 0
         While i < txt.Length
@@ -131,6 +136,8 @@ Public Class StepReplacer
             pow = ""
             j = -1
             Select Case txt.Chars(i)
+                Case "^"c
+                    inExp = Not inExp
                 Case "@"c
                     j = closeOf(txt, i)
                     group = txt.Substring(i, j - i + 1)
@@ -143,7 +150,7 @@ Public Class StepReplacer
                             group = "@" & code & group.Substring(powEnd + 1)
                         End If
                         If noTrigSubVars Then name = placeholder(group, OTHER_SUB_VARS) Else name = placeholder(group, TRIG_SUB_VARS)
-                    ElseIf Not (_p2 Or _p4) Then
+                    ElseIf Not (_p2 Or _p4) And Not inExp Then
                         name = placeholder(group, OTHER_SUB_VARS)
                     End If
                 Case "~"c, "|"c
@@ -156,7 +163,7 @@ Public Class StepReplacer
                     If _p1 And Not (_p2 Or _p4) Then
                         j = closeOf(txt, i)
                         group = txt.Substring(i, j - i + 1)
-                        If New MathString(group).hasVariable Then name = placeholder(group, OTHER_SUB_VARS)
+                        If New MathString(group).hasVariableNoConst Then name = placeholder(group, OTHER_SUB_VARS)
                     End If
             End Select
             If name <> "" Then

@@ -72,7 +72,7 @@ Partial Public Class SubjectData
             Case "112" : setSubject("quadratic", "Solve by completing the square", "completeTheSquare", "Solving by Completing the Square", "complete_sq", "quadratic", "completing the square")
             Case "102" : setSubject("quadratic", "Solve by factoring", "solveByFactoring", "Solving Quadratic Equations by Factoring", "solve_factoring", "quadratic", "factoring,equation")
             Case "100" : setSubject("quadratic", "Solve using the quadratic formula", "quadraticEq", "The Quadratic Formula", "quadratic_eq", "quadratic", "quadratic formula")
-            Case "252" : setSubject("perfect_trinomial", "Complete the square", "perfectTrinomial", "Perfect Square Trinomials", "tri_sq", "", "complete the square")
+            Case "252" : setSubject("binomial", "Complete the square", "perfectTrinomial", "Perfect Square Trinomials", "binomial", "", "complete the square")
             'chapter 8 - Inequalities
             Case "303" : setSubject("inequality", "Solve the inequality", "solve", "Linear Inequalities", "linear_ineqxy", "", "linear,inequality")
             Case "301" : setSubject("inequality", "Solve the inequality", "solve", "Quadratic Inequalities", "quadratic_ineq", "", "quadratic,inequality")

@@ -23,6 +23,7 @@ Partial Public Class EquationOper
         Dim pOp As PolyOper : Dim expr3, prevLast, eqOrig As String
         Dim solutions As New System.Collections.ArrayList
         Dim solutionSetCt As New System.Collections.ArrayList
+        Dim squaredCt As New System.Collections.ArrayList
         Dim sr3 As StepReplacer
         Dim var1 As String
         Dim facSH As StepHolder
@@ -160,6 +161,7 @@ Partial Public Class EquationOper
                             orFacStr = New EquationStr(retSh.last).rightSide.initStr.replaceFrontPlus
                         End If
                         solutionSetCt.Add(orFacStr)
+                        If cFacCopy.frontTerm.getPower(CChar([var]), 1).isSquared Then squaredCt.Add(orFacStr)
                     End If
                 End If
             End If
@@ -252,6 +254,7 @@ Partial Public Class EquationOper
                 facStr = facStr & expr3
 
                 If Me.cEqTxt.equal <> "=" Then solutionSetCt.Add(New EquationStr(stepSH.last).rightSide.initStr.replaceFrontPlus())
+                If Me.cEqTxt.equal <> "=" And orFac.power.isSquared Then squaredCt.Add(New EquationStr(stepSH.last).rightSide.initStr.replaceFrontPlus())
 
                 If _multiplicity Then
                     If orFac.power.isNotOne Then
@@ -271,17 +274,13 @@ Partial Public Class EquationOper
             ' before it.
             facStr = facStr.Replace("=,", "=")
 
-            ' Inequalities end here. A single critical point merges the last solve, while several
-            ' are passed to findSolutionSet.
+            ' Inequalities end here: the critical points are passed to findSolutionSet, with the
+            ' roots of squared factors, which do not change the sign.
             If solutionSetCt.Count > 0 Then
-                If solutionSetCt.Count > 1 Then
                     retSh.startPoly = ""
                     retSh.endPoly = ""
 
-                    retSh.merge(findSolutionSet(Me.cEqTxt.equal, solutionSetCt, Nothing, Nothing))
-                Else
-                    retSh.merge(stepSH)
-                End If
+                    retSh.merge(findSolutionSet(Me.cEqTxt.equal, solutionSetCt, Nothing, squaredCt))
 
                 retSh.problemComplete = True
                 Return retSh

@@ -123,6 +123,17 @@ Partial Public Class frmGraph
     End Sub
 
     ''' <summary>
+    ''' Mono lays the window out at its designer size during Load, scrolling the graph cell into
+    ''' view, and keeps that offset when it maximizes the window: once shown at its size, the page
+    ''' and the Quick Insert palette go back where Load put them.
+    ''' </summary>
+    Private Sub frmGraph_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        AutoScrollPosition = New Point(0, 0)
+        CenterPage()
+        QIAutoHide(False)
+    End Sub
+
+    ''' <summary>
     ''' The title of the graph (the window's Text) is written at the top of the paper.
     ''' </summary>
     Private Sub paperHeader()

@@ -270,6 +270,11 @@ Partial Public Class frmMainSolved
 
         MainForm = Me
 
+        ' The pencil is placed before it is shown, as the assistant is below: where a new page puts
+        ' it (frmPaper_Load), over the work area, not in the corner of the screen over the menus.
+        For Each workArea As Control In Controls
+            If TypeOf workArea Is MdiClient Then ChildPencil.Location = workArea.PointToScreen(New Point(65, -35))
+        Next
         ChildPencil.Owner = Me
         ChildPencil.Show()
         ChildPencil.BackgroundImage = Nothing

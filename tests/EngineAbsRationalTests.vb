@@ -25,11 +25,14 @@ Public Class EngineAbsRationalTests
     <InlineData("107", "|2x+4|+x=6", "x=<F>2/3<f>,-10")>
     <InlineData("205", "<R>32<r>", "4<R>2<r>")>
     <InlineData("110", "<R>x+3<r>=5", "x=22")>
+    <InlineData("206", "<F>3/<R>2<r><f>", "<F>3<R>2<r>/2<f>")>
     <InlineData("207", "<F>(4b-6)/(2b)<f>", "<F>2b-3/b<f>")>
+    <InlineData("207", "<F>(x+1)<R>x-1<r>/((x+1)(x-1))<f>", "<F><R>x-1<r>/x-1<f>")>
     <InlineData("221", "<F>2/(x-2)<f>+<F>4/(x+1)<f>", "<F>6(x-1)/(x-2)(x+1)<f>")>
     <InlineData("111", "<F>9/(c+7)<f>=-<F>8/4<f>", "c=-<F>23/2<f>")>
     <InlineData("201", "<F>(9y<E>2<e>+9y-18)/(y-7)<f>", "y$7<N>(-<Z>I<z>,7) U (7,<Z>I<z>)<n>")>
     <InlineData("201", "<F>(6z-9)/(z)<f>", "z$0<N>(-<Z>I<z>,0) U (0,<Z>I<z>)<n>")>
+    <InlineData("201", "<F>(x+1)/(x<E>2<e>-4)<f>", "x$2,x$-2<N>(-<Z>I<z>,-2) U (-2,2) U (2,<Z>I<z>)<n>")>
     Public Sub EachTopicGivesItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)

@@ -24,6 +24,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("808", "(1,2),y=3x+1", "y=3x-1")>
     <InlineData("809", "(1,2),x=3", "y=2")>
     <InlineData("808", "(5,6),-y=6", "y=6")>
+    <InlineData("109", "5(-2y+2)=2", "No x-intercept, y=<F>4/5<f>")>
     Public Sub LinesThroughPoints(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
@@ -64,6 +65,10 @@ Public Class EngineLinesSystemsTests
     <InlineData("2x+1<-1<Z>U<z>x-3>0", "x<-1 or x>3")>
     <InlineData("8>=-2x+2>=-4", "-3<=x<=3")>
     <InlineData("2<y<-3", "No Solution")>
+    <InlineData("4<=c<=4", "c=4")>
+    <InlineData("3<=a-4<=2", "No Solution")>
+    <InlineData("-3>=z>=-2", "No Solution")>
+    <InlineData("3>=z>-2", "-2<z<=3<N>(-2,3]<n>")>
     Public Sub CompoundInequalities(ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve("6", typed)
         Assert.True(prob.success)
@@ -77,8 +82,21 @@ Public Class EngineLinesSystemsTests
     <Theory>
     <InlineData("x<E>2<e>-5x+6<0", "2<x<3")>
     <InlineData("x<E>2<e>-4>0", "x>2 or x<-2")>
+    <InlineData("b<E>2<e>-12b+36>=0", "All Real Numbers")>
+    <InlineData("x<E>2<e>-6x+9<=0", "x=3")>
+    <InlineData("4b(3b+1)-8+2b+b<b", "<F>-<R>105<r>-3/12<f><b<<F><R>105<r>-3/12<f>")>
     Public Sub QuadraticInequalityGivesTheInterval(ByVal typed As String, ByVal answer As String)
         Assert.Equal(answer, Solve("301", typed).results.answer)
+    End Sub
+
+    ''' <summary>
+    ''' An inequality whose variable cancels is always true or never true.
+    ''' </summary>
+    <Theory>
+    <InlineData("2y-7<=2y-4", "Always True")>
+    <InlineData("2y-7>=2y-4", "No Solution")>
+    Public Sub InequalityWithoutItsVariable(ByVal typed As String, ByVal answer As String)
+        Assert.Equal(answer, Solve("303", typed).results.answer)
     End Sub
 
     <Fact>
@@ -96,6 +114,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("1202", "<O>f,x<o>=2x+3<N><O>g,x<o>=x<E>2<e><n><N><O>fogmode,fog<o><n>", "<O>fogmode,fog<o>(x)=2x<E>2<e>+3")>
     <InlineData("450", "<O>f,x<o>=2x+1<N><O>g,x<o>=x-2<n><N>fg<n>", "(fg)(x)=2x<E>2<e>-3x-2")>
     <InlineData("420", "<O>f,x<o>=2x+3", "<O>f<E>-1<e>,x<o>=<F>x-3/2<f>")>
+    <InlineData("420", "<O>f,x<o>=-<F>x/4<f>-3(x)<E>2<e>", "<O>f<E>-1<e>,x<o>=<F>-1+<R>-192x+1<r>/24<f>,<F>-1-<R>-192x+1<r>/24<f>")>
     Public Sub Functions(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)

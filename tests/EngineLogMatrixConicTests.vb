@@ -57,6 +57,8 @@ Public Class EngineLogMatrixConicTests
     <InlineData("1002", "4x<E>2<e>+9y<E>2<e>=36", "center (0,0), vertices (-3,0) and (3,0), foci (-<R>5<r>,0) and (<R>5<r>,0)")>
     <InlineData("1004", "<F>x<E>2<e>/9<f>-<F>y<E>2<e>/16<f>=1", "center (0,0), vertices (-3,0) and (3,0), foci (-5,0) and (5,0), asymptotes y=<F>4x/3<f> and y=-<F>4x/3<f>")>
     <InlineData("1004", "x<E>2<e>-y<E>2<e>=0", "Two Lines")>
+    <InlineData("1002", "x<E>2<e>+3y<E>2<e>=1", "center (0,0), vertices (-1,0) and (1,0), foci (-<F><R>6<r>/3<f>,0) and (<F><R>6<r>/3<f>,0)")>
+    <InlineData("1002", "7(x-9)<E>2<e>+9(y-4)<E>2<e>=7", "center (9,4), vertices (8,4) and (10,4), foci (-<F><R>2<r>/3<f>+9,4) and (<F><R>2<r>/3<f>+9,4)")>
     Public Sub Conics(ByVal id As String, ByVal typed As String, ByVal expected As String)
         Assert.Equal(expected, Answer(id, typed))
     End Sub
@@ -89,7 +91,24 @@ Public Class EngineLogMatrixConicTests
     <InlineData("1102", "log(3)=b", "b=log(3)")>
     <InlineData("1102", "log(x)+log(3)=4", "x=<F>10000/3<f>")>
     <InlineData("1106", "log(a)=2", "a=100")>
+    <InlineData("1102", "log(4|a|)=3", "a=250,-250")>
+    <InlineData("1102", "3log(2z<E>2<e>)=5", "z=<F><R><I>6<i>100000<r><R>2<r>/2<f>")>
     Public Sub LogEquations(ByVal id As String, ByVal typed As String, ByVal expected As String)
         Assert.StartsWith(expected, Answer(id, typed))
+    End Sub
+
+    ''' <summary>
+    ''' The hardest examples of the ellipse and the hyperbola keep their right side when a
+    ''' coefficient drawn there is 1 (Ax^2+y^2=A with A=1).
+    ''' </summary>
+    <Theory>
+    <InlineData("1002")>
+    <InlineData("1004")>
+    Public Sub ConicExamplesHaveARightSide(ByVal id As String)
+        For i As Integer = 1 To 30
+            Dim ex As New Example(New Subject(id, False, New ProductName(True) With {.isAlgebra2 = True}))
+            ex.complexity = 3
+            Assert.Matches("=[^=]+$", ex.generate())
+        Next
     End Sub
 End Class

@@ -21,6 +21,7 @@ Public Class EngineQuadraticComplexTests
     <InlineData("102", "x<E>2<e>+x-12=0", "x=-4,3")>
     <InlineData("252", "x<E>2<e>-5x", "c=<F>25/4<f>")>
     <InlineData("1501", "<F>5/(2+i)<f>", "2-i")>
+    <InlineData("1501", "<F>3i/(1+i)<f>", "<F>3(1+i)/2<f>")>
     Public Sub EachTopicEndsInItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
@@ -42,11 +43,28 @@ Public Class EngineQuadraticComplexTests
     End Sub
 
     ''' <summary>
-    ''' The quadratic formula's answer line joins the two roots it solved (EquationOper.quadraticEquation).
+    ''' The denominator is rationalized once: the steps after it go on from the rationalized quotient
+    ''' (ComplexExprOper.rationalizeImag), not from the quotient before it.
+    ''' </summary>
+    <Fact>
+    Public Sub ConjugateIsUsedOnce()
+        Dim res As StepResults = Solve("1501", "<F>(7-i<E>4<e>)<E>2<e>/(-2+i<E>3<e>)<f>").results
+        Dim uses As Integer = 0
+        For i As Integer = 0 To res.stepCount
+            If res.stepText(i).Contains("*<F>-2+i/-2+i<f>") Then uses += 1
+        Next
+        Assert.Equal(1, uses)
+        Assert.Equal("<F>36(-2+i)/5<f>", res.answer)
+    End Sub
+
+    ''' <summary>
+    ''' The quadratic formula's answer line joins the two roots it solved (EquationOper.quadraticEquation);
+    ''' complex roots are reduced too (StepReplacer leaves a bracket holding only i as it is).
     ''' </summary>
     <Theory>
     <InlineData("x<E>2<e>+x-1=0", "x=<F><R>5<r>-1/2<f>,<F>-<R>5<r>-1/2<f>")>
     <InlineData("x<E>2<e>-4>0", "x<-2 or x>2")>
+    <InlineData("x<E>2<e>+2x+5=0", "x=-1+2i,-1-2i")>
     Public Sub QuadraticFormulaAnswerHoldsBothRoots(ByVal typed As String, ByVal answer As String)
         Assert.StartsWith(answer, Solve("100", typed).results.answer)
     End Sub

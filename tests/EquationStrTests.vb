@@ -55,7 +55,7 @@ Public Class EquationStrTests
     <InlineData("+2x+3=+7", "+2x+3", "=", "+7")>
     <InlineData("+x>=+3", "+x", ">=", "+3")>
     <InlineData("<O>f,x<o>=x^2^+1", "<O>f,x<o>", "=", "x^2^+1")>
-    <InlineData("+(+x=+1)+2", "+(+x=+1)+2", "", "")>
+    <InlineData("+(+x=+1)+2", "", "", "+(+x=+1)+2")>
     Public Sub EquationSplitsAtTheTopLevelRelation(text As String, left As String, relation As String, right As String)
         Dim eq As New EquationStr(text)
         Assert.Equal(New String() {left, relation, right}, New String() {eq.leftSide.str, eq.equal, eq.rightSide.str})

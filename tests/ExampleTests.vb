@@ -69,14 +69,15 @@ Public Class ExampleTests
     <InlineData(23, "^\(.+\)/\(.+\)$")>
     <InlineData(213, "^[^()=_]*[a-z][^()=_]*$")>
     <InlineData(103, "^\(-?\d+,-?\d+\),m=-?\d+$")>
-    <InlineData(107, "^[^=]*\|[^=]*=[^=]*$", Skip:="engine: 5-2=2|-3c+6|-5(-9-3c) runs past the solver's time limit")>
+    <InlineData(107, "^(?=.*\|)[^=]*=[^=]*$")>
     <InlineData(111, "^[^=]*/[^=]*=[^=]*$|^[^=]*=[^=]*/[^=]*$")>
     <InlineData(700, "^[^_=]+=[^_=]+_[^_=]+=[^_=]+$")>
-    <InlineData(100, "^[^=]*\^2[^=]*=[^=]*$|^[^=]*=[^=]*\^2[^=]*$", Skip:="a factored quadratic such as 9x(x+2)-40+2=2 is read as linear (findCategory), so 100 is not offered")>
+    <InlineData(100, "^(?=.*(\^2|[a-z]\())[^=]*=[^=]*$")>
+    <InlineData(252, "^\d*x\^2[-+]\d*x$")>
     <InlineData(6, "^[^<>]+[<>]=?[^<>]+[<>]=?[^<>]+$")>
-    <InlineData(402, "^f\(x\)=[^_]*x[^_]*_x=-?\d+$", Skip:="engine: f(x)=(-2x+2)(-x-2-5)-x^2(x^2-1)/3+x(-x+2-4)_x=4 does not solve")>
+    <InlineData(402, "^f\(x\)=[^_]*x[^_]*_x=-?\d+$")>
     <InlineData(1500, "^[-+*/()^0-9i]*i[-+*/()^0-9i]*$")>
-    <InlineData(1102, "^[^=]*(log|ln)[^=]*=[^=]+$", Skip:="engine: log(3)=z gives no steps")>
+    <InlineData(1102, "^[^=]*(log|ln)[^=]*=[^=]+$")>
     <InlineData(1301, "^M\[[-0-9,_]+\][-+]?M\[[-0-9,_]+\]$")>
     <InlineData(1001, "^[^=]*x\^2[^=]*=0$")>
     Public Sub ExampleOfEachChapterHasItsFormAndSolves(ByVal id As Integer, ByVal form As String)

@@ -92,6 +92,7 @@ Public Class GraphTests
     <InlineData("y<E>2<e>=9-x<E>2<e>", 2, -3, 3)>
     <InlineData("y=<F>1/x<f>", 2, -10, 10)>
     <InlineData("x=3", 1, 3, 3)>
+    <InlineData("y=sin(x)", 1, -10, 10)>
     Public Sub CurveCoversTheWindowWhereItHasValues(ByVal equation As String, ByVal count As Integer, ByVal left As Double, ByVal right As Double)
         Dim result As ArrayList = Lines(equation)
         Assert.Equal(count, result.Count)
@@ -111,6 +112,35 @@ Public Class GraphTests
         End If
     End Sub
 
+    ' The value of a function over the window: sin and cos through their stored calls, log base 10
+    ' through the change of base.
+    <Theory>
+    <InlineData("y=sin(x)", 1, 0.8415)>
+    <InlineData("y=2cos(x)+1", 0, 3)>
+    <InlineData("y=log(x)", 100, 2)>
+    <InlineData("y=log(x)+1", 1000, 4)>
+    Public Sub FunctionsHaveTheirValues(ByVal equation As String, ByVal x As Double, ByVal y As Double)
+        Dim graph As New GraphEvaluate(equation, -10, 10)
+        Assert.True(graph.checkValid)
+        Assert.InRange(graph.evaluate(x), y - 0.001, y + 0.001)
+    End Sub
+
+    ' Typed as the graph examples write them: a shifted ellipse and circle, a hyperbola and a
+    ' parabola opening sideways are drawn through their vertices.
+    <Theory>
+    <InlineData("9(x-2)^2+8(y-3)^2=9", 1, 3, 3, 3)>
+    <InlineData("(x-1)^2+(y-2)^2=9", 4, 2, 1, 5)>
+    <InlineData("-2(x-2)^2+3(y-2)^2/3-3=3", 2, 2 + 2.449, 2, 2 - 2.449)>
+    <InlineData("x=(y+2)^2+2", 2, -2, 6, 0)>
+    Public Sub TypedConicsAreDrawnThroughTheirVertices(ByVal typed As String, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double)
+        basEffects.ProductInfo = New ProductName(True) With {.isAlgebra2 = True}
+        Dim graph As New frmGraph
+        graph.Controls.Find("ProbEntry", True)(0).Text = typed
+        graph.CreateGraph(False)
+        Assert.True(Inked(Cell(graph), x1, y1, Blue), typed)
+        Assert.True(Inked(Cell(graph), x2, y2, Blue), typed)
+    End Sub
+
     ' Where two curves cross, to three places.
     <Theory>
     <InlineData("y=2x+1", "y=x<E>2<e>-4", "-1.449,3.449")>
@@ -126,6 +156,94 @@ Public Class GraphTests
         Next
         result.Sort(Function(a, b) CDbl(Val(a)).CompareTo(CDbl(Val(b))))
         Assert.Equal(xs, String.Join(",", result))
+    End Sub
+
+End Class
+
+''' <summary>
+''' The graph window from the program's start: the Graph button after a solved system of
+''' equations opens its graph with both lines, and the toolbar's Insert shows the Quick Insert
+''' palette on the page, whose buttons write into the graph cell.
+''' </summary>
+<Collection("SolveTests")>
+Public Class GraphWindowTests
+
+    Public Sub New()
+        For Each name As String In {"splash.bmp", "glossary.txt"}
+            Dim target As String = IO.Path.Combine(Microsoft.VisualBasic.Compatibility.VB6.Support.GetPath(), "Resources", name)
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
+            If Not IO.File.Exists(target) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
+        Next
+    End Sub
+
+    Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
+        Return parent.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub TheGraphButtonGraphsASolvedSystemAndInsertWritesIntoTheGraphCell()
+        Dim main As frmMainSolved = CType(StartTests.CreateMainForm(), frmMainSolved)
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is frmSelect Then
+                        Find(f, "TextBox1").Text = "Algebra"
+                        Click(Find(f, "ProblemButton"))
+                        Exit For
+                    ElseIf TypeOf f Is frmDialog AndAlso f.Visible AndAlso Find(f, "DisplayString").Visible Then
+                        f.Close()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        answer.Start()
+        Try
+            main.Show()
+            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+            Dim paper As frmPaper = CType(main.MdiChildren(0), frmPaper)
+            Find(main, "TextBox4").Text = "x+y=5_x-y=1"
+            main.PopulateSubjects()
+            Dim box As ComboBox = CType(Find(main, "UserChoice1"), ComboBox)
+            For i As Integer = 0 To box.Items.Count - 1
+                If CType(box.Items(i), Subject).userScreen = "Solve by substitution" Then box.SelectedIndex = i
+            Next
+            Click(Find(main, "AnswerButton"))
+            Dim presses As Integer = 0
+            Do While Find(main, "StepButton").Enabled And presses < 50
+                paper.nextStep()
+                presses += 1
+            Loop
+            Assert.True(Find(main, "GraphButton2").Enabled)
+            Click(Find(main, "GraphButton2"))
+            Application.DoEvents()
+
+            Dim graph As frmGraph = CType(main.MdiChildren(main.MdiChildren.Length - 1), frmGraph)
+            Assert.Equal(2, graph.ProbCount)
+            Dim cell As Drawing.Bitmap = CType(CType(Find(graph, "GraphPic"), PictureBox).Image, Drawing.Bitmap)
+            ' x+y=5 in the first entry's blue through (0,5) and (5,0), x-y=1 in red through (1,0).
+            Assert.True(cell.GetPixel(250, 125).B > 150 And cell.GetPixel(250, 125).R < 100)
+            Assert.True(cell.GetPixel(375, 250).B > 150 And cell.GetPixel(375, 250).R < 100)
+            Assert.True(cell.GetPixel(275, 250).R > 150 And cell.GetPixel(275, 250).G < 60)
+
+            ' The palette shows over the page, within the window, and writes into the graph cell.
+            Click(Find(main, "InsertButton3"))
+            Dim qi As frmInsert = graph.Controls.OfType(Of frmInsert).Single()
+            Assert.True(qi.Visible)
+            Assert.True(graph.ClientRectangle.Contains(qi.Bounds), qi.Bounds.ToString)
+            Assert.True(Find(graph, "PaperImage").Bounds.Contains(qi.Bounds), qi.Bounds.ToString)
+            Find(graph, "ProbEntry").Text = ""
+            Click(Find(qi, "Sine"))
+            Assert.Equal("sin()", Find(graph, "ProbEntry").Text)
+        Finally
+            answer.Stop()
+            answer.Dispose()
+            main.Close()
+        End Try
     End Sub
 
 End Class

@@ -170,3 +170,92 @@ Public Class OptionsGlossaryTests
     End Sub
 
 End Class
+
+''' <summary>
+''' From the program's start: the pencil waits over the work area, not over the menus, and what
+''' Options sets shows in the next problem solved (detail, answer only, font size).
+''' </summary>
+<Collection("SolveTests")>
+Public Class OptionsFromStartTests
+
+    Private Const KeyName As String = "SOFTWARE\Galmevex\OptionsFromStartTests"
+
+    Public Sub New()
+        For Each name As String In {"splash.bmp", "glossary.txt"}
+            Dim target As String = Path.Combine(Microsoft.VisualBasic.Compatibility.VB6.Support.GetPath(), "Resources", name)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            If Not File.Exists(target) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
+        Next
+    End Sub
+
+    Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
+        Return parent.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub TheNextSolvedProblemShowsWhatOptionsSet()
+        Dim saved As Object() = Nothing
+        Dim main As frmMainSolved = CType(StartTests.CreateMainForm(), frmMainSolved)
+        Dim pencil As Form = CType(GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.SolvedSpecific").GetField("ChildPencil").GetValue(Nothing), Form)
+        Dim pencilAtStart As Drawing.Point = Drawing.Point.Empty
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is frmSelect Then
+                        pencilAtStart = pencil.Location
+                        Find(f, "TextBox1").Text = "Algebra"
+                        Click(Find(f, "ProblemButton"))
+                        Exit For
+                    ElseIf TypeOf f Is frmOptions AndAlso f.Visible Then
+                        CType(Find(f, "DetailCombo"), ComboBox).SelectedIndex = 2
+                        CType(Find(f, "PaperFontSizeCombo"), ComboBox).SelectedIndex = 1
+                        CType(Find(f, "CheckShowAnswerOnly"), CheckBox).Checked = True
+                        Click(Find(f, "ButtonOK"))
+                        Exit For
+                    ElseIf TypeOf f Is frmDialog AndAlso f.Visible AndAlso Find(f, "DisplayString").Visible Then
+                        f.Close()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        answer.Start()
+        Try
+            main.Show()
+            ' The settings the start read are given back at the end, and the window writes its own
+            ' to a key of the test's, so that the program's settings stay as they were.
+            saved = {gStepDetail, gShowAnswerOnly, gShowStepByStep, gShowPaperExplanation, gProblemFontSize, regKey}
+            regKey = Registry.CurrentUser.CreateSubKey(KeyName)
+            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+            Dim paper As frmPaper = CType(main.MdiChildren(0), frmPaper)
+            Assert.False(pencilAtStart.IsEmpty, "the pencil sits in the corner of the screen")
+            Assert.True(main.RectangleToScreen(main.ClientRectangle).Contains(pencilAtStart), pencilAtStart.ToString)
+
+            main.ShowOptions(1)
+            Find(main, "TextBox4").Text = "x^2+5x+6"
+            main.PopulateSubjects()
+            Dim box As ComboBox = CType(Find(main, "UserChoice1"), ComboBox)
+            For i As Integer = 0 To box.Items.Count - 1
+                If CType(box.Items(i), Subject).userScreen = "Factor using any method" Then box.SelectedIndex = i
+            Next
+            Click(Find(main, "AnswerButton"))
+            Dim prob As Problem = CType(GetType(frmPaper).GetField("NewProb", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(paper), Problem)
+            ' High detail, straight to the answer, in the large font.
+            Assert.Equal(3, prob.detail)
+            Assert.Equal(prob.results.stepCount, GetType(frmPaper).GetField("currentStep", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(paper))
+            Assert.False(Find(main, "StepButton").Enabled)
+            Assert.Equal(14, paper.newfPrint.Font.Size)
+        Finally
+            answer.Stop()
+            answer.Dispose()
+            main.Close()
+            Registry.CurrentUser.DeleteSubKeyTree(KeyName, False)
+            If saved IsNot Nothing Then gStepDetail = saved(0) : gShowAnswerOnly = saved(1) : gShowStepByStep = saved(2) : gShowPaperExplanation = saved(3) : gProblemFontSize = saved(4) : regKey = saved(5)
+        End Try
+    End Sub
+
+End Class

@@ -36,7 +36,10 @@ Public Class SimplifyTests
     ''' <summary>
     ''' Dividing by a binomial leaves a quotient and remainder; the whole problem of several terms
     ''' is simplified for "Write in radical form"; a radical that comes out completely is not
-    ''' written as a power; the root of 0 makes its term 0.
+    ''' written as a power; the root of 0 makes its term 0. Several radicals are simplified
+    ''' together and then each is written as a power; a one-term divisor divides each term; a
+    ''' lone bracket is removed and a power of a product keeps its variable; the factors of an LCD
+    ''' come in the order of the denominators.
     ''' </summary>
     <Theory>
     <InlineData("211", "<F>(2-2x<E>2<e>-x)/(x-5)<f>", "-2x-11-<F>53/x-5<f>")>
@@ -45,7 +48,28 @@ Public Class SimplifyTests
     <InlineData("250", "<R>4<r>", "2")>
     <InlineData("250", "-2<R>0<r>", "0")>
     <InlineData("205", "-4<R>294b<E>4<e>a<E>2<e><r>-2<R>0a<E>2<e>b<E>3<e><r>", "-28ab<E>2<e><R>6<r>")>
+    <InlineData("250", "<R>18<r>+<R>8<r>", "5(2)<E><F>1/2<f><e>")>
+    <InlineData("211", "<F>(6x<E>3<e>+2x)/2<f>", "3x<E>3<e>+x")>
+    <InlineData("251", "(2x<E>2<e>)<E>3<e>", "8x<E>6<e>")>
+    <InlineData("251", "(2x)<E><F>1/2<f><e>", "x<E><F>1/2<f><e><R>2<r>")>
+    <InlineData("212", "<F>11/(y-12)<f>,<F>y/(y+9)<f>,<F>13/(y-14)<f>", "(y-12)(y+9)(y-14)")>
     Public Sub MendedFaults(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+
+    ''' <summary>
+    ''' The simplification under every chapter: a numerator factored to a negative gets no lone
+    ''' "+" in front, a result of several terms is not read as one expression, a number brought to
+    ''' a plain LCD keeps its sign, and the rational roots test reads a leading coefficient of 1.
+    ''' </summary>
+    <Theory>
+    <InlineData("203", "<F>(2-2x)/2<f>", "-x+1")>
+    <InlineData("203", "<F>2(x-6)/5<f>-8", "<F>2(x-26)/5<f>")>
+    <InlineData("402", "<O>f,x<o>=-<F>3x/7<f>+<F>(-2x-4)<E>2<e>/9<f>+2(4+3x)<N>x=0<n>", "<O>f,0<o>=<F>88/9<f>")>
+    <InlineData("221", "<F>(x-3)/(x<E>2<e>+4x-12)<f>+<F>(x+6)/(x-9)<f>", "<F>x<E>3<e>+11x<E>2<e>-45/(x+6)(x-2)(x-9)<f>")>
+    Public Sub SharedSimplification(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)

@@ -152,11 +152,13 @@ Public Class SolveTests
     Public Sub AnswerShowsTheFirstStepAndStepTheRestUpToTheAnswer()
         Dim savedDetail As Integer = gStepDetail
         Dim savedOnly As Boolean = gShowAnswerOnly
+        Dim savedStepByStep As Boolean = gShowStepByStep
         Try
             OnPage(
                 Sub(main, paper, messages)
                     gStepDetail = 1
                     gShowAnswerOnly = False
+                    gShowStepByStep = True
                     Answer(main, "(x^2+5x+6)/(x+2)", "Divide using long division")
                     Dim prob As Problem = CType(Field(paper, "NewProb"), Problem)
                     Assert.True(paper.ClickedSolve)
@@ -178,10 +180,15 @@ Public Class SolveTests
                     Assert.Equal(CType(Field(paper, "NewProb"), Problem).results.stepCount, Field(paper, "currentStep"))
                     Assert.False(Find(main, "StepButton").Enabled)
                     Assert.Empty(messages)
+                    ' Given back before the program closes: closing saves them for the next start.
+                    gStepDetail = savedDetail
+                    gShowAnswerOnly = savedOnly
+                    gShowStepByStep = savedStepByStep
                 End Sub)
         Finally
             gStepDetail = savedDetail
             gShowAnswerOnly = savedOnly
+            gShowStepByStep = savedStepByStep
         End Try
     End Sub
 

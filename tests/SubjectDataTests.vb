@@ -89,6 +89,7 @@ Public Class SubjectDataTests
     <InlineData("2x+3y=6,x-y=1", "Solve by substitution|Solve by elimination|Solve by graphing|Solve using Cramer's rule|Solve using Gauss-Jordan elimination")>
     <InlineData("x+y-z=1,x-y+z=2,x+y+z=6", "Solve by substitution|Solve by elimination|Solve using Cramer's rule|Solve using Gauss-Jordan elimination")>
     <InlineData("x<E>2<e>-5x+6=0", "Solve the equation|Solve by completing the square|Solve using the quadratic formula|Solve by factoring")>
+    <InlineData("9x(x+2)-40+2=2", "Solve the equation|Solve by completing the square|Solve using the quadratic formula|Solve by factoring")>
     <InlineData("<F>(x+1)/(x-1)<f>>0", "Solve the inequality")>
     <InlineData("-3<2x+1<5", "Solve the compound inequality")>
     <InlineData("<O>f,x<o>=2x+3", "Simplify the function|Find the domain|Find the range|Find the inverse function")>

@@ -40,6 +40,12 @@ Namespace Global.Lybra.Forms.Controls
                      Or ControlStyles.ResizeRedraw Or ControlStyles.SupportsTransparentBackColor, True)
         End Sub
 
+        ''' <summary>A button clicked twice quickly is clicked twice, as a Button is.</summary>
+        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
+            OnClick(e)
+            MyBase.OnDoubleClick(e)
+        End Sub
+
         Private Sub Store(Of T)(ByRef field As T, ByVal value As T)
             field = value
             Invalidate()
