@@ -1376,6 +1376,9 @@ Public Class ComplexPolyOper
                             ' becomes a SolutionSet in htWDomGone, keyed by the first variable of
                             ' its center.
                             If msi.equal2 = "" Then
+                                ' A second condition on the same variable joins the first with
+                                ' " and ", which SolutionSet reads as their intersection.
+                                If htNone(eq2.leftSide.initStr.replaceFrontPlus) <> "" Then htNone(eq2.leftSide.initStr.replaceFrontPlus) &= " and "
                                 htNone(eq2.leftSide.initStr.replaceFrontPlus) &= outEq
                             Else
                                 If eq2.str.IndexOf(" or ") > 0 Then

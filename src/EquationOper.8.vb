@@ -66,13 +66,17 @@ Partial Public Class EquationOper
                 ' equation.
                 If at.leftSide.hasVarInDenom() Or at.rightSide.hasVarInDenom() Or at.hasVarInRoot() Then
                     solveStep.merge(Me.validateSolutions(holdEq))
+                    solveStep.finalValidate = False
                 End If
             End If
 
         End If
 
+        ' A result that asked for a final check (solveByTakingAbs, squareBothSides) and was not
+        ' checked above is checked against the original equation on the top-level call.
         If cEqTxt.equal = "=" And solveStep.finalValidate And Not solveStep.noSolution And Not solveStep.alwaysTrue And Not cEqTxt.rightSide.hasVariable Then
             cEqTxt = New EquationStr(solveStep.last)
+            If start Then solveStep.merge(Me.validateSolutions(holdEq))
             solveStep.finalValidate = False
             cEqTxt = New EquationStr(solveStep.last)
         ElseIf cEqTxt.equal <> "=" Then
@@ -581,13 +585,15 @@ Partial Public Class EquationOper
             If Not sOne.noSolution And Not sOne.alwaysTrue And cEqTxt.equal = "=" Then
 
                 ' A result with commas is a system. The value is taken from the equation that
-                ' holds the variable.
+                ' holds the variable, with the values listed after it (x=3,-3).
                 If sOne.last.IndexOf(",") > 0 Then
                     Dim eSysT As New EquationSystemStr(sOne.last)
                     Dim newEqT As EquationStr
                     For Each newEqT In eSysT.getAllEq
                         If newEqT.hasVar(var) Then
                             posEq = newEqT.rightSide.str
+                        ElseIf posEq <> "" And newEqT.equal = "" Then
+                            posEq &= "," & newEqT.str
                         End If
 
                     Next
@@ -636,6 +642,8 @@ Partial Public Class EquationOper
                     For Each newEqT In eSysT.getAllEq
                         If newEqT.hasVar(var) Then
                             negEq = newEqT.rightSide.str
+                        ElseIf negEq <> "" And newEqT.equal = "" Then
+                            negEq &= "," & newEqT.str
                         End If
 
                     Next
@@ -653,13 +661,13 @@ Partial Public Class EquationOper
             End If
 
             ' For an equation, both cases are joined as one list. For |x-1|=3 the result is
-            ' x=4,-2, and a case with no value is left out.
+            ' x=4,-2, and a case with no value, or the same value as the first (|x|=0), is left out.
             If cEqTxt.equal = "=" Then
                 st = var & cEqTxt.equal
                 If posEq <> "" Then
                     st = st & posEq & ","
                 End If
-                If negEq <> "" Then
+                If negEq <> "" And negEq <> posEq Then
                     st = st & negEq
                 End If
                 st = st.TrimEnd(",")

@@ -124,10 +124,12 @@ Public Class ExprOper
     ''' <summary>
     ''' ComplexExprOper has one flag, noMultiply, for multiplying out and for rationalizing. The
     ''' per-term passes of ComplexPolyOper always say dontMultiply, so rationalizing (3/~2 is
-    ''' 3~2/2) is switched off only when noRational says so too.
+    ''' 3~2/2) is switched off only when noRational says so too, or when noExpand says the term is
+    ''' to stay as it stands: simplifyInside simplifies a factor's one-term inside that way, and
+    ''' multiplying it out there undoes the common factor just taken out ((-2(x+2))^2/9).
     ''' </summary>
     Private Function complexOper() As ComplexExprOper
-        Return New ComplexExprOper(_initStr, probInfo, _dontMultiply And _noRational, _divideIt, _forceToSingle, _noReduce, _dontFactor, _noReorder, _noExpand, _noDoubleTriple, _noMinimize, _hasMultipleTerms, _multiplyIt)
+        Return New ComplexExprOper(_initStr, probInfo, _dontMultiply And (_noRational Or _noExpand), _divideIt, _forceToSingle, _noReduce, _dontFactor, _noReorder, _noExpand, _noDoubleTriple, _noMinimize, _hasMultipleTerms, _multiplyIt)
     End Function
 
     Private Function simpleOper() As SimpleExprOper

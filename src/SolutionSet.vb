@@ -85,8 +85,8 @@ Public Class SolutionSet
             strIn = inEquality.Replace(" ", "")
             'in theory, only a simple compound inequality would get here. 
             '6-1-06
-            subSet1 = inEquality.Replace("and", "?").Split(CChar("?"))(0)
-            subSet2 = inEquality.Replace("and", "?").Split(CChar("?"))(1)
+            subSet1 = strIn.Replace("and", "?").Split(CChar("?"))(0)
+            subSet2 = strIn.Replace("and", "?").Split(CChar("?"))(1)
             Dim tSet1 As SolutionSet
             Dim tSet2 As SolutionSet
             tSet1 = New SolutionSet(subSet1)
@@ -316,10 +316,10 @@ Public Class SolutionSet
                         getInequality = _var & ">" & Me._left
                     End If
                 ElseIf _leftDbl = _rightDbl Then
-                    If _leftIncl Or _rightIncl Then
+                    If _leftIncl And _rightIncl Then
                         getInequality &= _var & "=" & _leftDbl
                     Else
-                        ' Equal bounds with both ends open contain nothing. Callers test for this
+                        ' Equal bounds with an open end contain nothing. Callers test for this
                         ' exact text.
                         getInequality &= "No Solution"
                     End If
@@ -355,7 +355,7 @@ Public Class SolutionSet
         ' I somehow feel this as a feet-strong tie to numbers. so this would be inappropriate for this. 
         'and now also getting into the way of having a bad design for beginning to work with actual set.
         'algebraic functions and set theory.
-        If Me.sets.Count > 1 Then
+        If Me.sets.Count > 0 Then
             Dim strOut As String
 
             For i As Integer = 0 To sets.Count - 1
@@ -384,7 +384,7 @@ Public Class SolutionSet
             End If
 
         ElseIf _leftDbl = _rightDbl Then
-            If _leftIncl Or _rightIncl Then
+            If _leftIncl And _rightIncl Then
                 getSetNotation &= _var & "=" & _leftDbl
             Else
                 getSetNotation &= "No Solution"
@@ -808,7 +808,8 @@ Public Class SolutionSet
             ElseIf leftDouble > solSet.leftDouble Then
                 locLeftS = leftBound : locLeftSIncl = leftInclusive
             Else
-                locLeftS = solSet.leftBound : locLeftSIncl = solSet.leftInclusive
+                ' At a shared bound an open end wins: [1,5) and (1,3] overlap in (1,3].
+                locLeftS = solSet.leftBound : locLeftSIncl = solSet.leftInclusive And (leftInclusive Or leftDouble <> solSet.leftDouble)
             End If
 
 
@@ -821,7 +822,7 @@ Public Class SolutionSet
             ElseIf Me.rightDouble < solSet.rightDouble Then
                 locRightS = Me.rightBound : locRightSIncl = Me.rightInclusive
             Else
-                locRightS = solSet.rightBound : locRightSIncl = solSet.rightInclusive
+                locRightS = solSet.rightBound : locRightSIncl = solSet.rightInclusive And (rightInclusive Or rightDouble <> solSet.rightDouble)
             End If
 
             'Should this function also take the new problem array and then be able to add 

@@ -27,7 +27,7 @@ Public Class StepReplacer
     ''' <summary>
     ''' The placeholders that stand for trig functions (AlgStr.hasTrigSubVars) and for radicals
     ''' (AlgStr.hasRootSubVars). Other parts, and trig functions under noTrigSubVars, get those of
-    ''' OTHER_SUB_VARS. They are control characters, which no one types into a problem, and
+    ''' OTHER_SUB_VARS. They are control characters and signs, which no one types into a problem, and
     ''' MathChar.isVariable reads them as variables, as it does theta (ChrW(7)). The trig ones are
     ''' Chr(8) to Chr(13): SimpleExprOper.arrangeExprOnce puts them at the end of a term and
     ''' SimplePolyOper.arrangePoly leaves their polynomial in its order. The others are
@@ -37,7 +37,7 @@ Public Class StepReplacer
     ''' </summary>
     Public Const TRIG_SUB_VARS As String = ChrW(8) & ChrW(9) & ChrW(10) & ChrW(11) & ChrW(12) & ChrW(13)
     Public Const ROOT_SUB_VARS As String = ChrW(&H81) & ChrW(&H8D) & ChrW(&H8F)
-    Public Const OTHER_SUB_VARS As String = ChrW(127) & ChrW(&H90) & ChrW(&H9D)
+    Public Const OTHER_SUB_VARS As String = ChrW(127) & ChrW(&H90) & ChrW(&H9D) & ChrW(&HA2) & ChrW(&HA3) & ChrW(&HA4) & ChrW(&HA5) & ChrW(&HA6) & ChrW(&HA7) & ChrW(&HA8) & ChrW(&HAC)
     Private Const TRIG_CODES As String = ",sin,cos,tan,cot,sec,csc,asi,aco,ata,act,ase,acs,sih,coh,tah,cth,seh,csh,cis,"
     ''' <summary>
     ''' Every text replaced so far and p3: their letters are not used as placeholders.

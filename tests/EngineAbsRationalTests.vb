@@ -23,6 +23,9 @@ Public Class EngineAbsRationalTests
     <InlineData("204", "|4-2|", "2")>
     <InlineData("204", "-|-12-4|+3", "-13")>
     <InlineData("107", "|2x+4|+x=6", "x=<F>2/3<f>,-10")>
+    <InlineData("107", "2=3+|c+3|", "No Solution")>
+    <InlineData("107", "2a=4|2a+3|", "No Solution")>
+    <InlineData("107", "2=|x+3|+2", "x=-3")>
     <InlineData("205", "<R>32<r>", "4<R>2<r>")>
     <InlineData("110", "<R>x+3<r>=5", "x=22")>
     <InlineData("206", "<F>3/<R>2<r><f>", "<F>3<R>2<r>/2<f>")>
@@ -33,6 +36,8 @@ Public Class EngineAbsRationalTests
     <InlineData("201", "<F>(9y<E>2<e>+9y-18)/(y-7)<f>", "y$7<N>(-<Z>I<z>,7) U (7,<Z>I<z>)<n>")>
     <InlineData("201", "<F>(6z-9)/(z)<f>", "z$0<N>(-<Z>I<z>,0) U (0,<Z>I<z>)<n>")>
     <InlineData("201", "<F>(x+1)/(x<E>2<e>-4)<f>", "x$2,x$-2<N>(-<Z>I<z>,-2) U (-2,2) U (2,<Z>I<z>)<n>")>
+    <InlineData("201", "<F>1/<R>x-1<r><f>", "x$1,x>=1<N>(1,<Z>I<z>)<n>")>
+    <InlineData("201", "<R>x-2<r>+<R>5-x<r>", "x>=2 and x<=5<N>[2,5]<n>")>
     Public Sub EachTopicGivesItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
@@ -51,6 +56,19 @@ Public Class EngineAbsRationalTests
     <InlineData("(x+|x|)", 2)>
     Public Sub AbsoluteValueIsABracket(ByVal txt As String, ByVal depth As Integer)
         Assert.Equal(depth, New AlgStr(txt).parenDepth)
+    End Sub
+
+    ''' <summary>
+    ''' Where two sets share a bound, their intersection keeps the open end, and a single point
+    ''' with an open end is empty (findDomain joins a denominator and a root this way).
+    ''' </summary>
+    <Theory>
+    <InlineData("x$1", "x>=1", "(1,INFINITY)")>
+    <InlineData("x>=1", "x>1", "(1,INFINITY)")>
+    <InlineData("x<=3", "x<3", "(-INFINITY,3)")>
+    <InlineData("x<=2", "x>=2", "x=2")>
+    Public Sub IntersectionAtASharedBound(ByVal a As String, ByVal b As String, ByVal setNotation As String)
+        Assert.Equal(setNotation, New SolutionSet(a).getIntersection(New SolutionSet(b)).getSetNotation)
     End Sub
 
     ''' <summary>

@@ -79,6 +79,7 @@ Public Class EngineLogMatrixConicTests
     <InlineData("log<S>2<s>(8)", "3")>
     <InlineData("3log(x)+log(x)", "4log(x)")>
     <InlineData("-2log(3z<E>2<e>x)", "-2log(3xz<E>2<e>)")>
+    <InlineData("3ln(3)+6ln(a)+4log<S>2<s>(b)-4log<S>2<s>(a)+3ln(a)", "3ln(3)+9ln(a)+4log<S>2<s>(b)-4log<S>2<s>(a)")>
     Public Sub SimplifyLogs(ByVal typed As String, ByVal expected As String)
         Assert.Equal(expected, Answer("1100", typed))
     End Sub
@@ -92,6 +93,7 @@ Public Class EngineLogMatrixConicTests
     <InlineData("1102", "log(x)+log(3)=4", "x=<F>10000/3<f>")>
     <InlineData("1106", "log(a)=2", "a=100")>
     <InlineData("1102", "log(4|a|)=3", "a=250,-250")>
+    <InlineData("1102", "log(2|x<E>2<e>|)=5", "x=100<R>5<r>,-100<R>5<r>")>
     <InlineData("1102", "3log(2z<E>2<e>)=5", "z=<F><R><I>6<i>100000<r><R>2<r>/2<f>")>
     Public Sub LogEquations(ByVal id As String, ByVal typed As String, ByVal expected As String)
         Assert.StartsWith(expected, Answer(id, typed))

@@ -63,6 +63,8 @@ Public Class SimplifyTests
     ''' The simplification under every chapter: a numerator factored to a negative gets no lone
     ''' "+" in front, a result of several terms is not read as one expression, a number brought to
     ''' a plain LCD keeps its sign, and the rational roots test reads a leading coefficient of 1.
+    ''' A common factor taken out inside a squared bracket is not multiplied back at once, so the
+    ''' steps don't go back and forth.
     ''' </summary>
     <Theory>
     <InlineData("203", "<F>(2-2x)/2<f>", "-x+1")>
@@ -73,5 +75,8 @@ Public Class SimplifyTests
         Dim prob As Problem = Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
+        For i As Integer = 2 To prob.results.stepCount
+            Assert.NotEqual(prob.results.stepText(i - 2), prob.results.stepText(i))
+        Next
     End Sub
 End Class
