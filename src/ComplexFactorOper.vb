@@ -707,8 +707,8 @@ Public Class ComplexFactorOper
         If fact.power.isZero Then
             tempHolder.add("(+1)", "Anything raised to the #0th# power is #1#.", 2, "", "", False, False, False)
         ElseIf fact.power.isNotOne Then
-            'expand the exponent to the inside
-            Dim factPart As PolyStr = fact.insideParen
+            'expand the exponent to the inside; a root's power is on the whole root, not on its radicand
+            Dim factPart As PolyStr = IIf(fact.isRootFactor, New PolyStr(fact.factorStr), fact.insideParen)
             If factPart.numberOfTerms = 1 Then
                 ' A negative single-term base with a whole exponent is written out as a repeated
                 ' product and then simplified; for example (-2)^3 becomes (-2)(-2)(-2).

@@ -345,6 +345,8 @@ Public Class ComplexPolyOper
         For Each var2 As String In sr2.used
             s.replaceVarWithValue(var2, sr2(var2))
         Next
+        ' The root check reads the terms with their radicals back in place of the placeholders.
+        If s.last <> "" Then cPolyTxt = New ComplexPolyStr(s.last)
         s.merge(checkAllExprForRootExp())
         ' Without any recorded step, cPolyTxt falls back to firstStr so later passes start from a
         ' known text.

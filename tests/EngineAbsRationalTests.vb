@@ -27,6 +27,8 @@ Public Class EngineAbsRationalTests
     <InlineData("107", "2a=4|2a+3|", "No Solution")>
     <InlineData("107", "2=|x+3|+2", "x=-3")>
     <InlineData("205", "<R>32<r>", "4<R>2<r>")>
+    <InlineData("205", "(1+<R>2<r>)<E>2<e>", "2<R>2<r>+3")>
+    <InlineData("206", "<F>(1+<R>2<r>)/(1-<R>2<r>)<f>", "-2<R>2<r>-3")>
     <InlineData("110", "<R>x+3<r>=5", "x=22")>
     <InlineData("206", "<F>3/<R>2<r><f>", "<F>3<R>2<r>/2<f>")>
     <InlineData("207", "<F>(4b-6)/(2b)<f>", "<F>2b-3/b<f>")>
