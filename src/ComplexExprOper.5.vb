@@ -250,6 +250,9 @@ Partial Public Class ComplexExprOper
         Dim hold As New StepHolder()
         Dim cleaning As StepHolder
         Dim cleanF As StepHolder
+        ' A product already multiplied out into several terms is left to the polynomial's own
+        ' root check (ComplexPolyOper.checkAllExprForRootExp), which keeps the other terms.
+        If New ComplexPolyStr(cExprTxt.str).numberOfTerms > 1 Then Return hold
         ' The numerator is cleaned first with the denominator appended after it. The denominator
         ' is then cleaned with the cleaned numerator placed in front, so every step shows the full
         ' fraction.

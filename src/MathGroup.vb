@@ -202,7 +202,7 @@ Public Class RootExprStr
     ElseIf ptr.isCloseParen Then
      numPara -= 1
     End If
-    If afterINT And Not isAfterRoot.val And Not ptr.isRoot Then
+    If afterINT And Not isAfterRoot.val And Not (ptr.isRoot And numPara = 0) Then
      numTxt = numTxt & currentChar
     End If
    Next

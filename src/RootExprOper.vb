@@ -49,7 +49,8 @@ Public Class RootExprOper
             Else
                 fixedEq = cRootTxt.afterRoot
             End If
-            retObj.endPoly = cRootTxt.rootStr
+            retObj.startPoly = "("
+            retObj.endPoly = ")" & cRootTxt.rootStr
             retObj.add(fixedEq, "Move the term after the radical to the front of the radical (#" & cRootTxt.str & "#).", 2)
             retObj.merge(New PolyOper(fixedEq, probInfo).simplify)
         End If
