@@ -7,14 +7,6 @@ Imports algebra2Solved06
 <Collection("SolveTests")>
 Public Class EngineAbsRationalTests
 
-    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
-        Dim subj As New Subject(id, False, Nothing)
-        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
-        Dim prob As New Problem(typed, 2, subj)
-        prob.solve()
-        Return prob
-    End Function
-
     ''' <summary>
     ''' The final answer of each topic of the two chapters (text as the page passes it).
     ''' </summary>
@@ -42,7 +34,7 @@ Public Class EngineAbsRationalTests
     <InlineData("201", "<F>1/<R>x-1<r><f>", "x$1,x>=1<N>(1,<Z>I<z>)<n>")>
     <InlineData("201", "<R>x-2<r>+<R>5-x<r>", "x>=2 and x<=5<N>[2,5]<n>")>
     Public Sub EachTopicGivesItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub

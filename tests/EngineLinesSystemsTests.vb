@@ -8,14 +8,6 @@ Imports algebra2Solved06
 <Collection("SolveTests")>
 Public Class EngineLinesSystemsTests
 
-    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
-        Dim subj As New Subject(id, False, Nothing)
-        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
-        Dim prob As New Problem(typed, 2, subj)
-        prob.solve()
-        Return prob
-    End Function
-
     <Theory>
     <InlineData("802", "(1,2),(3,4)", "m=1")>
     <InlineData("802", "(2,1),(2,5)", "m=Undefined")>
@@ -26,7 +18,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("808", "(5,6),-y=6", "y=6")>
     <InlineData("109", "5(-2y+2)=2", "No x-intercept, y=<F>4/5<f>")>
     Public Sub LinesThroughPoints(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -47,7 +39,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("703", "x+y=5,2x+2y=7", "No Solution")>
     <InlineData("703", "-<F>2b/9<f>=2x+6<N>-5(b+2x)+4=-b<n>", "b=<F>153/13<f><N>x=-<F>56/13<f><n>")>
     Public Sub SystemsEndInTheirSolution(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -70,7 +62,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("-3>=z>=-2", "No Solution")>
     <InlineData("3>=z>-2", "-2<z<=3<N>(-2,3]<n>")>
     Public Sub CompoundInequalities(ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve("6", typed)
+        Dim prob As Problem = SolveTests.Solve("6", typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -86,7 +78,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("x<E>2<e>-6x+9<=0", "x=3")>
     <InlineData("4b(3b+1)-8+2b+b<b", "<F>-<R>105<r>-3/12<f><b<<F><R>105<r>-3/12<f>")>
     Public Sub QuadraticInequalityGivesTheInterval(ByVal typed As String, ByVal answer As String)
-        Assert.Equal(answer, Solve("301", typed).results.answer)
+        Assert.Equal(answer, SolveTests.Solve("301", typed).results.answer)
     End Sub
 
     ''' <summary>
@@ -96,7 +88,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("2y-7<=2y-4", "Always True")>
     <InlineData("2y-7>=2y-4", "No Solution")>
     Public Sub InequalityWithoutItsVariable(ByVal typed As String, ByVal answer As String)
-        Assert.Equal(answer, Solve("303", typed).results.answer)
+        Assert.Equal(answer, SolveTests.Solve("303", typed).results.answer)
     End Sub
 
     <Fact>
@@ -116,7 +108,7 @@ Public Class EngineLinesSystemsTests
     <InlineData("420", "<O>f,x<o>=2x+3", "<O>f<E>-1<e>,x<o>=<F>x-3/2<f>")>
     <InlineData("420", "<O>f,x<o>=-<F>x/4<f>-3(x)<E>2<e>", "<O>f<E>-1<e>,x<o>=<F>-1+<R>-192x+1<r>/24<f>,<F>-1-<R>-192x+1<r>/24<f>")>
     Public Sub Functions(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub

@@ -7,14 +7,6 @@ Imports algebra2Solved06
 <Collection("SolveTests")>
 Public Class EngineQuadraticComplexTests
 
-    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
-        Dim subj As New Subject(id, False, Nothing)
-        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
-        Dim prob As New Problem(typed, 2, subj)
-        prob.solve()
-        Return prob
-    End Function
-
     <Theory>
     <InlineData("100", "2x<E>2<e>+3x-2=0", "x=<F>1/2<f>,-2")>
     <InlineData("112", "x<E>2<e>+6x-7=0", "x=1,-7")>
@@ -23,7 +15,7 @@ Public Class EngineQuadraticComplexTests
     <InlineData("1501", "<F>5/(2+i)<f>", "2-i")>
     <InlineData("1501", "<F>3i/(1+i)<f>", "<F>3(1+i)/2<f>")>
     Public Sub EachTopicEndsInItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -39,7 +31,7 @@ Public Class EngineQuadraticComplexTests
     <InlineData("1501", "<F>(2+3i)/(1-i)<f>", "<F>-1+5i/2<f>")>
     <InlineData("1500", "2e<E>2<e>", "2e<E>2<e>")>
     Public Sub PowersOfConstantsKeepTheirCoefficient(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Assert.Equal(answer, Solve(id, typed).results.answer)
+        Assert.Equal(answer, SolveTests.Solve(id, typed).results.answer)
     End Sub
 
     ''' <summary>
@@ -48,7 +40,7 @@ Public Class EngineQuadraticComplexTests
     ''' </summary>
     <Fact>
     Public Sub ConjugateIsUsedOnce()
-        Dim res As StepResults = Solve("1501", "<F>(7-i<E>4<e>)<E>2<e>/(-2+i<E>3<e>)<f>").results
+        Dim res As StepResults = SolveTests.Solve("1501", "<F>(7-i<E>4<e>)<E>2<e>/(-2+i<E>3<e>)<f>").results
         Dim uses As Integer = 0
         For i As Integer = 0 To res.stepCount
             If res.stepText(i).Contains("*<F>-2+i/-2+i<f>") Then uses += 1
@@ -66,6 +58,6 @@ Public Class EngineQuadraticComplexTests
     <InlineData("x<E>2<e>-4>0", "x<-2 or x>2")>
     <InlineData("x<E>2<e>+2x+5=0", "x=-1+2i,-1-2i")>
     Public Sub QuadraticFormulaAnswerHoldsBothRoots(ByVal typed As String, ByVal answer As String)
-        Assert.StartsWith(answer, Solve("100", typed).results.answer)
+        Assert.StartsWith(answer, SolveTests.Solve("100", typed).results.answer)
     End Sub
 End Class

@@ -8,14 +8,6 @@ Imports algebra2Solved06
 <Collection("SolveTests")>
 Public Class FactorTests
 
-    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
-        Dim subj As New Subject(id, False, Nothing)
-        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
-        Dim prob As New Problem(typed, 2, subj)
-        prob.solve()
-        Return prob
-    End Function
-
     Private Shared Function Steps(ByVal prob As Problem) As List(Of String)
         Dim st As New List(Of String)
         For i As Integer = 0 To prob.results.stepCount
@@ -34,7 +26,7 @@ Public Class FactorTests
     <InlineData("219", "y<E>3<e>-64", "(y-4)(y<E>2<e>+4y+16)")>
     <InlineData("220", "c<E>2<e>-16", "(c-4)(c+4)")>
     Public Sub EachTopicFactorsItsProblem(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -44,7 +36,7 @@ Public Class FactorTests
     ''' </summary>
     <Fact>
     Public Sub TrinomialInTwoVariablesKeepsTheSecondVariableInTheSteps()
-        Assert.Contains("(ac+<F>3y/2<f>)(ac+<F>y/3<f>)", Steps(Solve("216", "6a<E>2<e>c<E>2<e>+11acy+3y<E>2<e>")))
+        Assert.Contains("(ac+<F>3y/2<f>)(ac+<F>y/3<f>)", Steps(SolveTests.Solve("216", "6a<E>2<e>c<E>2<e>+11acy+3y<E>2<e>")))
     End Sub
 
     ''' <summary>
@@ -52,7 +44,7 @@ Public Class FactorTests
     ''' </summary>
     <Fact>
     Public Sub TrinomialWithTwoVariablesInTheLastTerm()
-        Assert.Equal("(a<E>3<e>+3bc)(a<E>3<e>+3bc)", Solve("217", "a<E>6<e>+6a<E>3<e>bc+9b<E>2<e>c<E>2<e>").results.answer)
+        Assert.Equal("(a<E>3<e>+3bc)(a<E>3<e>+3bc)", SolveTests.Solve("217", "a<E>6<e>+6a<E>3<e>bc+9b<E>2<e>c<E>2<e>").results.answer)
     End Sub
 
     ''' <summary>
@@ -61,7 +53,7 @@ Public Class FactorTests
     ''' </summary>
     <Fact>
     Public Sub DifferenceAfterTheGCFShowsNoWrappedFormula()
-        Dim prob As Problem = Solve("220", "2x<E>2<e>-50")
+        Dim prob As Problem = SolveTests.Solve("220", "2x<E>2<e>-50")
         Assert.Contains("(x-5)(x+5)", prob.results.answer)
         Assert.DoesNotContain(Steps(prob), Function(s) s.Contains("=(a-b)(a+b)"))
     End Sub
@@ -76,7 +68,7 @@ Public Class FactorTests
     <InlineData("217", "2b<E>2<e>+8b+8", "2(b+2)(b+2)")>
     <InlineData("220", "2x<E>2<e>-50", "2(x-5)(x+5)")>
     Public Sub AProductInsideTheGCFKeepsOnlyItsOwnBrackets(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.Equal(answer, prob.results.answer)
         Assert.DoesNotContain(Steps(prob), Function(s) s.Contains("(("))
     End Sub

@@ -8,14 +8,6 @@ Imports algebra2Solved06
 <Collection("SolveTests")>
 Public Class SimplifyTests
 
-    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
-        Dim subj As New Subject(id, False, Nothing)
-        subj.productInfo = New ProductName(True) With {.isAlgebra2 = True}
-        Dim prob As New Problem(typed, 2, subj)
-        prob.solve()
-        Return prob
-    End Function
-
     <Theory>
     <InlineData("202", "2x<E>2<e>y<N>x=-1<n><N>y=3<n>", "6")>
     <InlineData("203", "x<E>2<e>+3x-2x<E>2<e>+5", "-x<E>2<e>+3x+5")>
@@ -28,7 +20,7 @@ Public Class SimplifyTests
     <InlineData("250", "<R>18<r>", "3(2)<E><F>1/2<f><e>")>
     <InlineData("251", "x<E>3<e>*x<E>4<e>", "x<E>7<e>")>
     Public Sub EachTopicGivesItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -54,7 +46,7 @@ Public Class SimplifyTests
     <InlineData("251", "(2x)<E><F>1/2<f><e>", "x<E><F>1/2<f><e><R>2<r>")>
     <InlineData("212", "<F>11/(y-12)<f>,<F>y/(y+9)<f>,<F>13/(y-14)<f>", "(y-12)(y+9)(y-14)")>
     Public Sub MendedFaults(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
     End Sub
@@ -72,7 +64,7 @@ Public Class SimplifyTests
     <InlineData("402", "<O>f,x<o>=-<F>3x/7<f>+<F>(-2x-4)<E>2<e>/9<f>+2(4+3x)<N>x=0<n>", "<O>f,0<o>=<F>88/9<f>")>
     <InlineData("221", "<F>(x-3)/(x<E>2<e>+4x-12)<f>+<F>(x+6)/(x-9)<f>", "<F>x<E>3<e>+11x<E>2<e>-45/(x+6)(x-2)(x-9)<f>")>
     Public Sub SharedSimplification(ByVal id As String, ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = Solve(id, typed)
+        Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
         Assert.Equal(answer, prob.results.answer)
         For i As Integer = 2 To prob.results.stepCount

@@ -17,9 +17,9 @@ Public Class SolveTests
 
     ''' <summary>
     ''' The topic as the topic box holds it (getUserScreen makes it without a product) and the
-    ''' problem as SolveProblem builds it.
+    ''' problem as SolveProblem builds it. The chapters' engine tests solve through it too.
     ''' </summary>
-    Private Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
+    Friend Shared Function Solve(ByVal id As String, ByVal typed As String) As Problem
         Dim subj As New Subject(id, False, Nothing)
         subj.productInfo = Algebra2()
         Dim prob As New Problem(typed, 2, subj)
