@@ -186,64 +186,36 @@ Public Class GraphWindowTests
 
     <Fact>
     Public Sub TheGraphButtonGraphsASolvedSystemAndInsertWritesIntoTheGraphCell()
-        Dim main As frmMainSolved = CType(StartTests.CreateMainForm(), frmMainSolved)
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If TypeOf f Is frmSelect Then
-                        Find(f, "TextBox1").Text = "Algebra"
-                        Click(Find(f, "ProblemButton"))
-                        Exit For
-                    ElseIf TypeOf f Is frmDialog AndAlso f.Visible AndAlso Find(f, "DisplayString").Visible Then
-                        f.Close()
-                        Exit For
-                    End If
-                Next
-            End Sub
-        answer.Start()
-        Try
-            main.Show()
-            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
-            Dim paper As frmPaper = CType(main.MdiChildren(0), frmPaper)
-            Find(main, "TextBox4").Text = "x+y=5_x-y=1"
-            main.PopulateSubjects()
-            Dim box As ComboBox = CType(Find(main, "UserChoice1"), ComboBox)
-            For i As Integer = 0 To box.Items.Count - 1
-                If CType(box.Items(i), Subject).userScreen = "Solve by substitution" Then box.SelectedIndex = i
-            Next
-            Click(Find(main, "AnswerButton"))
-            Dim presses As Integer = 0
-            Do While Find(main, "StepButton").Enabled And presses < 50
-                paper.nextStep()
-                presses += 1
-            Loop
-            Assert.True(Find(main, "GraphButton2").Enabled)
-            Click(Find(main, "GraphButton2"))
-            Application.DoEvents()
+        SolveTests.OnPage(
+            Sub(main, paper, messages)
+                SolveTests.Answer(main, "x+y=5_x-y=1", "Solve by substitution")
+                Dim presses As Integer = 0
+                Do While Find(main, "StepButton").Enabled And presses < 50
+                    paper.nextStep()
+                    presses += 1
+                Loop
+                Assert.True(Find(main, "GraphButton2").Enabled)
+                Click(Find(main, "GraphButton2"))
+                Application.DoEvents()
 
-            Dim graph As frmGraph = CType(main.MdiChildren(main.MdiChildren.Length - 1), frmGraph)
-            Assert.Equal(2, graph.ProbCount)
-            Dim cell As Drawing.Bitmap = CType(CType(Find(graph, "GraphPic"), PictureBox).Image, Drawing.Bitmap)
-            ' x+y=5 in the first entry's blue through (0,5) and (5,0), x-y=1 in red through (1,0).
-            Assert.True(cell.GetPixel(250, 125).B > 150 And cell.GetPixel(250, 125).R < 100)
-            Assert.True(cell.GetPixel(375, 250).B > 150 And cell.GetPixel(375, 250).R < 100)
-            Assert.True(cell.GetPixel(275, 250).R > 150 And cell.GetPixel(275, 250).G < 60)
+                Dim graph As frmGraph = CType(main.MdiChildren(main.MdiChildren.Length - 1), frmGraph)
+                Assert.Equal(2, graph.ProbCount)
+                Dim cell As Drawing.Bitmap = CType(CType(Find(graph, "GraphPic"), PictureBox).Image, Drawing.Bitmap)
+                ' x+y=5 in the first entry's blue through (0,5) and (5,0), x-y=1 in red through (1,0).
+                Assert.True(cell.GetPixel(250, 125).B > 150 And cell.GetPixel(250, 125).R < 100)
+                Assert.True(cell.GetPixel(375, 250).B > 150 And cell.GetPixel(375, 250).R < 100)
+                Assert.True(cell.GetPixel(275, 250).R > 150 And cell.GetPixel(275, 250).G < 60)
 
-            ' The palette shows over the page, within the window, and writes into the graph cell.
-            Click(Find(main, "InsertButton3"))
-            Dim qi As frmInsert = graph.Controls.OfType(Of frmInsert).Single()
-            Assert.True(qi.Visible)
-            Assert.True(graph.ClientRectangle.Contains(qi.Bounds), qi.Bounds.ToString)
-            Assert.True(Find(graph, "PaperImage").Bounds.Contains(qi.Bounds), qi.Bounds.ToString)
-            Find(graph, "ProbEntry").Text = ""
-            Click(Find(qi, "Sine"))
-            Assert.Equal("sin()", Find(graph, "ProbEntry").Text)
-        Finally
-            answer.Stop()
-            answer.Dispose()
-            main.Close()
-        End Try
+                ' The palette shows over the page, within the window, and writes into the graph cell.
+                Click(Find(main, "InsertButton3"))
+                Dim qi As frmInsert = graph.Controls.OfType(Of frmInsert).Single()
+                Assert.True(qi.Visible)
+                Assert.True(graph.ClientRectangle.Contains(qi.Bounds), qi.Bounds.ToString)
+                Assert.True(Find(graph, "PaperImage").Bounds.Contains(qi.Bounds), qi.Bounds.ToString)
+                Find(graph, "ProbEntry").Text = ""
+                Click(Find(qi, "Sine"))
+                Assert.Equal("sin()", Find(graph, "ProbEntry").Text)
+            End Sub)
     End Sub
 
 End Class

@@ -236,13 +236,7 @@ Public Class OptionsFromStartTests
             Assert.True(main.RectangleToScreen(main.ClientRectangle).Contains(pencilAtStart), pencilAtStart.ToString)
 
             main.ShowOptions(1)
-            Find(main, "TextBox4").Text = "x^2+5x+6"
-            main.PopulateSubjects()
-            Dim box As ComboBox = CType(Find(main, "UserChoice1"), ComboBox)
-            For i As Integer = 0 To box.Items.Count - 1
-                If CType(box.Items(i), Subject).userScreen = "Factor using any method" Then box.SelectedIndex = i
-            Next
-            Click(Find(main, "AnswerButton"))
+            SolveTests.Answer(main, "x^2+5x+6", "Factor using any method")
             Dim prob As Problem = CType(GetType(frmPaper).GetField("NewProb", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(paper), Problem)
             ' High detail, straight to the answer, in the large font.
             Assert.Equal(3, prob.detail)

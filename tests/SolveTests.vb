@@ -96,7 +96,7 @@ Public Class SolveTests
     ''' Starts the program as StartTests does, opens a problem page and runs body on it. Message
     ''' boxes are read and closed; whileCalculating runs while the Calculating dialog is up.
     ''' </summary>
-    Private Shared Sub OnPage(ByVal body As Action(Of frmMainSolved, frmPaper, List(Of String)), Optional ByVal whileCalculating As Action(Of frmDialog) = Nothing)
+    Friend Shared Sub OnPage(ByVal body As Action(Of frmMainSolved, frmPaper, List(Of String)), Optional ByVal whileCalculating As Action(Of frmDialog) = Nothing)
         Dim main As frmMainSolved = CType(StartTests.CreateMainForm(), frmMainSolved)
         Dim messages As New List(Of String)
         Dim answer As New Timer With {.Interval = 100}
@@ -134,7 +134,7 @@ Public Class SolveTests
     ''' <summary>
     ''' Types the problem, picks the topic from the topic box and presses Answer.
     ''' </summary>
-    Private Shared Sub Answer(ByVal main As frmMainSolved, ByVal typed As String, ByVal topic As String)
+    Friend Shared Sub Answer(ByVal main As frmMainSolved, ByVal typed As String, ByVal topic As String)
         Find(main, "TextBox4").Text = typed
         main.PopulateSubjects()
         Dim box As ComboBox = CType(Find(main, "UserChoice1"), ComboBox)
