@@ -168,14 +168,6 @@ End Class
 <Collection("SolveTests")>
 Public Class GraphWindowTests
 
-    Public Sub New()
-        For Each name As String In {"splash.bmp", "glossary.txt"}
-            Dim target As String = IO.Path.Combine(Microsoft.VisualBasic.Compatibility.VB6.Support.GetPath(), "Resources", name)
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
-            If Not IO.File.Exists(target) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
-        Next
-    End Sub
-
     Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
         Return parent.Controls.Find(name, True)(0)
     End Function

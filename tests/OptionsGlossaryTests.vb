@@ -180,14 +180,6 @@ Public Class OptionsFromStartTests
 
     Private Const KeyName As String = "SOFTWARE\Galmevex\OptionsFromStartTests"
 
-    Public Sub New()
-        For Each name As String In {"splash.bmp", "glossary.txt"}
-            Dim target As String = Path.Combine(Microsoft.VisualBasic.Compatibility.VB6.Support.GetPath(), "Resources", name)
-            Directory.CreateDirectory(Path.GetDirectoryName(target))
-            If Not File.Exists(target) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
-        Next
-    End Sub
-
     Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
         Return parent.Controls.Find(name, True)(0)
     End Function

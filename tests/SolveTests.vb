@@ -72,14 +72,6 @@ Public Class SolveTests
 
     ' ---- the Answer and Step buttons on the page ----
 
-    Public Sub New()
-        For Each name As String In {"splash.bmp", "glossary.txt"}
-            Dim target As String = Path.Combine(VB6.GetPath(), "Resources", name)
-            Directory.CreateDirectory(Path.GetDirectoryName(target))
-            If Not File.Exists(target) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
-        Next
-    End Sub
-
     Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
         Return parent.Controls.Find(name, True)(0)
     End Function

@@ -12,16 +12,6 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6.Support
 ''' </summary>
 Public Class StartTests
 
-    ' xunit runs a shadow copy of the program, so the files that the start reads beside it are
-    ' copied to where GetPath looks (as in HelpTests).
-    Public Sub New()
-        For Each name As String In {"splash.bmp", "glossary.txt"}
-            Dim target As String = Path.Combine(VB6.GetPath(), "Resources", name)
-            Directory.CreateDirectory(Path.GetDirectoryName(target))
-            If Not File.Exists(target) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
-        Next
-    End Sub
-
     Private Shared Function Find(ByVal parent As Control, ByVal name As String) As Control
         Return parent.Controls.Find(name, True)(0)
     End Function
@@ -90,9 +80,15 @@ Public Class StartTests
     ''' <summary>
     ''' The startup object creates the main form as the framework does (OnCreateMainForm). Each
     ''' start stands for a new process: the shared pencil window that an earlier main window
-    ''' closed with itself is made again.
+    ''' closed with itself is made again. xunit runs a shadow copy of the program, so the files that
+    ''' the start reads beside it are copied to where GetPath looks (as in HelpTests).
     ''' </summary>
     Friend Shared Function CreateMainForm() As Form
+        For Each name As String In {"splash.bmp", "glossary.txt"}
+            Dim target As String = Path.Combine(VB6.GetPath(), "Resources", name)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            If Not File.Exists(target) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", name), target)
+        Next
         Dim pencil As FieldInfo = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.SolvedSpecific").GetField("ChildPencil")
         If CType(pencil.GetValue(Nothing), Form).IsDisposed Then pencil.SetValue(Nothing, New frmPencil)
         Dim appType As Type = GetType(frmMainSolved).Assembly.GetType("algebra2Solved06.My.MyApplication")
