@@ -930,9 +930,9 @@ Public Class ComplexFactorOper
             nextStr &= "+" & tempHolder2.stepTextUnformat(0) & "*"
             initStr &= "+" & tempHolder2.last & "*"
             typeOfMult &= initStr
-            ' A base that is negative or already has an exponent is parenthesized so that the new
-            ' exponent applies to the whole base.
-            If typeOfPower.hasExp Or typeOfPower.isNegative Then
+            ' A base that is negative, already has an exponent or has a coefficient other than one
+            ' is parenthesized so that the new exponent applies to the whole base.
+            If typeOfPower.hasExp Or typeOfPower.isNegative Or Not typeOfPower.numerator.value.isOne Then
                 comboStr &= "(" & typeOfPower.str & ")^n-k^"
                 nextStr &= "(" & typeOfPower.str & ")^" & power & "-" & i & "^"
                 initStr &= "(" & typeOfPower.str & ")^" & power - i & "^"

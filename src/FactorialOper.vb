@@ -14,6 +14,22 @@ Public Class FactorialOper
     ''' The last step is the value of n!.
     ''' </summary>
     Public Function simplify() As StepHolder
-        Throw New NotImplementedException()
+        Dim tempHolder As New StepHolder(Nothing)
+        Dim n As Integer
+        Dim product As String = ""
+        Dim value As Long = 1
+        n = _problemText.Replace("!", "")
+        ' 0! and 1! are 1, so there is nothing to multiply out.
+        If n <= 1 Then
+            tempHolder.add("1", "By definition #" & n & "!=1#.", 2, "", "", False, False, False)
+            Return tempHolder
+        End If
+        For i As Integer = n To 1 Step -1
+            product &= "(" & i & ")"
+            value *= i
+        Next
+        tempHolder.add(product, "Write #" & n & "!# as the product of the whole numbers from #" & n & "# down to #1#.", 2, "", "", False, False, False)
+        tempHolder.add(value, "Multiply.", 2, "", "", False, False, False)
+        Return tempHolder
     End Function
 End Class
