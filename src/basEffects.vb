@@ -678,6 +678,9 @@ Public Module basEffects
         PrintDialog1.AllowPrintToFile = False
         PrintDialog1.Document = PrintDocument1
         PrintDialog1.PrinterSettings = PrintDocument1.PrinterSettings
+        ' Mono's print dialog wraps the document's controller in a status dialog one, which a
+        ' later preview keeps: it printed again and showed no page.
+        Dim printController As PrintController = PrintDocument1.PrintController
 
         Dim result As DialogResult = PrintDialog1.ShowDialog()
 
@@ -685,6 +688,7 @@ Public Module basEffects
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
             PrintDocument1.Print()
         End If
+        PrintDocument1.PrintController = printController
     End Sub
 
     Public Sub GlobalPrintPreview(ByVal PrintDocument1 As System.Drawing.Printing.PrintDocument)

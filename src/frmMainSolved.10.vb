@@ -134,7 +134,7 @@ Partial Public Class frmMainSolved
                         DocString = DocString & MdiChildren(ChildIndex).Text & "<<SEP>>"
                         ' Line breaks become <VBCRLF> so the document stays on one line of the
                         ' file. The loader reverses this.
-                        DocString = DocString & CType(MdiChildren(ChildIndex), frmMathWord).TextBox1.Text.Replace(vbCrLf, "<VBCRLF>")
+                        DocString = DocString & CType(MdiChildren(ChildIndex), frmMathWord).TextBox1.Text.Replace(vbCrLf, vbLf).Replace(vbLf, "<VBCRLF>")
                     End If
                 Next
                 ' Header line: the root name and four child node names, each followed by <<SEP>>.

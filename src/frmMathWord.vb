@@ -162,8 +162,9 @@ Public Class frmMathWord
             OutputStr = BuildStr
 
             ' The spaces around the marker make it a token of its own after the split, so the
-            ' equality test in the wrapping loop can find it.
-            OutputStr = OutputStr.Replace(vbCrLf, " <VBCRLF> ") ' line break
+            ' equality test in the wrapping loop can find it. Mono's TextBox ends a typed line
+            ' with a bare line feed, which counts as a line break too.
+            OutputStr = OutputStr.Replace(vbCrLf, vbLf).Replace(vbLf, " <VBCRLF> ") ' line break
             OutputStr = OutputStr.Replace("<TAB>", "<T> <t>") ' tab
             OutputStr = OutputStr.Replace("<Pi>", "`") ' pi
             OutputStr = OutputStr.Replace("<Theta>", "<Z>T<z>")

@@ -112,4 +112,26 @@ Public Class PrintTests
         Assert.InRange(stepsPlain - stepsGeom, 50, 90)
     End Sub
 
+    ' A document typed over three lines (Mono's TextBox ends a typed line with a bare line feed)
+    ' shows on its page and prints as three lines.
+    <Fact>
+    Public Sub DocumentLinesShowAndPrintAsLines()
+        SolveTests.OnPage(
+            Sub(main, paper, messages)
+                main.LoadNewDocument()
+                Dim doc As frmMathWord = main.MdiChildren.OfType(Of frmMathWord)().Single()
+                doc.Controls.Find("TextBox1", True)(0).Text = "First line" & vbLf & "Second line" & vbLf & "Third line"
+                doc.AddText()
+                Dim printing As PrintDocument = GetType(frmMathWord).GetProperty("PrintDocument1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(doc)
+                printing.PrintController = New PreviewPrintController
+                printing.Print()
+                Dim shown As Bitmap = CType(doc.Controls.Find("PictureBox1", True)(0), PictureBox).BackgroundImage
+                Dim printed As Bitmap = CType(printing.PrintController, PreviewPrintController).GetPreviewPageInfo()(0).Image
+                For Each page As Bitmap In {shown, printed}
+                    Dim rows As List(Of Integer) = InkRows(page, New Rectangle(0, 0, page.Width, page.Height / 2))
+                    Assert.Equal(3, rows.Where(Function(y) Not rows.Contains(y - 1)).Count())
+                Next
+            End Sub)
+    End Sub
+
 End Class
