@@ -100,7 +100,7 @@ Partial Public Class ComplexExprOper
             Return retHold
         Else
             If Not cExprTxt.isComplex Then
-                retHold.merge(New ExprOper(cExprTxt.str, probInfo, False, False, False, False, False, False, False, False, False, False, False, False, False, False).simplify)
+                retHold.merge(New ExprOper(cExprTxt.str, probInfo, False, False, False, False, False, _noReduce, False, False, False, False, False, False, False, False).simplify)
             Else
                 If Not moreOper Then
                     If cExprTxt.isFraction Or cExprTxt.hasRootFactor Then
@@ -127,7 +127,7 @@ Partial Public Class ComplexExprOper
                 Return retHold
             End If
             If Not cExprTxt.isComplex Then
-                retHold.merge(New ExprOper(cExprTxt.str, probInfo, False, False, False, False, False, False, False, False, False, False, False, False, False, False).simplify)
+                retHold.merge(New ExprOper(cExprTxt.str, probInfo, False, False, False, False, False, _noReduce, False, False, False, False, False, False, False, False).simplify)
             End If
             If retHold.last = "" Then
                 cExprTxt = New ComplexExprStr(origExpr)

@@ -30,6 +30,7 @@ Public Class EngineAbsRationalTests
     <InlineData("111", "<F>9/(c+7)<f>=-<F>8/4<f>", "c=-<F>23/2<f>")>
     <InlineData("201", "<F>(9y<E>2<e>+9y-18)/(y-7)<f>", "y$7<N>(-<Z>I<z>,7) U (7,<Z>I<z>)<n>")>
     <InlineData("201", "<F>(6z-9)/(z)<f>", "z$0<N>(-<Z>I<z>,0) U (0,<Z>I<z>)<n>")>
+    <InlineData("201", "<F>(6x<E>2<e>)/(4x)<f>", "x$0<N>(-<Z>I<z>,0) U (0,<Z>I<z>)<n>")>
     <InlineData("201", "<F>(x+1)/(x<E>2<e>-4)<f>", "x$2,x$-2<N>(-<Z>I<z>,-2) U (-2,2) U (2,<Z>I<z>)<n>")>
     <InlineData("201", "<F>1/<R>x-1<r><f>", "x$1,x>=1<N>(1,<Z>I<z>)<n>")>
     <InlineData("201", "<R>x-2<r>+<R>5-x<r>", "x>=2 and x<=5<N>[2,5]<n>")>
