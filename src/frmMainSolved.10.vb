@@ -25,7 +25,7 @@ Partial Public Class frmMainSolved
                 Cursor = Cursors.WaitCursor
                 ' Keeps only the file name without ".bgx". For example, "C:\N\week1.bgx" becomes
                 ' "week1". Any ".bgx" inside the name is removed as well.
-                TreeView1.Nodes(0).Text = SaveFileDialog1.FileName.Substring(SaveFileDialog1.FileName.LastIndexOf("\") + 1).Replace(".bgx", "")
+                TreeView1.Nodes(0).Text = IO.Path.GetFileName(SaveFileDialog1.FileName).Replace(".bgx", "") ' Mono writes the path with "/"
                 Dim File As Integer = FreeFile()
                 FileOpen(File, SaveFileDialog1.FileName, OpenMode.Output)
                 Dim ProblemString As String = ""
@@ -288,6 +288,9 @@ Partial Public Class frmMainSolved
                                     CType(MdiChildren(MdiChildren.Length - 1), frmPaper).UndoRedoClean()
                                 End If
                             End If
+                            ' The page takes the focus before the next window is made, so the input box's
+                            ' LostFocus greys this page: Mono makes a new window active before its Load.
+                            CType(MdiChildren(MdiChildren.Length - 1), frmPaper).Focus()
                         ElseIf ObjectType = 1 Then
                             Dim GraphArray() As String = Split(Lines(i), "<<SEP>>")
                             LoadFormSub(New frmGraph, True, "Graph", 1, False)

@@ -78,6 +78,66 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
+    ''' File > Save Notebook names the notebook after its file, and opening the file (as the program
+    ''' does with a path on its command line) brings back both problem pages with their input.
+    ''' </summary>
+    <Fact>
+    Public Sub ANotebookWithTwoProblemsIsSavedAndOpenedAgain()
+        Dim main As Form = CreateMainForm()
+        Dim saved As String = Path.Combine(VB6.GetPath(), "Notebooks", "Save Test.bgx")
+        File.Delete(saved)
+        Dim click As Action(Of Control) = Sub(c) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Dim messages As String = ""
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is frmSelect Then
+                        Find(f, "TextBox1").Text = "Save Test"
+                        click(Find(f, "ProblemButton"))
+                        Exit For
+                    ElseIf f.Text = "Save Galmevex Notebook" Then
+                        f.AcceptButton.PerformClick() ' the name it suggests
+                        Exit For
+                    ElseIf TypeOf f Is frmDialog AndAlso f.Visible Then
+                        ' Yes closes the open notebook; any other message is a failure.
+                        If Find(f, "Button1").Text <> "Yes" Then messages &= Find(f, "DisplayString").Text & " "
+                        click(Find(f, "Button1"))
+                        Exit For
+                    End If
+                Next
+            End Sub
+        answer.Start()
+        Try
+            main.Show()
+            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+            messages = ""
+            Find(main, "TextBox4").Text = "2x+3=7"
+            Find(main, "ProblemButton").Focus() ' as a click on the toolbar does
+            click(Find(main, "ProblemButton"))
+            Find(main, "TextBox4").Text = "x^2-5x+6=0"
+            main.Menu.MenuItems(0).MenuItems(4).PerformClick() ' File > Save Notebook
+            Dim notebook As TreeView = CType(Find(main, "TreeView1"), TreeView)
+            Assert.Equal("Save Test", notebook.Nodes(0).Text)
+
+            notebook.Nodes(0).Text = ""
+            main.GetType().GetMethod("OpenNotebook", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {saved})
+            For i As Integer = 1 To 10 ' the carets blink
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal("", messages)
+            Assert.Equal("Save Test", notebook.Nodes(0).Text)
+            Assert.Equal({"Problem 1", "Problem 2"}, main.MdiChildren.Select(Function(p) p.Text))
+            Assert.Equal({"2x+3=7", "x^2-5x+6=0"}, main.MdiChildren.Select(Function(p) CType(p, frmPaper).BuildStr))
+        Finally
+            answer.Stop()
+            answer.Dispose()
+            main.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The startup object creates the main form as the framework does (OnCreateMainForm). Each
     ''' start stands for a new process: the shared pencil window that an earlier main window
     ''' closed with itself is made again. xunit runs a shadow copy of the program, so the files that
