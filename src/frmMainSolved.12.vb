@@ -562,6 +562,26 @@ Partial Public Class frmMainSolved
         MenuItem44.Enabled = CType(ActiveMdiChild, frmPaper).MenuItem6.Enabled
     End Sub
 
+    ''' <summary>
+    ''' Mono shows the menu bar of a maximized page from a copy of MainMenu1 that it makes once, when
+    ''' the page is first maximized (Windows shows MainMenu1 itself), so later changes to MainMenu1
+    ''' did not show. Whenever the program is idle, the copy takes MainMenu1's states again; the first
+    ''' item of the copy is the page's own icon menu, and the window list is Mono's own.
+    ''' </summary>
+    Private Sub ShowMenuChanges(ByVal sender As Object, ByVal e As System.EventArgs)
+        If ActiveMdiChild Is Nothing Then Exit Sub
+        Dim MenuCopy As Menu = GetType(Form).GetProperty("WindowManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ActiveMdiChild).MaximizedMenu
+        CopyMenuStates(MainMenu1, MenuCopy, MenuCopy.MenuItems.Count - MainMenu1.MenuItems.Count)
+    End Sub
+    Private Sub CopyMenuStates(ByVal Original As Menu, ByVal MenuCopy As Menu, ByVal Offset As Integer)
+        For Indx As Integer = 0 To Original.MenuItems.Count - 1
+            MenuCopy.MenuItems(Indx + Offset).Visible = Original.MenuItems(Indx).Visible
+            MenuCopy.MenuItems(Indx + Offset).Enabled = Original.MenuItems(Indx).Enabled
+            MenuCopy.MenuItems(Indx + Offset).Checked = Original.MenuItems(Indx).Checked
+            If Not Original.MenuItems(Indx).MdiList Then CopyMenuStates(Original.MenuItems(Indx), MenuCopy.MenuItems(Indx + Offset), 0)
+        Next
+    End Sub
+
     Private Sub MenuItem22_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
         CType(ActiveMdiChild, frmPaper).UndoWord()
     End Sub
@@ -592,6 +612,7 @@ Partial Public Class frmMainSolved
     ''' are taken from the check state of their menu items.
     ''' </summary>
     Private Sub frmMainSolved_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        RemoveHandler Application.Idle, AddressOf ShowMenuChanges
         regKey.SetValue("ShowStepByStep", gShowStepByStep)
         regKey.SetValue("ShowPaperExplanation", gShowPaperExplanation)
         regKey.SetValue("ShowPencil", gShowPencil)

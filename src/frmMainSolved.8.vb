@@ -182,6 +182,7 @@ Partial Public Class frmMainSolved
 
     Private Sub frmMainSolved_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MainPanel.Height = 50
+        AddHandler Application.Idle, AddressOf ShowMenuChanges
         Me.Text = "Galmevex - " & ProductInfo.exeName
         If IS_TRIAL Then Me.Text = Me.Text & " [FREE TRIAL]"
 

@@ -268,6 +268,7 @@ Partial Public Class frmMainSolved
         Dim Indx As Integer
         For Indx = 0 To MdiChildren.Length - 1
             If e.Node.Tag = MdiChildren(Indx).Tag Then
+                ActiveControl = ActiveMdiChild ' Mono raises the active page's Deactivate only while the page, not the tree, holds the focus
                 MdiChildren(Indx).Activate()
                 Exit For
             End If
@@ -521,6 +522,11 @@ Partial Public Class frmMainSolved
         If Not MenuItem31.Checked Then
             PanelNotebook.Dock = DockStyle.None
         End If
+        ' Mono's Dock setter gives a panel back its own height but leaves its window at the height
+        ' it had while it filled the space (Windows resizes the window too), so it hid the panel
+        ' docked after it. A change of width lays the panels out through their windows again.
+        PanelAll.Width += 1
+        PanelAll.Width -= 1
     End Sub
 
     Private Sub MenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem25.Click

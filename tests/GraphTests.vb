@@ -163,7 +163,8 @@ End Class
 ''' <summary>
 ''' The graph window from the program's start: the Graph button after a solved system of
 ''' equations opens its graph with both lines, and the toolbar's Insert shows the Quick Insert
-''' palette on the page, whose buttons write into the graph cell.
+''' palette on the page, whose buttons write into the graph cell; another page chosen in the
+''' Notebook Explorer puts its own toolbar in place of the graph's.
 ''' </summary>
 <Collection("SolveTests")>
 Public Class GraphWindowTests
@@ -207,6 +208,22 @@ Public Class GraphWindowTests
                 Find(graph, "ProbEntry").Text = ""
                 Click(Find(qi, "Sine"))
                 Assert.Equal("sin()", Find(graph, "ProbEntry").Text)
+            End Sub)
+    End Sub
+
+    ' With a graph page active, choosing the problem's node in the Notebook Explorer shows the
+    ' problem's toolbar instead of the graph's.
+    <Fact>
+    Public Sub TheNotebookExplorerShowsThePagesOwnToolbar()
+        SolveTests.OnPage(
+            Sub(main, paper, messages)
+                main.LoadNewGraph()
+                Dim notebook As TreeView = CType(Find(main, "TreeView1"), TreeView)
+                notebook.Focus()
+                notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(0)
+                Assert.Same(paper, main.ActiveMdiChild)
+                Assert.True(Find(main, "PaperPanel").Visible)
+                Assert.False(Find(main, "GraphPanel").Visible)
             End Sub)
     End Sub
 
