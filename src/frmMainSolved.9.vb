@@ -90,6 +90,7 @@ Partial Public Class frmMainSolved
         ' LoadFormSub must run before AddNodeExplorer. Both read the last node under the same
         ' branch to number the tag, so the window and its tree node get the same tag only in this
         ' order.
+        ActiveControl = ActiveMdiChild ' the input box's LostFocus greys the page it leaves: Mono makes a new window active before its Load
         LoadFormSub(New frmPaper, True, "Problem")
         AddNodeExplorer(0, 6, 7, "Problem")
         TextBox4.Focus()
