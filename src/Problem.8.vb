@@ -66,6 +66,9 @@ Partial Public Class Problem
             ' Step 0 is the problem itself, which the page already shows (nextStep starts at 1).
             result.add(New MathString(probIn).replaceFrontPlus, "", LOW_DETAIL)
             If Not sh Is Nothing Then result.merge(sh, True)
+            ' merge(sh, True) takes nothing from a solver without steps (the problem is its own
+            ' answer, as y>2x+1 solved for y); merge(sh) keeps the graph the solver gave it.
+            If Not sh Is Nothing AndAlso sh.stepCount = 0 Then result.merge(sh)
         Catch ex As Exception
             ' A problem the topic can't handle: LoadingTimer_Tick reports it through success.
             _success = False

@@ -58,6 +58,9 @@ Partial Public Class frmPaper
 
         'the page holds the problem without the caret and takes no more input (DoErase undoes this)
         Timer2.Enabled = False
+        ' A question box took the focus and TextBox4_LostFocus greyed the problem; Mono gives the
+        ' focus back only after ClickedSolve is set, when TextBox4_GotFocus no longer blackens it.
+        newfPrint.ForeColor = Color.Black
         UpdateInput(main.TextBox4.Text, PointerLocation, False, True, False)
         ClickedSolve = True
         IsReadOnly = True

@@ -91,6 +91,23 @@ Public Class EngineLinesSystemsTests
         Assert.Equal(answer, SolveTests.Solve("303", typed).results.answer)
     End Sub
 
+    ''' <summary>
+    ''' y>2x+1 on the page, y taken in "Which variable would you like to solve for?": it is
+    ''' already solved, so the page ends on it with no steps and its graph, and the problem greyed
+    ''' while the question box had the focus is drawn black again.
+    ''' </summary>
+    <Fact>
+    Public Sub AnInequalityAlreadySolvedForTheChosenVariableEndsInItsGraph()
+        SolveTests.OnPage(
+            Sub(main, paper, messages)
+                SolveTests.Answer(main, "y>2x+1", "Solve the inequality")
+                Assert.True(paper.ClickedSolve)
+                Assert.True(main.Controls.Find("GraphButton2", True)(0).Enabled)
+                Assert.Equal(Drawing.Color.Black, paper.newfPrint.ForeColor)
+                Assert.Empty(messages)
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub ASolvedIntervalIsLeftAsItIs()
         Assert.Equal(0, New MultiInequalityOper("-2<x<+3", "x", New ProblemInfo).solve(False).stepCount)

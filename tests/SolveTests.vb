@@ -86,7 +86,8 @@ Public Class SolveTests
 
     ''' <summary>
     ''' Starts the program as StartTests does, opens a problem page and runs body on it. Message
-    ''' boxes are read and closed; whileCalculating runs while the Calculating dialog is up.
+    ''' boxes are read and closed, questions answered OK; whileCalculating runs while the
+    ''' Calculating dialog is up.
     ''' </summary>
     Friend Shared Sub OnPage(ByVal body As Action(Of frmMainSolved, frmPaper, List(Of String)), Optional ByVal whileCalculating As Action(Of frmDialog) = Nothing)
         Dim main As frmMainSolved = CType(StartTests.CreateMainForm(), frmMainSolved)
@@ -100,7 +101,9 @@ Public Class SolveTests
                         Click(Find(f, "ProblemButton"))
                         Exit For
                     ElseIf TypeOf f Is frmDialog AndAlso f.Visible Then
-                        If Find(f, "DisplayString").Visible Then
+                        If Find(f, "DropDownList").Visible Then
+                            Click(Find(f, "Button1")) ' a question (FDropDownBox): OK takes the choice it offers
+                        ElseIf Find(f, "DisplayString").Visible Then
                             messages.Add(Find(f, "DisplayString").Text)
                             f.Close()
                         ElseIf whileCalculating IsNot Nothing Then
