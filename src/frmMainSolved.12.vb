@@ -566,10 +566,11 @@ Partial Public Class frmMainSolved
     ''' Mono shows the menu bar of a maximized page from a copy of MainMenu1 that it makes once, when
     ''' the page is first maximized (Windows shows MainMenu1 itself), so later changes to MainMenu1
     ''' did not show. Whenever the program is idle, the copy takes MainMenu1's states again; the first
-    ''' item of the copy is the page's own icon menu, and the window list is Mono's own.
+    ''' item of the copy is the page's own icon menu, and the window list is Mono's own. The copy
+    ''' shows only while the page is maximized, so only then is it brought up to date.
     ''' </summary>
     Private Sub ShowMenuChanges(ByVal sender As Object, ByVal e As System.EventArgs)
-        If ActiveMdiChild Is Nothing Then Exit Sub
+        If ActiveMdiChild Is Nothing OrElse ActiveMdiChild.WindowState <> FormWindowState.Maximized Then Exit Sub
         Dim MenuCopy As Menu = GetType(Form).GetProperty("WindowManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ActiveMdiChild).MaximizedMenu
         CopyMenuStates(MainMenu1, MenuCopy, MenuCopy.MenuItems.Count - MainMenu1.MenuItems.Count)
     End Sub
