@@ -162,6 +162,10 @@ Partial Public Class frmBrowser
     End Sub
 
     Private Sub LabelDefault_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LabelDefault.LinkClicked
-        Process.Start(Me.FlatComboBox6.Text)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            Process.Start("xdg-open", Me.FlatComboBox6.Text) ' Mono finds the opener for an address but never runs it
+        Else
+            Process.Start(Me.FlatComboBox6.Text)
+        End If
     End Sub
 End Class

@@ -182,7 +182,7 @@ Partial Public Class frmMainSolved
 
     Private Sub frmMainSolved_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MainPanel.Height = 50
-        AddHandler Application.Idle, AddressOf ShowMenuChanges
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler Application.Idle, AddressOf ShowMenuChanges ' the menu copy that it updates is Mono's own
         Me.Text = "Galmevex - " & ProductInfo.exeName
         If IS_TRIAL Then Me.Text = Me.Text & " [FREE TRIAL]"
 

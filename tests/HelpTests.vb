@@ -69,4 +69,27 @@ Public Class HelpTests
         End Using
     End Sub
 
+    ' "Default Browser >>" hands the window's address to the system's browser; BROWSER names a
+    ' script that writes down what it is given.
+    <Fact>
+    Public Sub DefaultBrowserIsGivenTheAddress()
+        Dim script As String = Path.GetTempFileName()
+        Dim opened As String = script & ".txt"
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$@"" >> " & opened & vbLf)
+        Process.Start("chmod", "+x " & script).WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", script)
+        Using frm As New frmBrowser()
+            frm.Show()
+            frm.NavigateTo("http://www.mathsolver.example/algebra_2.htm")
+            Dim link As LinkLabel = CType(frm.Controls.Find("LabelDefault", True)(0), LinkLabel)
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+        End Using
+        Dim waited As Integer = 0
+        While Not File.Exists(opened) AndAlso waited < 100
+            Threading.Thread.Sleep(100)
+            waited += 1
+        End While
+        Assert.Equal("http://www.mathsolver.example/algebra_2.htm", File.ReadAllText(opened).Trim())
+    End Sub
+
 End Class
