@@ -176,6 +176,7 @@ Partial Public Class frmGraph
     End Sub
 
     Private Sub frmGraph_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        GraphDeactivate() ' Mono raises no Deactivate for a page that closes; removing its node may choose the next page
         CloseGraph(CStr(Tag))
     End Sub
 

@@ -270,7 +270,15 @@ Partial Public Class frmMainSolved
         For Indx = 0 To MdiChildren.Length - 1
             If e.Node.Tag = MdiChildren(Indx).Tag Then
                 ActiveControl = ActiveMdiChild ' Mono raises the active page's Deactivate only while the page, not the tree, holds the focus
+                ' A page left for a page being made (while a notebook opens, or from the toolbar) can keep a
+                ' control it no longer holds the focus in. During Activate that control takes the focus back, and
+                ' Mono then raises no Activated, so Mono's field for it is cleared, as Mono clears it when another
+                ' page is chosen. Such a page was also scrolled while Mono kept it small: that offset changes once
+                ' the page is full size again, and the page goes back to its top, as frmGraph_Shown puts it.
+                Dim Scrolled As Point = MdiChildren(Indx).AutoScrollPosition
+                If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not MdiChildren(Indx).ContainsFocus Then GetType(ContainerControl).GetField("active_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(MdiChildren(Indx), Nothing)
                 MdiChildren(Indx).Activate()
+                If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso MdiChildren(Indx).AutoScrollPosition <> Scrolled Then MdiChildren(Indx).AutoScrollPosition = New Point(0, 0)
                 Exit For
             End If
         Next

@@ -345,6 +345,7 @@ Public Class frmMathWord
     Private Sub frmMathWord_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Dim I As Integer
         Dim C1 As TreeNode
+        CType(MdiParent, frmMainSolved).DocPanel.Visible = False ' Mono raises no Deactivate for a page that closes
         ' Removes the first node under Nodes(0).Nodes(3) whose Tag equals this form's Tag.
         For I = 0 To CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(3).GetNodeCount(False)
             C1 = CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(3).Nodes(I)

@@ -534,6 +534,7 @@ Public Class frmPracticeTest
 
     Private Sub frmPracticeTest_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Dim count As Integer
+        CType(MdiParent, frmMainSolved).TestPanel.Visible = False ' Mono raises no Deactivate for a page that closes
         For count = 0 To CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(2).GetNodeCount(False)
             Dim checkNode As TreeNode
             checkNode = CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(2).Nodes(count)

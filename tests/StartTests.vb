@@ -79,7 +79,8 @@ Public Class StartTests
 
     ''' <summary>
     ''' File > Save Notebook names the notebook after its file, and opening the file (as the program
-    ''' does with a path on its command line) brings back both problem pages with their input.
+    ''' does with a path on its command line) brings back both problem pages with their input, the
+    ''' graph and the document; each page shows its own toolbar, then and in a new notebook.
     ''' </summary>
     <Fact>
     Public Sub ANotebookWithTwoProblemsIsSavedAndOpenedAgain()
@@ -116,6 +117,8 @@ Public Class StartTests
             Find(main, "ProblemButton").Focus() ' as a click on the toolbar does
             click(Find(main, "ProblemButton"))
             Find(main, "TextBox4").Text = "x^2-5x+6=0"
+            CType(main, frmMainSolved).LoadNewGraph()
+            CType(main, frmMainSolved).LoadNewDocument()
             main.Menu.MenuItems(0).MenuItems(4).PerformClick() ' File > Save Notebook
             Dim notebook As TreeView = CType(Find(main, "TreeView1"), TreeView)
             Assert.Equal("Save Test", notebook.Nodes(0).Text)
@@ -128,8 +131,24 @@ Public Class StartTests
             Next
             Assert.Equal("", messages)
             Assert.Equal("Save Test", notebook.Nodes(0).Text)
-            Assert.Equal({"Problem 1", "Problem 2"}, main.MdiChildren.Select(Function(p) p.Text))
-            Assert.Equal({"2x+3=7", "x^2-5x+6=0"}, main.MdiChildren.Select(Function(p) CType(p, frmPaper).BuildStr))
+            Assert.Equal({"Problem 1", "Problem 2", "Graph 1", "Document 1"}, main.MdiChildren.Select(Function(p) p.Text))
+            Assert.Equal({"2x+3=7", "x^2-5x+6=0"}, main.MdiChildren.OfType(Of frmPaper).Select(Function(p) p.BuildStr))
+
+            ' Each page chosen in the Notebook Explorer shows its own toolbar, the graph at its top.
+            notebook.Focus()
+            notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(0)
+            Assert.True(Find(main, "PaperPanel").Visible)
+            notebook.SelectedNode = notebook.Nodes(0).Nodes(1).Nodes(0)
+            Assert.True(Find(main, "GraphPanel").Visible)
+            Assert.False(Find(main, "PaperPanel").Visible)
+            Assert.Equal(0, main.MdiChildren(2).AutoScrollPosition.Y)
+
+            ' A new notebook shows its problem page's toolbar only: the others went with their pages.
+            main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+            Assert.IsType(Of frmPaper)(main.MdiChildren.Single())
+            Assert.True(Find(main, "PaperPanel").Visible)
+            Assert.False(Find(main, "GraphPanel").Visible)
+            Assert.False(Find(main, "DocPanel").Visible)
         Finally
             answer.Stop()
             answer.Dispose()
