@@ -519,7 +519,11 @@ Partial Public Class frmGraph
                 Dim text As String = NewPic(i).Text.Trim
                 If text <> "" Then
                     EntryPoints(i) = ParsePoints(text)
-                    If EntryPoints(i) Is Nothing Then
+                    If EntryPoints(i) Is Nothing And FixInput(text).Contains("<C>") Then
+                        ' Input whose display form marks a wrong part is not graphed, as ChapterMenu takes no problem from it.
+                        Evaluators(i) = New GraphEvaluate()
+                        EntryValid(i) = False
+                    ElseIf EntryPoints(i) Is Nothing Then
                         Try
                             Evaluators(i) = New GraphEvaluate(GraphString(text), GXMin, GXMax)
                             EntryValid(i) = Evaluators(i).checkValid

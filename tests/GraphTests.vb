@@ -158,6 +158,20 @@ Public Class GraphTests
         Assert.Equal(xs, String.Join(",", result))
     End Sub
 
+    ' An entry that the display notation marks as wrong (y=)( is shown y=?)( ) cannot be graphed,
+    ' at once; the line in the other cell is still drawn.
+    <Fact>
+    Public Sub AnEntryMarkedAsWrongCannotBeGraphed()
+        basEffects.ProductInfo = New ProductName(True) With {.isAlgebra2 = True}
+        Dim graph As New frmGraph
+        graph.NewPic(1).Text = "y=2x+1"
+        graph.Controls.Find("ProbEntry", True)(0).Text = "y=)("
+        WizText = ""
+        Assert.True(Threading.Tasks.Task.Run(Sub() graph.CreateGraph(False)).Wait(60000), "graphing y=)( never ends")
+        Assert.Contains("cannot be graphed", WizText)
+        Assert.True(Inked(Cell(graph), 2, 5, Red), "y=2x+1")
+    End Sub
+
 End Class
 
 ''' <summary>
