@@ -360,6 +360,13 @@ Partial Public Class frmMainSolved
             WizExtraSteps = ""
             WizHelp = ""
         End If
+        ' Mono shows the page behind the closing one without raising its Activated if the page kept a control
+        ' it no longer holds the focus in (see TreeView1_AfterSelect), so Mono's field for it is cleared.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            For Each page As Form In MdiChildren
+                If Not page.ContainsFocus Then GetType(ContainerControl).GetField("active_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(page, Nothing)
+            Next
+        End If
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -14,6 +14,8 @@ Partial Public Class frmPaper
 
     Private Sub frmPaper_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         CType(MdiParent, frmMainSolved).PaperPanel.Visible = False ' Mono raises no Deactivate for a page that closes
+        CType(MdiParent, frmMainSolved).MenuItem16.Visible = False
+        CType(MdiParent, frmMainSolved).MenuItem16.Enabled = False
         'see if there is any element in the window menu -looking for me
         Dim tn As TreeNode
         For it As Integer = 0 To CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(0).GetNodeCount(False) - 1

@@ -157,6 +157,80 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
+    ''' Closing a page in a notebook with every kind of page, opened from its file: the page shown
+    ''' next shows only its own toolbar and menus.
+    ''' </summary>
+    <Fact>
+    Public Sub AProblemPageClosedWithADocumentNextTakesItsEditMenuAlong()
+        WithEveryKindOfPageOpened(
+            Sub(main, notebook)
+                notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(1) ' Problem 2, with Document 1 behind it
+                main.Menu.MenuItems(0).MenuItems(2).PerformClick() ' File > Close
+                Assert.Equal("Document 1", main.ActiveMdiChild.Text)
+                Assert.True(Find(main, "DocPanel").Visible)
+                Assert.False(main.Menu.MenuItems(1).Visible) ' Edit
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDocumentClosedAfterTheOpenShowsTheTestPageWithItsToolbar()
+        WithEveryKindOfPageOpened(
+            Sub(main, notebook)
+                main.Menu.MenuItems(0).MenuItems(2).PerformClick() ' File > Close
+                Assert.Equal("Test 1", main.ActiveMdiChild.Text)
+                Assert.True(Find(main, "TestPanel").Visible)
+            End Sub)
+    End Sub
+
+    ''' <summary>Saves a notebook of two problems, a graph, a test and a document, opens it and hands it on (Document 1 shown).</summary>
+    Private Shared Sub WithEveryKindOfPageOpened(ByVal check As Action(Of Form, TreeView))
+        Dim main As Form = CreateMainForm()
+        Dim saved As String = Path.Combine(VB6.GetPath(), "Notebooks", "Close Test.bgx")
+        File.Delete(saved)
+        Dim click As Action(Of Control) = Sub(c) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is frmSelect Then
+                        Find(f, "TextBox1").Text = "Close Test"
+                        click(Find(f, "ProblemButton"))
+                    ElseIf TypeOf f Is frmTopics Then
+                        click(Find(f, "OKButton")) ' the first topic
+                    ElseIf f.Text = "Save Galmevex Notebook" Then
+                        f.AcceptButton.PerformClick()
+                    ElseIf TypeOf f Is frmDialog AndAlso f.Visible Then
+                        click(Find(f, "Button1")) ' Yes, close the open notebook
+                    Else
+                        Continue For
+                    End If
+                    Exit For
+                Next
+            End Sub
+        answer.Start()
+        Try
+            main.Show()
+            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+            Find(main, "TextBox4").Text = "2x+3=7"
+            Find(main, "ProblemButton").Focus()
+            click(Find(main, "ProblemButton"))
+            Find(main, "TextBox4").Text = "x^2-5x+6=0"
+            CType(main, frmMainSolved).LoadNewGraph()
+            main.GetType().GetMethod("LoadNewTest", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
+            CType(main, frmMainSolved).LoadNewDocument()
+            main.Menu.MenuItems(0).MenuItems(4).PerformClick() ' File > Save Notebook
+            main.GetType().GetMethod("OpenNotebook", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {saved})
+            Application.DoEvents()
+            Assert.Equal("Document 1", main.ActiveMdiChild.Text)
+            check(main, CType(Find(main, "TreeView1"), TreeView))
+        Finally
+            answer.Stop()
+            answer.Dispose()
+            main.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The startup object creates the main form as the framework does (OnCreateMainForm). Each
     ''' start stands for a new process: the shared pencil window that an earlier main window
     ''' closed with itself is made again. xunit runs a shadow copy of the program, so the files that
