@@ -361,12 +361,18 @@ Partial Public Class frmMainSolved
             WizHelp = ""
         End If
         ' Mono shows the page behind the closing one without raising its Activated if the page kept a control
-        ' it no longer holds the focus in (see TreeView1_AfterSelect), so Mono's field for it is cleared.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then
-            For Each page As Form In MdiChildren
-                If Not page.ContainsFocus Then GetType(ContainerControl).GetField("active_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(page, Nothing)
-            Next
-        End If
+        ' it no longer holds the focus in (see TreeView1_AfterSelect).
+        For Each page As Form In MdiChildren
+            ClearKeptControl(page)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Where Mono runs, a page that doesn't hold the focus loses the control it kept: Mono raises no Activated
+    ''' when that control takes the focus back, and clears its field itself when another page is chosen.
+    ''' </summary>
+    Private Sub ClearKeptControl(ByVal page As Form)
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not page.ContainsFocus Then GetType(ContainerControl).GetField("active_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(page, Nothing)
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -276,7 +276,7 @@ Partial Public Class frmMainSolved
                 ' page is chosen. Such a page was also scrolled while Mono kept it small: that offset changes once
                 ' the page is full size again, and the page goes back to its top, as frmGraph_Shown puts it.
                 Dim Scrolled As Point = MdiChildren(Indx).AutoScrollPosition
-                If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not MdiChildren(Indx).ContainsFocus Then GetType(ContainerControl).GetField("active_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(MdiChildren(Indx), Nothing)
+                ClearKeptControl(MdiChildren(Indx))
                 MdiChildren(Indx).Activate()
                 If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso MdiChildren(Indx).AutoScrollPosition <> Scrolled Then MdiChildren(Indx).AutoScrollPosition = New Point(0, 0)
                 Exit For

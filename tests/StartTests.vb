@@ -84,6 +84,60 @@ Public Class StartTests
     ''' </summary>
     <Fact>
     Public Sub ANotebookWithTwoProblemsIsSavedAndOpenedAgain()
+        WithNotebookSavedAndOpened(False,
+            Sub(main, notebook)
+                Assert.Equal({"Problem 1", "Problem 2", "Graph 1", "Document 1"}, main.MdiChildren.Select(Function(p) p.Text))
+                Assert.Equal({"2x+3=7", "x^2-5x+6=0"}, main.MdiChildren.OfType(Of frmPaper).Select(Function(p) p.BuildStr))
+
+                ' Each page chosen in the Notebook Explorer shows its own toolbar, the graph at its top.
+                notebook.Focus()
+                notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(0)
+                Assert.True(Find(main, "PaperPanel").Visible)
+                notebook.SelectedNode = notebook.Nodes(0).Nodes(1).Nodes(0)
+                Assert.True(Find(main, "GraphPanel").Visible)
+                Assert.False(Find(main, "PaperPanel").Visible)
+                Assert.Equal(0, main.MdiChildren(2).AutoScrollPosition.Y)
+
+                ' A new notebook shows its problem page's toolbar only: the others went with their pages.
+                main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
+                Assert.IsType(Of frmPaper)(main.MdiChildren.Single())
+                Assert.True(Find(main, "PaperPanel").Visible)
+                Assert.False(Find(main, "GraphPanel").Visible)
+                Assert.False(Find(main, "DocPanel").Visible)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Closing a page in a notebook with every kind of page, opened from its file: the page shown
+    ''' next shows only its own toolbar and menus.
+    ''' </summary>
+    <Fact>
+    Public Sub AProblemPageClosedWithADocumentNextTakesItsEditMenuAlong()
+        WithNotebookSavedAndOpened(True,
+            Sub(main, notebook)
+                notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(1) ' Problem 2, with Document 1 behind it
+                main.Menu.MenuItems(0).MenuItems(2).PerformClick() ' File > Close
+                Assert.Equal("Document 1", main.ActiveMdiChild.Text)
+                Assert.True(Find(main, "DocPanel").Visible)
+                Assert.False(main.Menu.MenuItems(1).Visible) ' Edit
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDocumentClosedAfterTheOpenShowsTheTestPageWithItsToolbar()
+        WithNotebookSavedAndOpened(True,
+            Sub(main, notebook)
+                main.Menu.MenuItems(0).MenuItems(2).PerformClick() ' File > Close
+                Assert.Equal("Test 1", main.ActiveMdiChild.Text)
+                Assert.True(Find(main, "TestPanel").Visible)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Saves a new notebook of two problems, a graph, a test if asked, and a document, opens its file
+    ''' and hands it on, Document 1 shown.
+    ''' </summary>
+    Private Shared Sub WithNotebookSavedAndOpened(ByVal withTest As Boolean, ByVal check As Action(Of Form, TreeView))
         Dim main As Form = CreateMainForm()
         Dim saved As String = Path.Combine(VB6.GetPath(), "Notebooks", "Save Test.bgx")
         File.Delete(saved)
@@ -96,6 +150,9 @@ Public Class StartTests
                     If TypeOf f Is frmSelect Then
                         Find(f, "TextBox1").Text = "Save Test"
                         click(Find(f, "ProblemButton"))
+                        Exit For
+                    ElseIf TypeOf f Is frmTopics Then
+                        click(Find(f, "OKButton")) ' the first topic
                         Exit For
                     ElseIf f.Text = "Save Galmevex Notebook" Then
                         f.AcceptButton.PerformClick() ' the name it suggests
@@ -118,6 +175,7 @@ Public Class StartTests
             click(Find(main, "ProblemButton"))
             Find(main, "TextBox4").Text = "x^2-5x+6=0"
             CType(main, frmMainSolved).LoadNewGraph()
+            If withTest Then main.GetType().GetMethod("LoadNewTest", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
             CType(main, frmMainSolved).LoadNewDocument()
             main.Menu.MenuItems(0).MenuItems(4).PerformClick() ' File > Save Notebook
             Dim notebook As TreeView = CType(Find(main, "TreeView1"), TreeView)
@@ -131,98 +189,8 @@ Public Class StartTests
             Next
             Assert.Equal("", messages)
             Assert.Equal("Save Test", notebook.Nodes(0).Text)
-            Assert.Equal({"Problem 1", "Problem 2", "Graph 1", "Document 1"}, main.MdiChildren.Select(Function(p) p.Text))
-            Assert.Equal({"2x+3=7", "x^2-5x+6=0"}, main.MdiChildren.OfType(Of frmPaper).Select(Function(p) p.BuildStr))
-
-            ' Each page chosen in the Notebook Explorer shows its own toolbar, the graph at its top.
-            notebook.Focus()
-            notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(0)
-            Assert.True(Find(main, "PaperPanel").Visible)
-            notebook.SelectedNode = notebook.Nodes(0).Nodes(1).Nodes(0)
-            Assert.True(Find(main, "GraphPanel").Visible)
-            Assert.False(Find(main, "PaperPanel").Visible)
-            Assert.Equal(0, main.MdiChildren(2).AutoScrollPosition.Y)
-
-            ' A new notebook shows its problem page's toolbar only: the others went with their pages.
-            main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
-            Assert.IsType(Of frmPaper)(main.MdiChildren.Single())
-            Assert.True(Find(main, "PaperPanel").Visible)
-            Assert.False(Find(main, "GraphPanel").Visible)
-            Assert.False(Find(main, "DocPanel").Visible)
-        Finally
-            answer.Stop()
-            answer.Dispose()
-            main.Close()
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' Closing a page in a notebook with every kind of page, opened from its file: the page shown
-    ''' next shows only its own toolbar and menus.
-    ''' </summary>
-    <Fact>
-    Public Sub AProblemPageClosedWithADocumentNextTakesItsEditMenuAlong()
-        WithEveryKindOfPageOpened(
-            Sub(main, notebook)
-                notebook.SelectedNode = notebook.Nodes(0).Nodes(0).Nodes(1) ' Problem 2, with Document 1 behind it
-                main.Menu.MenuItems(0).MenuItems(2).PerformClick() ' File > Close
-                Assert.Equal("Document 1", main.ActiveMdiChild.Text)
-                Assert.True(Find(main, "DocPanel").Visible)
-                Assert.False(main.Menu.MenuItems(1).Visible) ' Edit
-            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub TheDocumentClosedAfterTheOpenShowsTheTestPageWithItsToolbar()
-        WithEveryKindOfPageOpened(
-            Sub(main, notebook)
-                main.Menu.MenuItems(0).MenuItems(2).PerformClick() ' File > Close
-                Assert.Equal("Test 1", main.ActiveMdiChild.Text)
-                Assert.True(Find(main, "TestPanel").Visible)
-            End Sub)
-    End Sub
-
-    ''' <summary>Saves a notebook of two problems, a graph, a test and a document, opens it and hands it on (Document 1 shown).</summary>
-    Private Shared Sub WithEveryKindOfPageOpened(ByVal check As Action(Of Form, TreeView))
-        Dim main As Form = CreateMainForm()
-        Dim saved As String = Path.Combine(VB6.GetPath(), "Notebooks", "Close Test.bgx")
-        File.Delete(saved)
-        Dim click As Action(Of Control) = Sub(c) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If TypeOf f Is frmSelect Then
-                        Find(f, "TextBox1").Text = "Close Test"
-                        click(Find(f, "ProblemButton"))
-                    ElseIf TypeOf f Is frmTopics Then
-                        click(Find(f, "OKButton")) ' the first topic
-                    ElseIf f.Text = "Save Galmevex Notebook" Then
-                        f.AcceptButton.PerformClick()
-                    ElseIf TypeOf f Is frmDialog AndAlso f.Visible Then
-                        click(Find(f, "Button1")) ' Yes, close the open notebook
-                    Else
-                        Continue For
-                    End If
-                    Exit For
-                Next
-            End Sub
-        answer.Start()
-        Try
-            main.Show()
-            If main.MdiChildren.Length = 0 Then main.Menu.MenuItems(0).MenuItems(0).MenuItems(0).PerformClick() ' File > New > Notebook
-            Find(main, "TextBox4").Text = "2x+3=7"
-            Find(main, "ProblemButton").Focus()
-            click(Find(main, "ProblemButton"))
-            Find(main, "TextBox4").Text = "x^2-5x+6=0"
-            CType(main, frmMainSolved).LoadNewGraph()
-            main.GetType().GetMethod("LoadNewTest", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
-            CType(main, frmMainSolved).LoadNewDocument()
-            main.Menu.MenuItems(0).MenuItems(4).PerformClick() ' File > Save Notebook
-            main.GetType().GetMethod("OpenNotebook", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {saved})
-            Application.DoEvents()
             Assert.Equal("Document 1", main.ActiveMdiChild.Text)
-            check(main, CType(Find(main, "TreeView1"), TreeView))
+            check(main, notebook)
         Finally
             answer.Stop()
             answer.Dispose()
