@@ -302,11 +302,12 @@ Partial Public Class frmGraph
 
     ''' <summary>
     ''' The entry as GraphEvaluate takes it. Terms without y on the left go over to the right, first:
-    ''' GraphEvaluate reads the x terms of a conic from the right side, so x^2+y^2=9 is taken as
-    ''' y^2=-x^2+9 and drawn as the circle. A y side written on the right (x=(y+2)^2+2) changes
-    ''' places with the left, and polynomial sides are multiplied out with their like terms
-    ''' combined in descending order, as GraphEvaluate reads a conic's coefficients term by term:
-    ''' 9(x-9)^2+8(y-3)^2=9 is taken as 8y^2-48y+72=-9x^2+162x-720.
+    ''' GraphEvaluate reads the x terms from the right side, so x^2+y^2=9 is taken as y^2=-x^2+9
+    ''' and drawn as the circle. A y side written on the right (x=(y+2)^2+2) changes places with
+    ''' the left, and polynomial sides are multiplied out with their like terms combined in
+    ''' descending order, as GraphEvaluate reads a conic's coefficients term by term; the terms
+    ''' without y that multiplying out the y side gives go over too: 9(x-9)^2+8(y-3)^2=9 is taken
+    ''' as 8y^2-48y=-9x^2+162x-792, and 2(y-x)=4 as 2y=2x+4.
     ''' </summary>
     Private Function GraphString(ByVal text As String) As String
         Dim tagged As String = FixInput(text)
@@ -317,23 +318,31 @@ Partial Public Class frmGraph
         If changed Then eq = New EquationStr(eq.rightSide.str & eq.flipEqual & eq.leftSide.str)
         Dim yTerms As String = ""
         Dim moved As String = ""
-        For Each term As ComplexExprStr In eq.leftSide.getExprAll
-            If term.hasVariable("y") Then
-                yTerms &= term.str
-            ElseIf term.str.StartsWith("+") Then
-                moved &= "-" & term.str.Substring(1)
-            ElseIf term.str.StartsWith("-") Then
-                moved &= "+" & term.str.Substring(1)
-            Else
-                moved &= "-" & term.str
-            End If
-        Next
+        Dim splitLeft As Action(Of ComplexPolyStr) =
+            Sub(leftSide As ComplexPolyStr)
+                For Each term As ComplexExprStr In leftSide.getExprAll
+                    If term.hasVariable("y") Then
+                        yTerms &= term.str
+                    ElseIf term.str.StartsWith("+") Then
+                        moved &= "-" & term.str.Substring(1)
+                    ElseIf term.str.StartsWith("-") Then
+                        moved &= "+" & term.str.Substring(1)
+                    Else
+                        moved &= "-" & term.str
+                    End If
+                Next
+            End Sub
+        splitLeft(eq.leftSide)
         If yTerms = "" Then Return tagged
         Dim rightSide As String = moved & eq.rightSide.str
         If moved <> "" Then changed = True
         If Regex.IsMatch(yTerms & rightSide, "^[0-9xy\+\-\^\(\)/\.]+$") Then
             Dim simpler As String = New PolyOper(yTerms, New ProblemInfo).simplify().last
-            If simpler <> "" Then yTerms = simpler : changed = True
+            If simpler <> "" Then
+                yTerms = "" : moved = "" : changed = True
+                splitLeft(New ComplexPolyStr(simpler))
+                rightSide = moved & rightSide
+            End If
             simpler = New PolyOper(rightSide, New ProblemInfo).simplify().last
             If simpler <> "" Then rightSide = simpler : changed = True
         End If
