@@ -301,7 +301,8 @@ Partial Public Class frmGraph
     End Function
 
     ''' <summary>
-    ''' The entry as GraphEvaluate takes it. Terms without y on the left go over to the right, first:
+    ''' The entry, in display notation (FixInput), as GraphEvaluate takes it. Terms without y on
+    ''' the left go over to the right, first:
     ''' GraphEvaluate reads the x terms from the right side, so x^2+y^2=9 is taken as y^2=-x^2+9
     ''' and drawn as the circle. A y side written on the right (x=(y+2)^2+2) changes places with
     ''' the left, and polynomial sides are multiplied out with their like terms combined in
@@ -309,8 +310,7 @@ Partial Public Class frmGraph
     ''' without y that multiplying out the y side gives go over too: 9(x-9)^2+8(y-3)^2=9 is taken
     ''' as 8y^2-48y=-9x^2+162x-792, and 2(y-x)=4 as 2y=2x+4.
     ''' </summary>
-    Private Function GraphString(ByVal text As String) As String
-        Dim tagged As String = FixInput(text)
+    Private Function GraphString(ByVal tagged As String) As String
         Dim internal As String = New Problem("").addInitialPlusSigns(tagged)
         Dim eq As New EquationStr(internal)
         If eq.equal = "" Then Return tagged
@@ -528,13 +528,14 @@ Partial Public Class frmGraph
                 Dim text As String = NewPic(i).Text.Trim
                 If text <> "" Then
                     EntryPoints(i) = ParsePoints(text)
-                    If EntryPoints(i) Is Nothing And FixInput(text).Contains("<C>") Then
+                    Dim tagged As String = FixInput(text)
+                    If EntryPoints(i) Is Nothing And tagged.Contains("<C>") Then
                         ' Input whose display form marks a wrong part is not graphed, as ChapterMenu takes no problem from it.
                         Evaluators(i) = New GraphEvaluate()
                         EntryValid(i) = False
                     ElseIf EntryPoints(i) Is Nothing Then
                         Try
-                            Evaluators(i) = New GraphEvaluate(GraphString(text), GXMin, GXMax)
+                            Evaluators(i) = New GraphEvaluate(GraphString(tagged), GXMin, GXMax)
                             EntryValid(i) = Evaluators(i).checkValid
                         Catch ex As Exception
                             Evaluators(i) = New GraphEvaluate()
