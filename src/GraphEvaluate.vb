@@ -1092,6 +1092,9 @@ Public Class GraphEvaluate
                 If yEq.last <> "" Then
 
                     _rightSide = Me.formatItForEvaluate(New EquationStr(yEq.last).rightSide.initStr.replaceFrontPlus)
+                    _leftB = 1
+                    _leftA = 0
+                    _leftC = 0
                     ' The same split is done for an equation in y only, with the second root going
                     ' to _altYEqual.
                     If InStr(yEq.last, ",") > 0 Then

@@ -308,7 +308,8 @@ Partial Public Class frmGraph
     ''' the left, and polynomial sides are multiplied out with their like terms combined in
     ''' descending order, as GraphEvaluate reads a conic's coefficients term by term; the terms
     ''' without y that multiplying out the y side gives go over too: 9(x-9)^2+8(y-3)^2=9 is taken
-    ''' as 8y^2-48y=-9x^2+162x-792, and 2(y-x)=4 as 2y=2x+4.
+    ''' as 8y^2-48y=-9x^2+162x-792, and 2(y-x)=4 as 2y=2x+4. Terms with y on the right go
+    ''' over to the left the same way: y+x=2(y-1) is taken as -y=-x-2.
     ''' </summary>
     Private Function GraphString(ByVal tagged As String) As String
         Dim internal As String = New Problem("").addInitialPlusSigns(tagged)
@@ -318,18 +319,11 @@ Partial Public Class frmGraph
         If changed Then eq = New EquationStr(eq.rightSide.str & eq.flipEqual & eq.leftSide.str)
         Dim yTerms As String = ""
         Dim moved As String = ""
+        Dim negate As Func(Of String, String) = Function(term As String) If(term.StartsWith("+"), "-" & term.Substring(1), If(term.StartsWith("-"), "+" & term.Substring(1), "-" & term))
         Dim splitLeft As Action(Of ComplexPolyStr) =
             Sub(leftSide As ComplexPolyStr)
                 For Each term As ComplexExprStr In leftSide.getExprAll
-                    If term.hasVariable("y") Then
-                        yTerms &= term.str
-                    ElseIf term.str.StartsWith("+") Then
-                        moved &= "-" & term.str.Substring(1)
-                    ElseIf term.str.StartsWith("-") Then
-                        moved &= "+" & term.str.Substring(1)
-                    Else
-                        moved &= "-" & term.str
-                    End If
+                    If term.hasVariable("y") Then yTerms &= term.str Else moved &= negate(term.str)
                 Next
             End Sub
         splitLeft(eq.leftSide)
@@ -345,6 +339,15 @@ Partial Public Class frmGraph
             End If
             simpler = New PolyOper(rightSide, New ProblemInfo).simplify().last
             If simpler <> "" Then rightSide = simpler : changed = True
+            If New ComplexPolyStr(rightSide).hasVariable("y") Then
+                Dim rightX As String = ""
+                For Each term As ComplexExprStr In New ComplexPolyStr(rightSide).getExprAll
+                    If term.hasVariable("y") Then yTerms &= negate(term.str) Else rightX &= term.str
+                Next
+                simpler = New PolyOper(yTerms, New ProblemInfo).simplify().last
+                If simpler <> "" Then yTerms = simpler
+                rightSide = If(rightX = "", "0", rightX) : changed = True
+            End If
         End If
         If Not changed Then Return tagged
         Return yTerms & eq.equal & rightSide

@@ -127,13 +127,16 @@ Public Class GraphTests
 
     ' Typed as the graph examples write them: a shifted ellipse and circle, a hyperbola and a
     ' parabola opening sideways are drawn through their vertices; a line whose y side holds x
-    ' terms in brackets is drawn with them.
+    ' terms in brackets is drawn with them, one in y alone at its own height, and one with y on
+    ' both sides too.
     <Theory>
     <InlineData("9(x-2)^2+8(y-3)^2=9", 1, 3, 3, 3)>
     <InlineData("(x-1)^2+(y-2)^2=9", 4, 2, 1, 5)>
     <InlineData("-2(x-2)^2+3(y-2)^2/3-3=3", 2, 2 + 2.449, 2, 2 - 2.449)>
     <InlineData("x=(y+2)^2+2", 2, -2, 6, 0)>
     <InlineData("2(y-x)=4", 4, 6, -4, -2)>
+    <InlineData("2y=4", -3, 2, 5, 2)>
+    <InlineData("y+x=2(y-1)", 0, 2, -2, 0)>
     Public Sub TypedConicsAreDrawnThroughTheirVertices(ByVal typed As String, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double)
         basEffects.ProductInfo = New ProductName(True) With {.isAlgebra2 = True}
         Dim graph As New frmGraph
