@@ -339,9 +339,10 @@ Partial Public Class frmGraph
             End If
             simpler = New PolyOper(rightSide, New ProblemInfo).simplify().last
             If simpler <> "" Then rightSide = simpler : changed = True
-            If New ComplexPolyStr(rightSide).hasVariable("y") Then
+            Dim rightTerms As New ComplexPolyStr(rightSide)
+            If rightTerms.hasVariable("y") Then
                 Dim rightX As String = ""
-                For Each term As ComplexExprStr In New ComplexPolyStr(rightSide).getExprAll
+                For Each term As ComplexExprStr In rightTerms.getExprAll
                     If term.hasVariable("y") Then yTerms &= negate(term.str) Else rightX &= term.str
                 Next
                 simpler = New PolyOper(yTerms, New ProblemInfo).simplify().last
