@@ -179,11 +179,13 @@ Public Class AngleOper
                 ' Angles recorded as the same angle by checkInterior also get the bisector
                 ' congruence, so aliases of one half are paired with the other half and its
                 ' aliases.
+                For Each s In topDraw.angle(CType(aid2, Integer)).sameAngle
+                    createBisector(aid, s, sgt.id)
+                Next
                 For Each aid3 In topDraw.angle(CType(aid, Integer)).sameAngle
                     createBisector(aid3, aid2, sgt.id)
                     For Each s In topDraw.angle(CType(aid2, Integer)).sameAngle
                         createBisector(aid3, s, sgt.id)
-                        createBisector(aid, s, sgt.id)
                     Next
                 Next
             Next
@@ -462,17 +464,17 @@ Public Class AngleOper
                         midpoint = tAngleStr.leftPoint
                         ang1name = tAngleStr.rightPoint
                         If cAngleStr.side2.endPoint2 = cAngleStr.pivotPoint Then
-                            ang2name = cAngleStr.side2.endPoint2
-                        Else
                             ang2name = cAngleStr.side2.endPoint1
+                        Else
+                            ang2name = cAngleStr.side2.endPoint2
                         End If
                     ElseIf cAngleStr.side1.checkIfPointOnSegment(tAngleStr.rightPoint) Then
-                        midpoint = tAngleStr.leftPoint
+                        midpoint = tAngleStr.rightPoint
                         ang1name = tAngleStr.leftPoint
                         If cAngleStr.side2.endPoint2 = cAngleStr.pivotPoint Then
-                            ang2name = cAngleStr.side2.endPoint2
-                        Else
                             ang2name = cAngleStr.side2.endPoint1
+                        Else
+                            ang2name = cAngleStr.side2.endPoint2
                         End If
                     ElseIf cAngleStr.leftPoint = tAngleStr.leftPoint Then
                         midpoint = cAngleStr.leftPoint
@@ -491,20 +493,20 @@ Public Class AngleOper
                         ang2name = cAngleStr.leftPoint
                         ang1name = tAngleStr.leftPoint
                     ElseIf cAngleStr.side2.checkIfPointOnSegment(tAngleStr.leftPoint) Then
-                        midpoint = cAngleStr.leftPoint
+                        midpoint = tAngleStr.leftPoint
                         ang1name = tAngleStr.rightPoint
                         If cAngleStr.side1.endPoint2 = cAngleStr.pivotPoint Then
-                            ang2name = cAngleStr.side1.endPoint2
-                        Else
                             ang2name = cAngleStr.side1.endPoint1
+                        Else
+                            ang2name = cAngleStr.side1.endPoint2
                         End If
                     ElseIf cAngleStr.side2.checkIfPointOnSegment(tAngleStr.rightPoint) Then
-                        midpoint = cAngleStr.rightPoint
+                        midpoint = tAngleStr.rightPoint
                         ang1name = tAngleStr.leftPoint
                         If cAngleStr.side1.endPoint2 = cAngleStr.pivotPoint Then
-                            ang2name = cAngleStr.side1.endPoint2
-                        Else
                             ang2name = cAngleStr.side1.endPoint1
+                        Else
+                            ang2name = cAngleStr.side1.endPoint2
                         End If
                     End If
                     ' An empty ang1name means tAngleStr shares no side point with this angle,
@@ -515,7 +517,7 @@ Public Class AngleOper
                         Dim angMeasure As Single = topDraw.angle(CType(tAngleStr.id, Integer)).getAngle(ang1name)
                         Dim v1 As Single = cAngleStr.ang1
                         Dim v2 As Single = cAngleStr.ang2
-                        Dim found As Boolean
+                        Dim found As Boolean = False
                         ' Directions may come back negative; adding 360 brings them into 0 to
                         ' 360, so -45 becomes 315 before the range tests.
                         If v1 < 0 Then
@@ -532,12 +534,12 @@ Public Class AngleOper
                         ' the test splits into two ranges, so a ray at 330 still counts as
                         ' inside. Otherwise the ray must lie strictly between v1 and v2.
                         If v1 < 90 And v2 > 270 And v2 < 360 Then
-                            If (angMeasure > 0 And angMeasure < 90) Or (angMeasure > v2 And angMeasure < 360) Then
+                            If (angMeasure > 0 And angMeasure < v1) Or (angMeasure > v2 And angMeasure < 360) Then
                                 found = True
                             End If
 
                         ElseIf v2 < 90 And v1 > 270 And v1 < 360 Then
-                            If (angMeasure > 0 And angMeasure < 90) Or (angMeasure > v1 And angMeasure < 360) Then
+                            If (angMeasure > 0 And angMeasure < v2) Or (angMeasure > v1 And angMeasure < 360) Then
                                 found = True
                             End If
 
@@ -606,8 +608,8 @@ Public Class AngleOper
                         m4id = oangstr.id
 
                     ElseIf ang.checkCongruent(oangstr.id) Then
-                        m1id = oangstr.id
-                        m2id = ang.id
+                        m1id = ang.id
+                        m2id = oangstr.id
                         m3id = cAngleStr.id
                         m4id = ang2.id
                     ElseIf ang.checkCongruent(ang2.id) Then
@@ -743,13 +745,15 @@ Public Class AngleOper
                 se2 = "_" & cAngleStr.pivotPoint & cAngleStr.rightPoint & "_"
                 setPerp(se1, se2)
                 For Each s2 In seg2.includesPoints
-                    se1 = "_" & cAngleStr.leftPoint & cAngleStr.pivotPoint & "_"
-                    se2 = "_" & cAngleStr.pivotPoint & s2 & "_"
-                    setPerp(se1, se2)
                     se1 = "_" & s & cAngleStr.pivotPoint & "_"
                     se2 = "_" & cAngleStr.pivotPoint & s2 & "_"
                     setPerp(se1, se2)
                 Next
+            Next
+            For Each s2 In seg2.includesPoints
+                se1 = "_" & cAngleStr.leftPoint & cAngleStr.pivotPoint & "_"
+                se2 = "_" & cAngleStr.pivotPoint & s2 & "_"
+                setPerp(se1, se2)
             Next
             Dim segstr1 As SegmentStr
             Dim segstr2 As SegmentStr
@@ -813,7 +817,8 @@ Public Class AngleOper
                 Dim m1 As MeasureData
                 Dim s0 As String, mstep As String, eq As String
                 Dim ps As StepHolder
-                For Each m1 In ang.measures
+                For k As Integer = cAngleStr.suppMeasCheck(ang.id) To ang.measures.Count - 1
+                    m1 = CType(ang.measures(k), MeasureData)
                     ' The measure comes from solving 180 = m + d for d, where d is then
                     ' renamed to this angle's measure. A supplement measured 70 gives 110, and
                     ' one measured 2x+30 gives 150-2x. The right side of the solved equation
@@ -897,7 +902,7 @@ Public Class AngleOper
             Dim ids As String = ""
             Dim equationholder As String = ""
             Dim id As String = ""
-            Dim measureOne As Boolean
+            Dim measureOne As Boolean = False
             Dim measid As String
             For Each measid In sum
                 Dim ang As AngleStr = topDraw.angle(CType(measid, Integer))
@@ -920,6 +925,7 @@ Public Class AngleOper
                 End If
             Next
             If Not measureOne Then
+                measureNames = ids
                 Dim m As String
                 Dim proofStr As String
                 Dim s0 As String
