@@ -174,8 +174,7 @@ Public Class AngleStr
 
     ''' <summary>
     ''' The y difference is taken as pivot minus point, so upward counts as positive when y grows
-    ''' downward. A vertical ray makes rep zero, and Double division then gives infinity, which Atan
-    ''' turns into 90 degrees.
+    ''' downward. A vertical ray makes rep zero, and Atan2 then gives 90 or -90 degrees.
     ''' </summary>
     Public Function getAngle(ByVal point As String) As Single
         'This is a directional angle that takes the first point as the beginning of the ray and hence 0 degrees
@@ -187,7 +186,7 @@ Public Class AngleStr
             rep = CSng(side2(point).x.str) - CSng(side2(pivotPoint).x.str)
             op = CSng(side2(pivotPoint).y.str) - CSng(side2(point).y.str)
         End If
-        Dim ang As Single = System.Math.Atan(op / rep)
+        Dim ang As Single = System.Math.Atan2(op, rep)
         If ang < -Math.PI Then ang = ang + 2 * Math.PI
         If ang > Math.PI Then ang = ang - 2 * Math.PI
         ang = ang * 180 / Math.PI
@@ -492,7 +491,7 @@ Public Class AngleStr
 
     Public Function checkBis(ByVal id As String) As Boolean
         For Each p As SegStepPair In _bis
-            If topDraw.gD.getAngleId(p.name) = id Then Return True
+            If topDraw.segment(id).name = p.name Then Return True
 
         Next
     End Function
