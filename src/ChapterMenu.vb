@@ -69,7 +69,7 @@ Public Class ChapterMenu
         End Get
     End Property
     ''' <summary>
-    ''' Shares its build step with didYouMean; reading either property rebuilds both lists.
+    ''' Shares its build step with didYouMean; reading either property builds both lists.
     ''' </summary>
     Public ReadOnly Property didYouMeanEmail() As ArrayList
         Get
@@ -269,12 +269,11 @@ Public Class ChapterMenu
         End Try
     End Sub
     ''' <summary>
-    ''' Rebuilds both suggestion lists from the current category and input. Polynomial categories
+    ''' Adds to both suggestion lists from the current category and input. Polynomial categories
     ''' get regrouping, and points_list gets slope-and-point rewrites.
     ''' </summary>
     Public Sub createDidYouMean()
-        _didYouMean = New ArrayList
-        _didYouMeanEmail = New ArrayList
+        didDidYouMean = True
         If cCategory.IndexOf("polynomial") >= 0 Then
             polyDidYouMean()
         ElseIf cCategory = "points_list" Then
@@ -299,8 +298,8 @@ Public Class ChapterMenu
         Else
             probCheck = probIn
         End If
-        Dim regex2 As New System.Text.RegularExpressions.Regex("\^1^\/([0-9]+)")
-        Dim regRes2 As String = regex2.Replace(probCheck, "^(1/$2)^")
+        Dim regex2 As New System.Text.RegularExpressions.Regex("\^1\^\/([0-9]+)")
+        Dim regRes2 As String = regex2.Replace(probCheck, "^(1/$1)^")
         If regRes2 <> probCheck Then
             Dim ex As New Example
             ' An existing first email suggestion is replaced rather than joined by a second one.
@@ -393,6 +392,8 @@ Public Class ChapterMenu
             ' Cleared so the next read of didYouMean or didYouMeanEmail rebuilds the lists for
             ' this input.
             didDidYouMean = False
+            _didYouMean = New ArrayList
+            _didYouMeanEmail = New ArrayList
             Try
                 cCategory = findCategory()
             Catch ex As Exception
@@ -884,13 +885,13 @@ Public Class ChapterMenu
                 If inpoly.hasVariable("z") Then cCategory &= ",zscore_prob"
                 If defSingFuncCount = 2 Then cCategory &= ",prob_add_mult"
                 If eqCount = 4 And inEqCount = 1 And inpoly.hasVariable("n") And inpoly.hasVariable("x") And inpoly.str.IndexOf("xb") >= 0 Then cCategory &= ",claim_mean"
-                If eqCount = 5 And inpoly.hasVariable("n") And inpoly.hasVariable("x") And inpoly.str.IndexOf("xb") >= 0 Then cCategory &= "claim_mean,ttest"
+                If eqCount = 5 And inpoly.hasVariable("n") And inpoly.hasVariable("x") And inpoly.str.IndexOf("xb") >= 0 Then cCategory &= ",claim_mean,ttest"
                 If eqCount = 2 And inpoly.varList.Count = 4 And inpoly.hasVariable("m") And inpoly.hasVariable("x") And inpoly.hasVariable("y") Then cCategory &= ",find_constant_slope_eq"
                 If eqCount = 2 And inEqCount = 1 Then
-                    If inpoly.hasVariable("a") And inpoly.hasVariable("n") And inpoly.hasVariable("u") Then cCategory &= "critical_t"
+                    If inpoly.hasVariable("a") And inpoly.hasVariable("n") And inpoly.hasVariable("u") Then cCategory &= ",critical_t"
                 End If
                 If eqCount = 3 Then
-                    If inpoly.hasVariable("a") And inpoly.hasVariable("n") And inpoly.hasVariable("u") Then cCategory &= "critical_t"
+                    If inpoly.hasVariable("a") And inpoly.hasVariable("n") And inpoly.hasVariable("u") Then cCategory &= ",critical_t"
                 End If
                 If eqCount = 2 And inpoly.hasVariable("v") And inpoly.hasVariable("a") Then cCategory &= ",t_value_conf"
                 If eqCount = 2 And inpoly.hasVariable("s") And inpoly.hasVariable("n") Then cCategory &= ",sigma_n"
@@ -981,7 +982,7 @@ Public Class ChapterMenu
                     cCategory &= ",systems,systems_graph"
                     If _prodInfo.isCalculus And inpoly.hasVariable("u") And inpoly.varList.Count = 3 Then
                         cCategory &= ",systems_chainrule"
-                    ElseIf _prodInfo.isChemistry And inpoly.hasVariable("P") Or inpoly.hasVariable("p") Then
+                    ElseIf _prodInfo.isChemistry And (inpoly.hasVariable("P") Or inpoly.hasVariable("p")) Then
                         cCategory &= ",pvt"
                     ElseIf (_prodInfo.isStatistics Or _prodInfo.isFiniteMath) And inpoly.hasVariable("u") And inpoly.hasVariable("s") Then
                         If inpoly.str.IndexOf("xb") >= 0 And inpoly.str.IndexOf("a") >= 0 Then
@@ -993,7 +994,7 @@ Public Class ChapterMenu
                         Dim tmpSys As New EquationSystemStr(inpoly.str)
                         If tmpSys.getAllEq.Count = 2 Then
                             If tmpSys(0).equationComplete Then
-                                cCategory = cCategory & ",systems_variation," & cCategory
+                                cCategory &= ",systems_variation"
                             End If
                         End If
                     End If
@@ -1680,8 +1681,8 @@ Public Class ChapterMenu
         prob = System.Text.RegularExpressions.Regex.Replace(prob, "radius [of ]*([\-0-9/.]+)", "r=$1")
         prob = System.Text.RegularExpressions.Regex.Replace(prob, "y[\- ]intercept [of ]*([\-0-9/.]+)", "(0,$1)")
         prob = System.Text.RegularExpressions.Regex.Replace(prob, " origin ", " (0,0) ")
-        prob = prob.Replace("[sS]quare root of", "squareroot")
-        prob = prob.Replace("[sS]quare root", "squareroot")
+        prob = System.Text.RegularExpressions.Regex.Replace(prob, "[sS]quare root of", "squareroot")
+        prob = System.Text.RegularExpressions.Regex.Replace(prob, "[sS]quare root", "squareroot")
         Return prob
     End Function
     ''' <summary>
@@ -1823,7 +1824,7 @@ Public Class ChapterMenu
                             currStr = regex2.Replace(str, "")
                             hasKey = checkWords(words, probIn, currStr) <> 0
                             currStr = str.Replace("(", "").Replace(")", "")
-                            isFound = (isFound And hasKey) Or checkWords(words, probIn, currStr) <> 0
+                            isFound = isFound And (hasKey Or checkWords(words, probIn, currStr) <> 0)
                         Else
                             isFound = isFound And checkWords(words, probIn, str) <> 0
                         End If
@@ -2038,7 +2039,7 @@ Public Class ChapterMenu
                 Next
             End If
 
-            If resultArry.Count = 0 Then
+            If resultArry.Count = 0 And intDoubleList.Count > 0 Then
                 Dim subj As Subject = CType(intDoubleList(0), Subject)
                 ' Subjects 2 and 2300 are kept only for input beyond plain arithmetic: several
                 ' terms, variables, complex parts, fractions, roots or powers. Subject 1 is always
@@ -2572,28 +2573,28 @@ Public Class ChapterMenu
         subjects.Add(1321, 18)
         subjects.Add(1322, 18)
 
-        chapters.Add("Linear Independence and Combinations", 18)
-        subjects.Add(1244, 18)
-        subjects.Add(1241, 18)
-        subjects.Add(1242, 18)
+        chapters.Add("Linear Independence and Combinations", 19)
+        subjects.Add(1244, 19)
+        subjects.Add(1241, 19)
+        subjects.Add(1242, 19)
 
-        chapters.Add("Vector Spaces", 19)
-        subjects.Add(1240, 19)
-        subjects.Add(1243, 19)
-        subjects.Add(1245, 19)
-        subjects.Add(1326, 19)
-        subjects.Add(1327, 19)
+        chapters.Add("Vector Spaces", 20)
+        subjects.Add(1240, 20)
+        subjects.Add(1243, 20)
+        subjects.Add(1245, 20)
+        subjects.Add(1326, 20)
+        subjects.Add(1327, 20)
 
-        chapters.Add("Eigenvalues and Eigenvectors", 20)
-        subjects.Add(1317, 20)
-        subjects.Add(1318, 20)
-        subjects.Add(1319, 20)
+        chapters.Add("Eigenvalues and Eigenvectors", 21)
+        subjects.Add(1317, 21)
+        subjects.Add(1318, 21)
+        subjects.Add(1319, 21)
 
-        chapters.Add("Linear Transformations", 9)
-        subjects.Add(1340, 20)
-        subjects.Add(1341, 20)
-        subjects.Add(1342, 20)
-        subjects.Add(1343, 20)
+        chapters.Add("Linear Transformations", 22)
+        subjects.Add(1340, 22)
+        subjects.Add(1341, 22)
+        subjects.Add(1342, 22)
+        subjects.Add(1343, 22)
     End Sub
     Private Sub getAlgebra1Data()
         chapters.Add("Algebra Concepts and Expressions", 1)                         'chapter 1 - algebraConcepts
@@ -3222,26 +3223,26 @@ Public Class ChapterMenu
         chapters.Add("Similar and Congruent Triangles", 5)
         chapters.Add("Quadrilaterals", 6)
         chapters.Add("Circles", 7)
-        chapters.Add("Right Triangles and Trigonometry", 9)
-        chapters.Add("Area of Polygons and Circles", 11)
-        chapters.Add("Surface Area and Volume", 12)
-        subjects.Add(2206, 9)
-        subjects.Add(2207, 9)
+        chapters.Add("Right Triangles and Trigonometry", 8)
+        chapters.Add("Area of Polygons and Circles", 9)
+        chapters.Add("Surface Area and Volume", 10)
+        subjects.Add(2206, 8)
+        subjects.Add(2207, 8)
         'Area
-        subjects.Add(3400, 11)
-        subjects.Add(3401, 11)
-        subjects.Add(3402, 11)
-        subjects.Add(3403, 11)
-        subjects.Add(3404, 11)
-        subjects.Add(3405, 11)
-        subjects.Add(3406, 11)
-        subjects.Add(3407, 11)
-        subjects.Add(3408, 11)
-        subjects.Add(3409, 12)
-        subjects.Add(3410, 12)
-        subjects.Add(3411, 12)
-        subjects.Add(3412, 12)
-        subjects.Add(3413, 12)
+        subjects.Add(3400, 9)
+        subjects.Add(3401, 9)
+        subjects.Add(3402, 9)
+        subjects.Add(3403, 9)
+        subjects.Add(3404, 9)
+        subjects.Add(3405, 9)
+        subjects.Add(3406, 9)
+        subjects.Add(3407, 9)
+        subjects.Add(3408, 9)
+        subjects.Add(3409, 10)
+        subjects.Add(3410, 10)
+        subjects.Add(3411, 10)
+        subjects.Add(3412, 10)
+        subjects.Add(3413, 10)
 
     End Sub
     Private Sub getLinearData()
