@@ -24,6 +24,7 @@ Public Class CircleStr
     ''' </summary>
     Sub New(ByVal circleName As String, ByRef topDraw As DrawingStr)
         topLevel = topDraw
+        _name = circleName
         _center = circleName
     End Sub
     ''' <summary>
