@@ -31,6 +31,7 @@ Public Class ClusterProblems
                 numbers.Add(tr)
             End If
         End While
+        newSR.Close()
     End Sub
 
     Public Function replaceNumbers(ByVal str As String) As String
@@ -319,6 +320,7 @@ Public Class ClusterProblems
         End While
         newsW.Close()
         newsW2.Close()
+        newSR.Close()
 
     End Function
 
@@ -374,6 +376,7 @@ Public Class ClusterProblems
 
     Public Function createInput(ByVal l As String) As ArrayList
         'the purpose of this function is to add words if they are present.
+        l = l.ToLower.Replace(",", "").Replace(".", "")
         Dim words As String() = l.Split(" ")
 
         Dim m As New ArrayList
@@ -441,7 +444,7 @@ Public Class ClusterProblems
 
                 words = line.Split(" "c)
                 For Each word In words
-                    word = word.Replace(",", "").Replace(".", "")
+                    word = word.Replace(",", "").Replace(".", "").ToLower
 
                     'okay, now that all the words are separated, we can analyze each as a word.
                     If (word <> "") And word <> "the" And word <> "a" And word <> "of" Then
@@ -492,6 +495,7 @@ Public Class ClusterProblems
         Catch ex As Exception
 
         End Try
+        newSR.Close()
 
 
         Return topK
