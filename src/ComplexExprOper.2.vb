@@ -6,6 +6,7 @@ Partial Public Class ComplexExprOper
     Implements IOperations
 
 #Region "Limit methods."
+    Private _rootRationalizeTried As Boolean = False
     ''' <summary>
     ''' Splits the numerator factors into an alternating part and the rest. A factor counts as
     ''' alternating when its power contains var and its base is one negative constant term, such as
@@ -87,6 +88,7 @@ Partial Public Class ComplexExprOper
             ' method returns at once.
             If New PolyStr(sh.last).numberOfTerms > 1 Then
                 sh.merge(New PolyOper(sh.last, probInfo).derivative(var, implicit, usedName))
+                _noMultiply = oldNoMultiply
                 Return sh
             End If
             ' A single-term result replaces cExprTxt, so rule selection below works on the
@@ -254,7 +256,11 @@ Partial Public Class ComplexExprOper
         Dim sh As New StepHolder(Nothing)
         Dim exprMultOut As StepHolder = New ComplexExprOper(cExprTxt.numerator.str, probInfo, False, False, False, False, False, False, False, False, False, False, False).multiplyOutExpr(False, False)
         Dim cExprMultOut As ComplexExprStr
-        If Not exprMultOut.last = "" Then cExprMultOut = New ComplexExprStr(exprMultOut.last) Else cExprMultOut = New ComplexExprStr(cExprTxt.str)
+        If Not exprMultOut.last = "" Then
+            If cExprTxt.isFraction Then cExprMultOut = New ComplexExprStr("(" & exprMultOut.last & ")/" & cExprTxt.denominator.str) Else cExprMultOut = New ComplexExprStr(exprMultOut.last)
+        Else
+            cExprMultOut = New ComplexExprStr(cExprTxt.str)
+        End If
         If cExprMultOut.hasTrig Or cExprMultOut.numerator.hasRoot Or forceIt Then
             Dim cPolyStr As ComplexPolyStr = New ComplexPolyStr(cExprMultOut.numerator.getFactor(0).insideParen.str)
             If cPolyStr.numberOfTerms = 2 Then
@@ -300,11 +306,16 @@ Partial Public Class ComplexExprOper
     ''' </summary>
     Private Function divideByHighestOrder(ByVal lim As String, ByVal var As String) As StepHolder
         Dim sh As New StepHolder(Nothing)
-        If cExprTxt.numerator.hasRoot Then
+        If cExprTxt.numerator.hasRoot And Not _rootRationalizeTried Then
             sh.merge(rationalizeNumerator(lim, var, False))
             If sh.indeterminateForm Then
                 sh = New StepHolder(Nothing)
-                sh.merge(divideByHighestOrder(lim, var))
+                _rootRationalizeTried = True
+                Try
+                    sh.merge(divideByHighestOrder(lim, var))
+                Finally
+                    _rootRationalizeTried = False
+                End Try
             End If
         Else
             Dim oStr As String = cExprTxt.numerator.getFactor(0).insideParen.order(var)
