@@ -479,6 +479,7 @@ Partial Public Class ComplexExprOper
             stepH.endPoly = ""
             Dim t1 As StepHolder = New PolyOper(stepH.last, probInfo).simplify
             t1.changeToHighSetMedLow("Remove the two factors of #-1# which when multiplied together equal #1#.")
+            stepH.merge(t1)
             ' Continue from the last step of the sign removal.
             cExprTxt = New ComplexExprStr(stepH.last)
         End If
