@@ -146,8 +146,7 @@ Partial Public Class ComplexExprOper
                     factorOrder = CSng(cFactor.insideParen.order(XVar))
 
                     ' highestDenOrder keeps the largest order - 1 seen so far across all factors.
-                    ' The message below reports that value + 1, which may belong to an earlier
-                    ' factor rather than this one.
+                    ' The message below reports the order of this factor.
                     If factorOrder - 1 > highestDenOrder Then
                         highestDenOrder = CInt(factorOrder - 1)
                     End If
@@ -191,20 +190,20 @@ Partial Public Class ComplexExprOper
 
 
 
-                    ' linearOrQuad is set only when factorOrder is at least 2. So highestDenOrder
-                    ' + 1 is at least 2 here and orderStr is always assigned.
+                    ' linearOrQuad is set only when factorOrder is at least 2. So factorOrder
+                    ' is at least 2 here and orderStr is always assigned.
                     If linearOrQuad = True Then
-                        If (highestDenOrder + 1) = 2 Then
+                        If CInt(factorOrder) = 2 Then
                             orderStr = "2nd"
-                        ElseIf (highestDenOrder + 1) = 3 Then
+                        ElseIf CInt(factorOrder) = 3 Then
                             orderStr = "3rd"
-                        ElseIf (highestDenOrder + 1) > 3 Then
-                            orderStr = CStr(highestDenOrder + 1) & "th"
+                        ElseIf CInt(factorOrder) > 3 Then
+                            orderStr = CStr(CInt(factorOrder)) & "th"
                         End If
 
                         userMessage = _
                             "For each factor in the denominator, create a new fraction using the factor as the denominator, and an unknown value as the numerator.  " & _
-                            "Since the factor is " & orderStr & " order, #" & CStr(highestDenOrder + 1) & "# terms are required in the numerator.  The number of terms required " & _
+                            "Since the factor is " & orderStr & " order, #" & CStr(CInt(factorOrder)) & "# terms are required in the numerator.  The number of terms required " & _
                             "in the numerator is always equal to the order of the factor in the denominator."
                     Else
                         userMessage = "For each factor in the denominator, create a new fraction using the factor as the denominator, and an unknown value as the numerator." & _
