@@ -117,15 +117,15 @@ Partial Public Class ComplexExprOper
         If Not cExprTxt.isFraction Then
             hold.merge(expandExp())
             hold.merge(multiplyPoly())
-            If hold.problemComplete Then Return hold
+            If hold.problemComplete Then Return restoreReplaced(hold, replace, newvar)
 
             hold.merge(multiplyPolyValue())
-            If hold.problemComplete Then Return hold
+            If hold.problemComplete Then Return restoreReplaced(hold, replace, newvar)
             Else
                 hold.merge(expandExp())
             End If
         End If
-        If hold.problemComplete Then Return hold
+        If hold.problemComplete Then Return restoreReplaced(hold, replace, newvar)
         hold.merge(removeMultipleOperators())
 
         ' Placeholders must be put back before checkZeroFactor and cleanAnyRootPowers see the
@@ -143,6 +143,17 @@ Partial Public Class ComplexExprOper
 
         hold.merge(cleanAnyRootPowers())
 
+        Return hold
+    End Function
+
+    Private Function restoreReplaced(ByVal hold As StepHolder, ByVal replace As StepReplacer, ByVal newvar As String) As StepHolder
+        For Each var As String In replace.used
+            hold.replaceVarWithValue(var, replace(var), "")
+        Next
+        If hold.last <> "" Then
+            cExprTxt = New ComplexExprStr(hold.last)
+        Else : cExprTxt = New ComplexExprStr(newvar)
+        End If
         Return hold
     End Function
 
@@ -184,6 +195,8 @@ Partial Public Class ComplexExprOper
                                 ' result is (x*3)/2.
                                 polyStep = New PolyOper(tempTempStr, probInfo).simplify
                                 If polyStep.last <> "" Then
+                                    numerOnly = ""
+                                    denomOnly = ""
                                     exprE = New ExprStr(polyStep.last)
                                     ' A reduced numerator of 1 is not added, so it does not appear
                                     ' as a "*1" factor.
@@ -339,7 +352,7 @@ Partial Public Class ComplexExprOper
                 expeStr = fact.power.insideParen.getExpr(0).str
                 ' A real exponent equal to the index cancels the root, so only the radicand
                 ' remains.
-                If Not fact.power.isComplex And CDbl(expeStr) = rootExpr.index Then
+                If Not fact.power.isComplex AndAlso IsNumeric(expeStr) AndAlso CDbl(expeStr) = rootExpr.index Then
                     expl = "Raising a " & rootExpr.indexName & " root to the " & rootExpr.indexName & " power results in the expression inside the root."
                     newStr = cfact.frontTerm.str & rootExpr.insideRootStr
                     hold.add(newStr, expl, 2)
@@ -470,6 +483,11 @@ Partial Public Class ComplexExprOper
         If cExprTxt.denominator.hasRoot And probInfo.pName.isCalculus = False Or force Then
             For Each fact As FactorStr In cExprTxt.denominator.getFactors
                 If fact.hasRoot Then
+                    ' The other denominator factors stay in the new denominator.
+                    Dim otherDen As String = ""
+                    For Each f As FactorStr In cExprTxt.denominator.getFactors
+                        If f.id <> fact.id Then otherDen &= f.str
+                    Next
                     Dim oldDegree As Integer = CInt(New RootExprStr(fact.str).index)
                     rateInParen = New RootExprStr(fact.str).insideRootParen
                     denomCharFront = fact.getOpenParenType
@@ -507,9 +525,9 @@ Partial Public Class ComplexExprOper
                         If insideOldP.numberOfTerms > 1 Or New ExprStr(insideOldP.str).isNegative Then
                             newE = denomCharFront & New TermStr(cExprTxt.numerator.str).removeMultDot.str & "*" & rationalF & denomCharBack
                             If cExprTxt.denominator.frontTerm.isOne = False Then
-                                newE &= "/(" & cExprTxt.denominator.frontTerm.str & "*(" & insideOldP.str & "))"
+                                newE &= "/(" & cExprTxt.denominator.frontTerm.str & "*(" & insideOldP.str & "))" & otherDen
                             Else
-                                newE &= "/" & "(" & insideOldP.str & ")"
+                                newE &= "/" & "(" & insideOldP.str & ")" & otherDen
                             End If
                         Else
                             ' A numerator of 1 is dropped so that the root alone becomes the new
@@ -528,8 +546,8 @@ Partial Public Class ComplexExprOper
                                 End If
                             End If
                             If cExprTxt.denominator.frontTerm.isOne = False Then
-                                newE &= "/(" & cExprTxt.denominator.frontTerm.str & "*" & insideOldP.removeFrontOper & ")"
-                            Else : newE &= "/" & insideOldP.removeFrontOper
+                                newE &= "/(" & cExprTxt.denominator.frontTerm.str & "*" & insideOldP.removeFrontOper & ")" & otherDen
+                            Else : newE &= "/" & insideOldP.removeFrontOper & otherDen
                             End If
                         End If
 
@@ -549,6 +567,7 @@ Partial Public Class ComplexExprOper
                             RateThing = fact.insideParen.str
                         End If
                         insideOldP2 = New PolyStr(fact.insideParen.str)
+                        Dim denFront As String = IIf(cExprTxt.denominator.frontTerm.isOne, "", cExprTxt.denominator.frontTerm.str)
                         insideOldE0 = insideOldP2.getExpr(0)
                         insideOldE1 = insideOldP2.getExpr(1)
                         ' The conjugate flips the sign of the second term. For example, 3+~;2;(5)~
@@ -561,7 +580,7 @@ Partial Public Class ComplexExprOper
                         Else
                             insideNewE = ""
                         End If
-                        insideNewE &= rationalE & "/" & denomCharFront & denomCharFront & insideOldE0.str & denomCharBack & "^2^-" & denomCharFront & insideOldE1.str & denomCharBack & "^2^" & denomCharBack
+                        insideNewE &= rationalE & "/" & denFront & denomCharFront & denomCharFront & insideOldE0.str & denomCharBack & "^2^-" & denomCharFront & insideOldE1.str & denomCharBack & "^2^" & denomCharBack & otherDen
                         If rationalE <> "" Then
                             newS = cExprTxt.str & "*" & rationalE & "/" & rationalE
                             expl = getRationalizeExpl(rationalE)
@@ -587,7 +606,7 @@ Partial Public Class ComplexExprOper
                                 newE = ""
                             End If
 
-                            newE &= rationalE & "/" & denomCharFront & newInsideOldE0.str & "-" & denomCharFront & insideNewE1.str & denomCharBack & denomCharBack
+                            newE &= rationalE & "/" & denFront & denomCharFront & newInsideOldE0.str & "-" & denomCharFront & insideNewE1.str & denomCharBack & denomCharBack & otherDen
                             hold.add(newE, "Square each of the expressions in the factored denominator.", 2, "", "", False, False, False)
                             ' The cleanup runs on a separate operator built from the new string,
                             ' so the current expression is replaced only at the end, from
@@ -600,6 +619,7 @@ Partial Public Class ComplexExprOper
                             hold.merge(cleanStep)
                         End If
                     End If
+                    If hold.last <> "" Then Exit For
                 Else
                     newNumer &= fact.str
                 End If
