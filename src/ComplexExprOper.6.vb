@@ -125,6 +125,7 @@ Partial Public Class ComplexExprOper
                         ' A single plain term may become a root or complex form after simplifying,
                         ' so expandExp is tried on it. If that produces a step, it replaces the
                         ' simplified step.
+                        rootExpanded = False
                         If fact.insideParen.numberOfTerms = 1 And Not fact.insideParen.isComplex Then 'if simplified to be complex num, switch denominator.
                             Dim newRootSimplify As StepHolder = New ComplexExprOper(tmpStr.str, probInfo, False, False, False, False, False, False, False, False, False, False, False).expandExp()
                             If newRootSimplify.last <> "" Then
@@ -190,6 +191,8 @@ Partial Public Class ComplexExprOper
                         s &= fact.str
                     End If
                     If New FactorStr(inParenStep.last).power.isNotOne Then s = s & "^" & New FactorStr(inParenStep.last).power.str & "^" 'polyop already does exponents, but if no polyop with 1 term, FactorOp doesn't do it.
+                Else
+                    s &= fact.str
                 End If
             Next
             ' last already holds the whole expression because of the startPoly/endPoly wrapping.
@@ -281,7 +284,7 @@ Partial Public Class ComplexExprOper
                 End If
                 If mult.stepCount > 1 Then
                     mult.changeDetailLevelLastStep(2, subDet)
-                    mult.changeDetailLevelLastStep(1, subDet)
+                    mult.changeDetailLevelLastStep(1, det)
                 Else
                     mult.changeDetailLevelLastStep(1, subDet)
                 End If
