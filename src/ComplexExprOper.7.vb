@@ -227,6 +227,7 @@ Partial Public Class ComplexExprOper : Inherits ComplexRootPolyOper : Implements
                 sH.endPoly = "/" + cExprTxt.denominator.str
                 sH.merge(sH2)
                 sH.startPoly = sH2.last + "/"
+                sH.endPoly = ""
                 sH.merge(reorderFactorOnce(cExprTxt.denominator))
             Else
                 sH.merge(sH2)
