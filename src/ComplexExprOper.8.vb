@@ -119,7 +119,7 @@ Private Function reduceOnce() As StepHolder
        ' x^2 leaves exponent n-2, and a zero difference removes the factor entirely.
        subSteps = New PolyOper(pow2.str + "-(" + pow1.str + ")", probInfo).simplify
        If Not (New ExprStr(subSteps.last).isZero) Then
-        numerExpOf10 = numerFactor.getOpenParenType + numerFactor.insideParen.str + numerFactor.getCloseParenType + "^" + subSteps.last + "^"
+        numerExpOf10 = numerExpOf10 + numerFactor.getOpenParenType + numerFactor.insideParen.str + numerFactor.getCloseParenType + "^" + subSteps.last + "^"
        Else
         commonFactor = numerFactor.str
        End If
@@ -362,6 +362,7 @@ Private Function multiplyFOILOnce(ByVal cmplxFactor As ComplexFactorStr) As Step
  cmplxExprTxt = cmplxFactor
  explanation = "FOIL stands for <C>F<c>irst <C>O<c>uter <C>I<c>nner <C>L<c>ast, and is a method of multiplying two binomials.  Multiply the first two terms in each binomial group.  Next, multiply the outer terms in each group, followed by the inner terms.  Finally, multiply the last two terms in each group."
  Do
+  polyMult = New StepHolder(Nothing)
   firstOpenParen = cmplxExprTxt.getFactor(0).getOpenParenType
   firstCloseParen = cmplxExprTxt.getFactor(0).getCloseParenType
   ' The front term and the factors from index 2 onward wrap each step, so the whole product stays
