@@ -341,7 +341,7 @@ Partial Public Class ComplexExprOper
                                     ' Substitutes x = (1/k)·tan(T), where k is the value of the
                                     ' simplified e1 form. It then multiplies the rewritten
                                     ' integrand by dx/dT and integrates with respect to T.
-                                    Dim xT As String = "x=1/" & ts.value.str & "*@tan(T)&"
+                                    Dim xT As String = var & "=1/" & ts.value.str & "*@tan(T)&"
                                     Dim r As String
                                     Dim nextPh As StepHolder
                                     ' Any exception in the tangent substitution is swallowed, and
@@ -350,7 +350,7 @@ Partial Public Class ComplexExprOper
                                     ' empty.
                                     Try
                                         nextPh = (New PolyOper((New EquationStr(xT)).rightSide.str, probInfo)).derivative("T", New ImplicitInfo, New ArrayList)
-                                        r = intStr.integrand.evaluate("x", "@tan(T)&/" & ts.value.absNoSign, False) & "*" & nextPh.rightSide
+                                        r = intStr.integrand.evaluate(var, "@tan(T)&/" & ts.value.absNoSign, False) & "*" & nextPh.rightSide
                                         Dim simplifyPH As StepHolder = (New PolyOper(r, probInfo)).simplify()
                                         Dim intPH As StepHolder = (New PolyOper(simplifyPH.last, probInfo)).integrate("T", New IntegralStr, False)
                                         result.merge(intPH)
@@ -515,9 +515,9 @@ Partial Public Class ComplexExprOper
                     Dim test As Single = fact.insideParen.makeDecimalAndSimplify(False)
                     Dim final As String
                     Dim st As String
-                    ' Compares the decimal value of r, held as a Single, against 1; e.g. r = 1/2
+                    ' Compares the absolute decimal value of r, held as a Single, against 1; e.g. r = 1/2
                     ' gives 0.5 and Convergent, while r = 3 gives Divergent.
-                    If test < 1 Then
+                    If Math.Abs(test) < 1 Then
                         final = "Convergent"
                         st = "The series is a geometric series with #r=" & r & "#, since #r<1# the series is convergent."
                     Else
