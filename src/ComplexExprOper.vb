@@ -188,6 +188,7 @@ Partial Public Class ComplexExprOper
             End If
             retHold.add(totalStr, "Convert all the positive exponents to negative exponents by flipping the sign of the exponent and moving them from the numerator to the denominator.", 2, "", "", False, False, False)
         End If
+        If moved Then Return retHold
         moved = False
         Dim denomStr As String
         For Each curFact As FactorStr In cExprTxt.numerator.getFactors
