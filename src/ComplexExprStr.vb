@@ -92,7 +92,7 @@ Public Class ComplexExprStr : Inherits ExprBase
     Public Function isZero() As Boolean
         If numerator.factorCount = 0 And numerator.frontTerm.isZero And denominator.factorCount = 0 And denominator.frontTerm.isOne Then
             Return True
-        ElseIf numSingleFactOnly() And numerator.getFactor(0).insideParen.isZero Then
+        ElseIf numSingleFactOnly() AndAlso numerator.getFactor(0).insideParen.isZero Then
             Return True
         End If
         Return False
