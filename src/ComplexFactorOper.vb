@@ -213,8 +213,6 @@ Public Class ComplexFactorOper
                                     factorHolder.removeFrontOper()
                                 End If
                                 tempHolder.merge(factorHolder)
-
-                                tempHolder.merge(factorHolder)
                             End If
                             ' The return sits inside the loop, so one call factors at most one
                             ' factor; factor calls this again until a pass adds no step.
@@ -284,6 +282,9 @@ Public Class ComplexFactorOper
         stepHolder.merge(removeExtraParenOnce)
         'combine similar factors
         stepHolder.merge(combineSimilarFactors(cFactTxt))
+        If stepHolder.last <> "" Then
+            cFactTxt = New ComplexFactorStr(stepHolder.last)
+        End If
         If cFactTxt.hasRoot Then
             Dim radHolder As StepHolder = New RootExprOper(cFactTxt.str, probInfo, False, False, False).simplify
             If radHolder.last <> cFactTxt.str Then
@@ -344,7 +345,14 @@ Public Class ComplexFactorOper
                     End If
                 ElseIf factor.isSpecialFactor Then
                     infHolder = New LogExprOper(factor.str, probInfo, False, False).evaluateLimit(lim, var)
+                    If infHolder.last <> "" Then
+                        stepHolder.merge(infHolder)
+                        newPoly &= "(" & infHolder.last & ")"
+                    Else
+                        newPoly &= factor.str
+                    End If
                 ElseIf factor.power.hasVariable(var) Then
+                    If factor.insideParen.numberOfTerms <> 1 Or factor.insideParen.hasVariable Then newPoly &= factor.str
                     If factor.insideParen.numberOfTerms = 1 Then
                         If Not factor.insideParen.hasVariable Then
                             'the power has var but not the inside
@@ -359,7 +367,10 @@ Public Class ComplexFactorOper
                             power = factor.insideParen.getExpr(0).numerator.value.numOnly
                             index = factor.insideParen.getExpr(0).denominator.value.numOnly
                             Dim direction As String
-                            If power < index And factor.insideParen.hasFraction Then
+                            Dim tendsToZero As Boolean = power < index And factor.insideParen.hasFraction
+                            ' Approaching -INFINITY reverses which side of one gives zero.
+                            If lim = "-INFINITY" Then tendsToZero = Not tendsToZero
+                            If tendsToZero Then
                                 newPoly &= "(+0)"
                                 direction = "(+0)"
                             Else
@@ -407,7 +418,7 @@ Public Class ComplexFactorOper
                     ElseIf Not factor.isSpecialFactor Then
                         If factor.insideParen.hasInfinity And factor.insideParen.getExpr(0).isNegative Then
                             'if the exponent is even tis is infinity
-                            If factor.insideParen.getExpr(0).isNegative And Not factor.power.insideParen.getExpr(0).str Mod 2 = 0 Then
+                            If factor.insideParen.getExpr(0).isNegative And factor.power.insideParen.getExpr(0).str Mod 2 = 0 Then
                                 newPoly &= "(INFINITY)"
                             Else
                                 newPoly &= "(" & factor.insideParen.str & ")"
@@ -424,12 +435,15 @@ Public Class ComplexFactorOper
                     cFactTxt = New ComplexFactorStr(newPoly)
                     Dim negInf As Integer
                     Dim PosInf As Integer
+                    Dim negFront As Boolean
                     If cFactTxt.frontTerm.hasInfinity Then
                         If cFactTxt.frontTerm.isNegative Then
                             negInf += 1
                         Else
                             PosInf += 1
                         End If
+                    ElseIf cFactTxt.frontTerm.isNegative Then
+                        negFront = True
                     End If
                     For Each factor As FactorStr In cFactTxt.getFactors
                         If factor.insideParen.hasInfinity Then
@@ -441,6 +455,9 @@ Public Class ComplexFactorOper
                             End If
                         End If
                     Next
+                    If negFront And (negInf > 0 Or PosInf > 0) Then
+                        negInf += 1
+                    End If
                     'now find the sign. if there are an even number of negatives OR there are at least 1 positive infinity
                     'for an infinity to exist at all, there must be a postive infinity somewhere
                     stepHolder.endPoly = ""
@@ -688,7 +705,11 @@ Public Class ComplexFactorOper
                     Else
                         newPoly &= factor.str
                     End If
+                Else
+                    newPoly &= factor.str
                 End If
+            Else
+                newPoly &= factor.str
             End If
         Next
         If tempHolder.last <> "" Then
@@ -730,9 +751,13 @@ Public Class ComplexFactorOper
                         End If
 
                         line = getExpandExpl(fact)
-                        For i As Integer = 1 To oldVal
+                        For i As Integer = 1 To Math.Abs(oldVal)
                             newAnswer &= fact.getOpenParenType & fact.insideParen.str & fact.getCloseParenType
                         Next
+                        ' A negative exponent puts the repeated product in the denominator.
+                        If oldVal < 0 Then
+                            newAnswer = "1/" & newAnswer
+                        End If
                         tempHolder.add(newAnswer, line, 2, "", "", False, False, False)
                         tempHolder.merge(New PolyOper(newAnswer, probInfo).simplify)
                         Return tempHolder
