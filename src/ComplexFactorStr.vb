@@ -215,13 +215,15 @@ Public Class ComplexFactorStr : Inherits AlgStr
         End Get
     End Property
     ''' <summary>
-    ''' This subtracts one however many root factors there are.
+    ''' This subtracts the number of root factors from the factor count.
     ''' </summary>
     Public ReadOnly Property nonRootFactorCount() As Integer
         Get
-            If hasRootFactor() Then : Return factorCount() - 1
-            Else : Return factorCount()
-            End If
+            Dim rootCount As Integer = 0
+            For Each aFactor As FactorStr In getFactors()
+                If aFactor.isRootFactor Then rootCount += 1
+            Next
+            Return factorCount() - rootCount
         End Get
     End Property
 
@@ -679,12 +681,13 @@ Public Class ComplexFactorStr : Inherits AlgStr
         If factor.factorCount = factorCount() And factor.frontTerm.isEquivalentTo(frontTerm) Then
             For Each thisFactor As FactorStr In getFactors()
                 For Each compFactor As FactorStr In factor.getFactors()
-                    ' A factor may match several factors on the other side. The result only
-                    ' requires every factor on both sides to have been matched at least once, with
+                    ' Each factor is paired with at most one not yet used factor on the other
+                    ' side. The result requires every factor on both sides to be paired, with
                     ' base and exponent both equivalent.
-                    If thisFactor.insideParen.isEquivalentTo(compFactor.insideParen) And thisFactor.power.insideParen.isEquivalentTo(compFactor.power.insideParen) Then
+                    If Not factorsUsed2(compFactor.id) And thisFactor.insideParen.isEquivalentTo(compFactor.insideParen) And thisFactor.power.insideParen.isEquivalentTo(compFactor.power.insideParen) Then
                         factorsUsed1(thisFactor.id) = True
                         factorsUsed2(compFactor.id) = True
+                        Exit For
                     End If
                 Next
             Next
