@@ -729,6 +729,7 @@ Public Class ComplexPolyOper
                         Return s
                     Else
                         s.startPoly &= lastOperExpr.str
+                        lastOperExpr = New ComplexExprStr(expr.str)
                     End If
                 Else
                     s.startPoly &= lastOperExpr.str
@@ -1376,7 +1377,7 @@ Public Class ComplexPolyOper
                         If msi.hasImag = False Then
                             ' A single inequality is stored in htNone by variable. A compound one
                             ' becomes a SolutionSet in htWDomGone, keyed by the first variable of
-                            ' its center.
+                            ' its center and its text.
                             If msi.equal2 = "" Then
                                 ' A second condition on the same variable joins the first with
                                 ' " and ", which SolutionSet reads as their intersection.
@@ -1385,9 +1386,9 @@ Public Class ComplexPolyOper
                             Else
                                 If eq2.str.IndexOf(" or ") > 0 Then
                                     Dim multiTot As New MultiIneqStr(eq11.str.Replace(" or ", "?").Split("?")(1))
-                                    htWDomGone.Add(multiTot.center.getVar(0), New SolutionSet(eq2.str))
+                                    htWDomGone(multiTot.center.getVar(0) & "$" & eq2.str) = New SolutionSet(eq2.str)
                                 Else
-                                    htWDomGone.Add(msi.center.getVar(0), New SolutionSet(eq2.str))
+                                    htWDomGone(msi.center.getVar(0) & "$" & eq2.str) = New SolutionSet(eq2.str)
                                 End If
                             End If
                         End If
@@ -1713,7 +1714,7 @@ Public Class ComplexPolyOper
         End If
         crossoutStr = expr1.numerator.getRemainingFactors()
         If expr2.denominator.factorCount > 0 Then
-            crossoutStr = "/" & expr2.denominator.getRemainingFactors
+            crossoutStr &= "/" & expr2.denominator.getRemainingFactors
         End If
 
         Dim setFact As StepHolder = New ComplexExprOper(crossoutStr, probInfo).reduce
@@ -2506,10 +2507,10 @@ Public Class ComplexPolyOper
                                     s.endPoly = expr.getCloseParen & _
                                     "/" & expr.denominator.str
                                     For Each expr3 As ComplexExprStr In poly.getExprAll
-                                        If Not deleteIt(expr3.id) And Not expr.denominator.isEquivalent(expr3.denominator) Then
+                                        If Not deleteIt(expr3.id) And Not expr.denominator.isEquivalent(expr3.denominator) And expr3.id > expr.id Then
                                             s.endPoly &= expr3.str
                                         ElseIf Not deleteIt(expr3.id) And expr.denominator.isEquivalent(expr3.denominator) Then
-                                            ding &= expr3.numerator.str
+                                            ding &= expr3.numerator.addplus
                                         End If
                                     Next
                                     s.add _
@@ -2545,7 +2546,7 @@ Public Class ComplexPolyOper
                                 End If
                             Next
                         End If
-                        lastOneStep = expr.str
+                        lastOneStep &= expr.str
                     Next
                 End If
             End If
