@@ -37,6 +37,7 @@ Public Class ComplexPolyStr
                 Dim withoutVar, withVar As String
                 withoutVar = New PolyOper("(" & expr.str & "*u)/(" + var + "^" + power + "^)", probInfo).simplify().last
                 withVar = New PolyOper("(" & expr.getExprExceptVar(var).str & ")(" + withoutVar + ")", probInfo).simplify().last
+                evaluateNew += withVar
             Else
                 evaluateNew += expr.str
             End If
@@ -91,7 +92,9 @@ Public Class ComplexPolyStr
 
                 End If
 
-                charCounter += 1
+                If _initStr.str.Substring(i, 1) = "(" And parenCount = oldDepth - 1 Then
+                    charCounter += 1
+                End If
                 If parenCount >= oldDepth - 1 And whichOne = charCounter Then
 
                     getInnerMinusOne &= Me._initStr.str.Substring(i, 1)
@@ -143,7 +146,7 @@ Public Class ComplexPolyStr
         Dim absPairList As New ArrayList
         Dim j As Integer
         For j = 1 To _
-        initStr.charCount("|")
+        initStr.charCount("|") + initStr.charCount("(")
             absPairList.Add(False)
         Next
         Dim parenCount As Integer
@@ -156,8 +159,8 @@ Public Class ComplexPolyStr
             ElseIf curChar.isCloseParen Then
                 parenCount -= 1
             ElseIf curChar.isAbs Then
-                ' absPairList is indexed by the current paren depth, so the depth must stay below
-                ' the number of bars in the text.
+                ' absPairList is indexed by the current paren depth, so it holds one entry for
+                ' each bar and each opening paren in the text.
                 If absPairList(parenCount) = False Then
                     absPairList(parenCount) = True
                 Else
