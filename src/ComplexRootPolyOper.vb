@@ -159,6 +159,9 @@ Public Class ComplexRootPolyOper
         'Dictionary[index] = value
         Dim numTable As New Hashtable
 
+        'Dictionary[index] = root parsed with that index
+        Dim rootByIndex As New Hashtable
+
         'Dictionary[index] = number of roots with that index
         Dim negRoot As New Hashtable
         ' Indices 2 to 10 start at zero so the += below has a number to add to.
@@ -180,6 +183,7 @@ Public Class ComplexRootPolyOper
                 ' Counts the roots for each index. A multiply step is recorded only when an index
                 ' has more than one root.
                 negRoot(CType(rootStr.index, Double)) += 1
+                rootByIndex(CType(rootStr.index, Double)) = rootStr
 
                 'check if index is in the hashtable
                 If numTable(rootStr.index) Is Nothing Then
@@ -261,6 +265,7 @@ Public Class ComplexRootPolyOper
                     'a number from a root with a negative and FactorOut calls this multiplication class
                     'to multiply outside roots together, calling FactorOut again with a negative, etc.
                     'If they are equal, then that means no multiplication step was factored out
+                    rootStr = CType(rootByIndex(index), RootExprStr)
                     If CType(rootStr.insideRootParen, String) = CType(rppo.last, String) Then
 
                         'merge steps
