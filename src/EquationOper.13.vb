@@ -220,11 +220,12 @@ Partial Public Class EquationOper
         Dim retVal As New StepHolder
 
         ' When every term is a log, both sides are expanded instead of simplified. cEqTxt is
-        ' replaced only once, after both expansions.
+        ' replaced after each expansion.
         If cEqTxt.everyTermIsLog Then
             retVal.endPoly = cEqTxt.equal & cEqTxt.rightSide.str
             retVal.merge(New LogPolyOper(cEqTxt.leftSide.str, probInfo).expand)
             retVal.endPoly = ""
+            If retVal.last <> "" Then cEqTxt = New EquationStr(retVal.last)
             retVal.startPoly = cEqTxt.leftSide.str & cEqTxt.equal
             retVal.endPoly = ""
             retVal.merge(New LogPolyOper(cEqTxt.rightSide.str, probInfo).expand)
@@ -352,7 +353,7 @@ Partial Public Class EquationOper
                 outEq = outLeftSide & cEqTxt.equal & outRightSide
 
                 outComment = "Since #" & el.str & "# contains the variable to solve for, move it to the left-hand side of the " & cEqTxt.equationType() & " " & addStr & "."
-                retVal.add(outEq, outComment, 3, navHelpURL)
+                retVal.add(outEq, outComment, 3, , navHelpURL)
             Else
                 minusPartRight &= el.str
             End If
@@ -475,7 +476,7 @@ Partial Public Class EquationOper
                 ts = New PolyOper(newEqTxt.rightSide.str, probInfo).simplify()
                 ts.changeDetailLevel(2)
                 retVal.merge(ts)
-                newEqTxt = New EquationStr(outEq)
+                newEqTxt = New EquationStr(retVal.last)
                 retVal.startPoly = ""
                 retVal.endPoly = cEqTxt.equal & newEqTxt.rightSide.str
                 ' A complex left side goes to PolyOper. Otherwise SimplePolyOper is used, which is
