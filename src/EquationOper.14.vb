@@ -481,7 +481,7 @@ Partial Public Class EquationOper
                 Else
                     tempStr = New MathString(Math.Round(onevalue.real, gRoundVar)).addplus & New MathString(Math.Round(onevalue.imag, gRoundVar) & "i").addplus
                     ' Roots whose parts are NaN are left out of the imaginary list.
-                    If tempStr <> "+NaN+NaNi" Then imagStr = imagStr & tempStr & ","
+                    If tempStr <> "+NaN+NaNi" Then imagStr = imagStr & tempStr & "," : realnumbers += 1
                 End If
             Next
 
