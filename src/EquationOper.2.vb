@@ -42,14 +42,22 @@ Partial Public Class EquationOper
             Dim trigForm As String = ""
 
             ' Each function leaves exactly one of adj, opp and hyp empty, and that choice selects
-            ' the Pythagorean branch below. tan and cot sign the known legs by quadrant. For sin,
-            ' cos, csc and sec, the quadrant only signs the side that is computed.
+            ' the Pythagorean branch below. tan, cot, sin and cos sign the known legs by quadrant.
+            ' For csc and sec, the quadrant only signs the side that is computed.
             If tempTrig.isSin Then
-                opp = num
+                If quad = "3" Or quad = "4" Then
+                    opp = "-" & num
+                Else
+                    opp = num
+                End If
                 hyp = den
                 trigForm = "sin" & tempTrig.insideWithParen & "=opp/hyp"
             ElseIf tempTrig.isCos Then
-                adj = num
+                If quad = "2" Or quad = "3" Then
+                    adj = "-" & num
+                Else
+                    adj = num
+                End If
                 hyp = den
                 trigForm = "cos" & tempTrig.insideWithParen & "=adj/hyp"
             ElseIf tempTrig.isTan Then
@@ -412,15 +420,15 @@ Partial Public Class EquationOper
         Else
             leftDer = New PolyOper(cEqTxt.leftSide.str, probInfo).derivative(iFunc.respectToVar, iFunc, New ArrayList)
             outObj.merge(leftDer)
+            If leftDer.last <> "" Then leftDerivStr = New EquationStr(leftDer.last).rightSide.str
         End If
-        If leftDer.last <> "" Then leftDerivStr = leftDer.last
 
         'find the derivative of the right side
         Dim rightDer As StepHolder = New PolyOper(cEqTxt.rightSide.str, probInfo).derivative(iFunc.respectToVar, iFunc, New ArrayList)
         outObj.merge(rightDer)
 
         'set everything together
-        outObj.add(New EquationStr(leftDer.last).rightSide.str & "=" & New EquationStr(rightDer.last).rightSide.str, "Form the equation involving #" & iFunc.subVar & "#", 2, "", "", False, False, False)
+        outObj.add(leftDerivStr & "=" & New EquationStr(rightDer.last).rightSide.str, "Form the equation involving #" & iFunc.subVar & "#", 2, "", "", False, False, False)
 
         ' When "a" is not already isolated, cEqTxt is swapped for the derivative equation so that
         ' solve works on it. Afterwards it is rebuilt from the saved text, so the instance's
@@ -487,7 +495,7 @@ Partial Public Class EquationOper
         ' Doubling the shared precision setting makes the intermediate values carry extra digits.
         ' The loop still tests convergence at the original count, for example 8 places while
         ' iterating and a 4-place comparison. The setting is restored both in the catch and after
-        ' it. Any exception ends the loop with the last curVal.
+        ' it. Any exception is passed on to the caller.
         Dim roundThisVar As Integer = gRoundVar
         gRoundVar *= 2
 
@@ -528,6 +536,7 @@ Partial Public Class EquationOper
 
         Catch
             gRoundVar = roundThisVar
+            Throw
         End Try
 
         gRoundVar = roundThisVar
