@@ -281,7 +281,7 @@ Partial Public Class EquationOper
                         ' The scale is the largest count of digits after the point in any
                         ' non-fraction term's front value, for example 0.25x+1.5=3 gives 2 and a
                         ' multiplier of 100.
-                        Dim currentDecimalNum As Integer = decimalPart(1).Length
+                        Dim currentDecimalNum As Integer = If(decimalPart.Length > 1, decimalPart(1).Length, 0)
                         If currentDecimalNum > highDecimal Then
                             highDecimal = currentDecimalNum
                         End If
@@ -290,7 +290,7 @@ Partial Public Class EquationOper
                 For Each expr As ComplexExprStr In cEqTxt.rightSide.getExprAll
                     If expr.initStr.hasDecimal And Not expr.isFraction Then
                         Dim decimalPart As String() = Split(expr.numerator.frontTerm.value.str, ".")
-                        Dim currentDecimalNum As Integer = decimalPart(1).Length
+                        Dim currentDecimalNum As Integer = If(decimalPart.Length > 1, decimalPart(1).Length, 0)
                         If currentDecimalNum > highDecimal Then
                             highDecimal = currentDecimalNum
                         End If
