@@ -356,7 +356,7 @@ Partial Public Class EquationOper
         Dim gcrStr As String
         Dim findGCRtemp, divPTest, rootStr As String
         Dim startPoint As Integer
-        Dim powerDep As Boolean
+        Dim powerDep As Integer
         For Each term As ComplexExprStr In cEqTxt.leftSide.getExprAll
             If Not term.denominator.hasVariable(var) And Not term.hasSpecial Then
                 If term.isComplex Then
@@ -366,7 +366,7 @@ Partial Public Class EquationOper
                         If denomFac.insideParen.numberOfTerms = 1 And Not denomFac.insideParen.hasVariableNoConst And denomFac.power.hasVariable(var) Then bases = bases & denomFac.insideParen.str & ","
                     End If
                 Else
-                    Dim tested As ComplexExprStr = cEqTxt.leftSide.getExpr(0)
+                    Dim tested As ComplexExprStr = term
                     If Not tested.isFraction Then
                         powerDepTerms = 0
                         If tested.numerator.frontTerm.value.power.hasVarInExp(var) Then
@@ -389,9 +389,9 @@ Partial Public Class EquationOper
                 powerDep = powerDep + 1
             End If
         Next
-        If powerDep = bases.Split(",").Length Then
+        If bases <> "" AndAlso powerDep = bases.Split(",").Length Then
             gcrStr = findGCR(bases.Split(",")(0), bases.Split(",")(1))
-            For i As Integer = 2 To gcrStr.Split(",").Length - 1
+            For i As Integer = 2 To bases.TrimEnd(",").Split(",").Length - 1
                 If gcrStr <> "" Then gcrStr = findGCR(gcrStr.Split(",")(0), bases.Split(",")(i))
             Next
             If gcrStr <> "" Then
@@ -562,8 +562,9 @@ Partial Public Class EquationOper
                         answer.add(newRightStr, "Equate the numerator on the left with the numerator on the right.  Also, equate the denominator of the left with the denominator on the right.  If both equations produce the same result, that value of #" & var & "# is the solution.", 2, "", "", False, False, False)
                         answer.merge(New EquationSystemOper(newRightStr, probInfo).solveEach("y"))
                         saveStep = New EquationSystemStr(answer.last)
+                        sameExponent = True
                     End If
-                    If sameExponent = True And saveStep(0).initStr.replaceFrontPlus = saveStep(1).initStr.replaceFrontPlus Then
+                    If sameExponent = True AndAlso saveStep(0).initStr.replaceFrontPlus = saveStep(1).initStr.replaceFrontPlus Then
                         answer.add(saveStep(0).str, "Since the numerator and denominator equations both produce the same result, the solutions is #" & saveStep(0).str & "#.", 1, "", "", False, False, False)
                         answer.problemComplete = True
                     Else
