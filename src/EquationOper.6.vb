@@ -97,7 +97,7 @@ Partial Public Class EquationOper
                     ' The second solution is kept only when it simplifies to something different
                     ' from the first solution. A repeated value is dropped and secondSol stays
                     ' empty.
-                    If New EquationStr(SolveSecondSolveSteps.last).rightSide.initStr.replaceFrontPlus() <> rightSideInit Then
+                    If New EquationStr(SolveSecondSolveSteps.last).rightSide.initStr.replaceFrontPlus() <> rightSideEnd Then
                         newSteps.merge(SolveSecondSolveSteps)
                         secondSol = New EquationStr(newSteps.last).rightSide.str
                     End If
@@ -314,7 +314,7 @@ Partial Public Class EquationOper
                                 newSteps.merge(simplifyLeftSide(False, False, False, False))
                                 newSteps.merge(simplifyRightSide(False, False, False))
                                 newSteps.merge(New EquationOper(cEqTxt.str, probInfo, Me.var, False, False, False, False, False, False).solve(False, False, False, False, False, False))
-                                newSteps.add(newVar, "Square both sides of the equation.", 2, "", "", False, False, False)
+                                cEqTxt = New EquationStr(newSteps.last)
                             Else
                                 ' This step only displays the identity. The hint text states that
                                 ' ChrW(7) represents the angle.
