@@ -145,7 +145,7 @@ Partial Public Class EquationOper
 
                                 If ha5.rightSide.str.IndexOf(",") >= 0 Then
                                     varExprTemp2 = New ExprStr(ha5.rightSide.str.Split(",")(1))
-                                    If varExprTemp.hasRoot Then
+                                    If varExprTemp2.hasRoot Then
                                         uS = uStr & "=" & varExprTemp2.makeDecimalAndSimplify(False)
                                     Else
                                         uS = uStr & "=" & varExprTemp2.str
@@ -394,7 +394,7 @@ Partial Public Class EquationOper
 
             End If
             'if the exponent is a variable then we will solve for this variable then plug it back in
-            If New ExprStr(exponent).hasVariable Then
+            If exponent = "" OrElse New ExprStr(exponent).hasVariable Then
 
                 If exponent <> "" Then
                     ' A variable exponent is solved as the placeholder R, and then R is replaced
@@ -551,7 +551,7 @@ Partial Public Class EquationOper
                     ' CDbl needs rVal and the simplified power to be numeric text. The test is
                     ' exact Double equality, so a decimal root matches only if its power
                     ' reproduces rVal exactly.
-                    If CDbl(rVal) = CDbl(simpVal) And Not (New ExprStr(simpVal)).isComplex And Not (New ExprStr(rad)).isComplex Then
+                    If Not (New ExprStr(simpVal)).isComplex AndAlso Not (New ExprStr(rad)).isComplex AndAlso CDbl(rVal) = CDbl(simpVal) Then
                         'found perfect root
                         Return rad & "," & stepOne & "," & i
                     End If
@@ -613,7 +613,7 @@ Partial Public Class EquationOper
                 h.merge(divideEachTerm(New ComplexExprStr("-1"), "", False, False, False, False))
             Else
                 If Not (expr.numerator.frontTerm.value.isOne) And Not (expr.numerator.frontTerm.value.hasVarInExp) Then
-                    If Not (expr.denominator.frontTerm.value.isOne) And Not (expr.numerator.frontTerm.value.hasVarInExp) Then
+                    If Not (expr.denominator.frontTerm.value.isOne) And Not (expr.denominator.frontTerm.value.hasVarInExp) Then
                         h.merge(divideEachTerm(expr.getExprExceptVar(var), "", False, False, False, False))
                     Else
                         h.merge(divideEachTerm(New ComplexExprStr(expr.numerator.frontTerm.value.str), "", False, False, False, False))
