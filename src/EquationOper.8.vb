@@ -621,9 +621,6 @@ Partial Public Class EquationOper
             sOne.add(newEq, expl, 1, "", "", False, False, False)
 
 
-            sOne.merge(New EquationOper(newEq, probInfo, var, False, False, False, False, False, False).solve)
-
-
             ineqStep2 = New EquationOper(newEq, probInfo, var, False, False, False, False, False, False).solve()
 
             If ineqStep2.last <> "" Then
