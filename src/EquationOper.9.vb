@@ -67,11 +67,13 @@ Partial Public Class EquationOper
                     For Each f In temp1.Split(",")
                         curVal = convertIneqSolutionToDecimal(f)
                         ' The Hashtables are keyed by the decimal root. One maps to the exact root
-                        ' text and the other to the absolute value term it came from. Add throws
-                        ' if the key already exists.
-                        expAndKey.Add(curVal, f)
-                        expAndValue.Add(curVal, absStr.str)
-                        solStr.Add(curVal)
+                        ' text and the other to the absolute value term it came from. A root
+                        ' already stored is not added again.
+                        If Not expAndKey.ContainsKey(curVal) Then
+                            expAndKey.Add(curVal, f)
+                            expAndValue.Add(curVal, absStr.str)
+                            solStr.Add(curVal)
+                        End If
                     Next
                 End If
 
@@ -102,9 +104,9 @@ Partial Public Class EquationOper
                 For Each f In temp1.Split(",")
                     curVal = convertIneqSolutionToDecimal(f)
                     If Not New ExprStr(f).hasImag Then
-                        ' A right-side root whose text is already stored is not added again, so a
+                        ' A right-side root whose value is already stored is not added again, so a
                         ' shared zero gives a single interval edge.
-                        If Not expAndKey(curVal) = f Then
+                        If Not expAndKey.ContainsKey(curVal) Then
                             expAndKey.Add(curVal, f)
                             expAndValue.Add(curVal, absStr.str)
                             solStr.Add(curVal)
@@ -126,7 +128,7 @@ Partial Public Class EquationOper
         solStr.Sort()
 
 
-        If solStr.Count = -1 Then
+        If solStr.Count = 0 Then
 
 
             'Remove the abs
@@ -300,7 +302,7 @@ Partial Public Class EquationOper
                             If currSR.valInInterval(convertIneqSolutionToDecimal(mySol)) Then
                                 combSol = combSol & mySol & ","
                             Else
-                                looseEndsStr = looseEndsStr & "  #" & solutionOfSystem(i) & "# does not fall within the defined interval #" & currSR.getInequality & "# for that portion of the solution, therefore it is not a valid solution."
+                                looseEndsStr = looseEndsStr & "  #" & var & solEq.equal & mySol & "# does not fall within the defined interval #" & currSR.getInequality & "# for that portion of the solution, therefore it is not a valid solution."
                             End If
 
                         Next
