@@ -55,10 +55,10 @@ Partial Public Class EquationOper
 
             Dim oppMult As New StepHolder
 
-            oppMult.changeDetailLevelLastStep(2, "Solve the equation.")
-            oppMult.changeDetailLevelLastStep(1, "Solve the equation.")
             Dim oppMult2 As New StepHolder
             oppMult = New EquationOper(oppEq, probInfo, "x").solve
+            oppMult.changeDetailLevelLastStep(2, "Solve the equation.")
+            oppMult.changeDetailLevelLastStep(1, "Solve the equation.")
 
             oppSt.merge(oppMult)
 
@@ -262,7 +262,12 @@ Partial Public Class EquationOper
             yscore = New EquationOper(fullEq, Me.probInfo, "y").evaluateEq(fullEq, "x", CSng(xval), "y")
             substDeriv.merge(New PolyOper(eq.rightSide.str, Me.probInfo).evaluate(eq.rightSide.initStr, "x", xval))
             ' y is replaced with the value of y on the curve at xval, giving a numeric slope.
-            substDeriv.merge(New PolyOper(eq.rightSide.str, Me.probInfo).evaluate(eq.rightSide.initStr, "y", yscore))
+            If substDeriv.last <> "" Then
+                Dim xSubst As String = substDeriv.last
+                substDeriv.merge(New PolyOper(xSubst, Me.probInfo).evaluate(New MathString(xSubst), "y", yscore))
+            Else
+                substDeriv.merge(New PolyOper(eq.rightSide.str, Me.probInfo).evaluate(eq.rightSide.initStr, "y", yscore))
+            End If
             answer.merge(substDeriv)
         End If
         answer.startPoly = ""
@@ -394,9 +399,9 @@ Partial Public Class EquationOper
         Dim answer As New StepHolder
         Dim fullEq As String = Me.cEqTxt.str
         Me.var = "y"
-        ' Solve is called only when the equation has no y; otherwise its right side is used as it
+        ' Solve is called only when the equation has y; otherwise its right side is used as it
         ' stands.
-        If Not Me.cEqTxt.hasVariable(Me.var) Then
+        If Me.cEqTxt.hasVariable(Me.var) Then
             answer.merge(Me.solve)
         End If
         Dim funcStr As String
