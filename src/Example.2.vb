@@ -861,7 +861,7 @@ Partial Public Class Example
                 ' "+10x" are left unchanged.
                 tempCB = tempCB.Replace("-1" & s, "-" & s).Replace("+1" & s, "+" & s)
                 If tempCB.StartsWith("1" & s) Then
-                    tempCB = tempCB.Replace("1" & s, s)
+                    tempCB = tempCB.Substring(1)
                 End If
             Next
             ' Every @ and & is removed, not only those next to a coefficient. Neither character
