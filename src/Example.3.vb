@@ -56,7 +56,7 @@ Partial Public Class Example
         ' Removing "xbar" turns "muxbar=..." into "mu=...".
         xb = getmean().Replace("xbar", "")
         sd = getsd(xb)
-        Return xb & "," & getsd(New EquationStr(xb).rightSide.str) & "," & getRange(New EquationStr(xb).rightSide.str, New EquationStr(sd).rightSide.str)
+        Return xb & "," & sd & "," & getRange(New EquationStr(xb).rightSide.str, New EquationStr(sd).rightSide.str)
     End Function
     Private Function table() As String
         ' The output is a two-row grid, "G[x,...,_y,...]", with numTerms values in each row.
@@ -119,7 +119,7 @@ Partial Public Class Example
         ' 0.1.
         Do While total > 0.2
             RandomP = CSng(Math.Round(Rnd() * 0.4, 1))
-            If RandomP >= 0.1 Then
+            If RandomP >= 0.1 And RandomP <= total Then
 
                 termRand.Add(numerator)
                 prob.Add(RandomP)
@@ -242,7 +242,7 @@ Partial Public Class Example
 
     Private Function probZscore() As String
 
-        Dim type As Integer = Rnd() * 5
+        Dim type As Integer = Int(Rnd() * 5)
         Dim problem As String
         ' In every form the lower range ends where the upper range begins, so the left bound never
         ' exceeds the right.
@@ -323,7 +323,7 @@ Partial Public Class Example
     ''' or minus complexity*s/3. For xb=30, s=9 and complexity 2, that is 24 to 36.
     ''' </summary>
     Private Function getRange(ByVal xb As String, ByVal s As String) As String
-        Dim rand As Integer = Rnd() * 3
+        Dim rand As Integer = Int(Rnd() * 3)
         s = s / 3
         If rand = 0 Then 'unbounded region
             Return "x>" & getRandDec(xb - s * complexity, xb + s * complexity)
@@ -340,9 +340,9 @@ Partial Public Class Example
 
         Dim p As String = Math.Round(Rnd(), 2)
         Dim q As Single
-        q = q * Rnd()
+        q = Math.Round(CSng(New EquationStr(n).rightSide.str) * Rnd())
 
-        Return getN(True) & ",p=" & p & ",x=" & q
+        Return n & ",p=" & p & ",x=" & q
     End Function
     Private Function geta() As String
         ' Alpha is one of three fixed levels: .01, .05 or .10.
@@ -369,11 +369,11 @@ Partial Public Class Example
         line = ",n=" & n & "," & a
         Dim dir = getRand(1, 3)
         If dir = 1 Then
-            line = "u<=" & dir & line
+            line = "u<=" & New EquationStr(u).rightSide.str & line
         ElseIf dir = 2 Then
-            line = "u>=" & dir & line
+            line = "u>=" & New EquationStr(u).rightSide.str & line
         ElseIf dir = 3 Then
-            line = "u=" & dir & line
+            line = "u=" & New EquationStr(u).rightSide.str & line
         End If
         Return line
 
@@ -542,6 +542,7 @@ Partial Public Class Example
         Return sum
     End Function
     Private Function angleBisector() As String
+        drawType = True
         Dim rand As Integer = getRand(1, 2)
         Dim sum As String
         If rand = 1 Then
