@@ -285,7 +285,7 @@ Partial Public Class Example
     Private Function triAA() As String
         Dim s As String
         s = "186,100:186,152;;;A:B;;;;;;False;;;Line;;;;;;0;;;:<<SEP>>393,45:392,219;;;C:D;;;;;;False;;;Line;;;;;;0;;;:<<SEP>>186,100:392,219;;;A:D;;;;;;False;;;Line;;;;;;0;;;:<<SEP>>186,152:393,45;;;B:C;;;;;;False;;;Line;;;;;;0;;;:<<SEP>>186,100:234,128;;;A:E;;;AD;;;True;;;Line;;;;;;0;;;:<<SEP>>234,128:392,219;;;E:D;;;AD;;;True;;;Line;;;;;;0;;;:<<SEP>>186,152:234,128;;;B:E;;;BC;;;True;;;Line;;;;;;0;;;:<<SEP>>"
-        s = s & "234,128:393,45;;;E:C;;;BC;;;True;;;Line;;;;;;0;;;:<<SEP>>Segment,AB,is parallel to,Segment,CD<<SEP>>Triangle,ABE,is similar to,Triangle,CED"
+        s = s & "234,128:393,45;;;E:C;;;BC;;;True;;;Line;;;;;;0;;;:<<SEP>>Segment,AB,is parallel to,Segment,CD<<SEP>>Triangle,ABE,is similar to,Triangle,DCE"
 
 
         Return s
