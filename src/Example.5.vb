@@ -95,7 +95,7 @@ Partial Public Class Example
         potentialF.Add("M[-2,1,-2,-4_12,1,4,9_6,5,-2,-4_3,-4,5,10]")
         potentialF.Add("M[1,0,1,1_0,1,1,1_1,1,1,0_1,1,0,1]")
         potentialF.Add("M[29,14,2,6,-9_-47,-22,-1,-11,13_19,10,5,4,-8_-19,-10,-3,-2,8_7,4,3,1,-3]")
-        s = r.Next(0, potentialF.Count - 1)
+        s = r.Next(0, potentialF.Count)
         Return CType(potentialF.Item(s), String)
 
     End Function
@@ -309,7 +309,7 @@ Partial Public Class Example
         potentialF.Add("2x[1]+x[2]-x[3]-2x[4]+2x[5]+x[6]+5x[7]=21_x[1]+x[2]-3x[3]+x[4]+x[5]+x[6]+2x[7]=-5_x[1]+2x[2]-8x[3]+5x[4]+x[5]+x[6]-6x[7]=-15_3x[1]+3x[2]-9x[3]+3x[4]+6x[5]+5x[6]+2x[7]=-24_-2x[1]-x[2]+x[3]+2x[4]+x[5]+x[6]-9x[7]=-30")
         potentialF.Add("x[1]+2x[2]+x[4]=7_x[1]+x[2]+x[3]-x[4]=3_3x[1]+x[2]+5x[3]-7x[4]=1")
         potentialF.Add("x[1]+2x[2]+2x[3]=4_x[1]+3x[2]+3x[3]=5_2x[1]+6x[2]+5x[3]=6")
-        s = r.Next(0, potentialF.Count - 1)
+        s = r.Next(0, potentialF.Count)
         Return CType(potentialF.Item(s), String)
 
     End Function
@@ -321,7 +321,7 @@ Partial Public Class Example
         potentialF.Add("S=B[3x^4^-2x^3^+4x^2^+6x-1,-3x^4^+x^3^+4x+2,4x^4^+5x^3^-2x^2^+3x+1,2x^4^-7x^3^+4x^2^+2x+1]")
         potentialF.Add("S=B[2+x-3x^2^-8x^3^,1+x+x^2^+5x^3^,3-4x^2^-7x^3^]")
         potentialF.Add("S=B[x^2^-x+5,4x^3^-x^2^+5x,3x+2]")
-        s = r.Next(0, potentialF.Count - 1)
+        s = r.Next(0, potentialF.Count)
         Return CType(potentialF.Item(s), String)
 
     End Function
