@@ -60,7 +60,7 @@ Partial Public Class Example
         intBound2 = (getPM() & getRand(complexity)).Replace("+", "")
 
         answer = "I["
-        If intBound1 > intBound2 Then
+        If CInt(intBound1) > CInt(intBound2) Then
             answer &= intBound2 & "," & intBound1
         Else
             answer &= intBound1 & "," & intBound2
@@ -232,7 +232,7 @@ Partial Public Class Example
         Dim answer As New ArrayList
 
         ' r picks the log form below, and its range depends on the level.
-        Dim r As Integer = getRand(complexity)
+        Dim r As Integer = getRand(Math.Min(complexity, 2))
 
 
         defaults()
@@ -472,7 +472,7 @@ Partial Public Class Example
         Dim g As String = createFunction.Replace("f(x)", "g(x)")
         Dim h As String = createFunction.Replace("f(x)", "h(x)")
 
-        If complexity < 3 Then
+        If oldComp < 3 Then
             If getRandBool() Then
                 answer = f & "_" & g & "_fog"
             Else
@@ -752,7 +752,7 @@ Partial Public Class Example
             Dim holder As String = getRand(1, complexity * 10) & ","
             answer &= holder
             If x = CInt(skipNum) Then
-                answer &= getRand(1, complexity * 1)
+                answer &= getRand(1, complexity * 1) & ","
                 x += 1
                 answer &= holder
             End If
