@@ -1159,9 +1159,11 @@ Partial Public Class Example
         Dim strPoly2 As String
         Dim strpoly As String
 
-        ' Only _allowedTypes is cleared here. The second side is then limited to one term drawn
+        ' The three allowed lists are cleared together here. The second side is then limited to one term drawn
         ' from types 16 and 0.
         _allowedTypes.Clear()
+        _maxForAllowedTypes.Clear()
+        usedTypes.Clear()
         createAllowed(16, 1, 2)
         createAllowed(0, 1, 2)
         _maxTerms = 1
