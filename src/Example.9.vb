@@ -590,6 +590,7 @@ Partial Public Class Example
             ' getCoefNew gives it the smaller range.
             ch = InStr(format.str, term) ' We found a coefficient
             If ch > 0 Then
+                hasVar = False
                 If ch <= format.str.Length - 1 Then
 
                     If hasVariable(format.str.Chars(ch)) Then
@@ -608,7 +609,7 @@ Partial Public Class Example
         If InStr(format.str, "S") <> 0 Then
             ' A perfect square times a second factor, e.g. 3^2*5 = 45, so the radical simplifies
             ' to 3 times root 5.
-            Dim sqrt As String = (getRand(2, _maxCoef) ^ 2 * getRand(_maxCoef))
+            Dim sqrt As String = (getRand(2, _maxCoef) ^ 2 * getRand(1, _maxCoef))
             newFormat = newFormat.Replace("S", sqrt)
         End If
         'At this point we have the overall format replace with the coeffeicents or terms
@@ -641,8 +642,8 @@ Partial Public Class Example
                 If _maxPower > 1 And newTerm <> "" Then newTerm = newTerm & getPower()
                 newFormat = newFormat.Replace(term, newTerm)
                 ' Drops the unit coefficient before the variable, e.g. "-1x" becomes "-x".
-                newFormat = newFormat.Replace("-1" & newTerm, "-" & newTerm)
-                newFormat = newFormat.Replace("+1" & newTerm, "+" & newTerm)
+                If newTerm <> "" Then newFormat = newFormat.Replace("-1" & newTerm, "-" & newTerm)
+                If newTerm <> "" Then newFormat = newFormat.Replace("+1" & newTerm, "+" & newTerm)
             End If
         Next
 
@@ -836,7 +837,7 @@ Partial Public Class Example
         'Grouped to look like (ax2-b) and (cx-d) in final form to be easily factored
         'Returns a intermediate form such as (aX+b)(cX+d)
 
-        type = getRand(1, 4)
+        If type = 0 Then type = getRand(1, 4)
         '(Ax+B)(Cx+D) then ax^2+bx+cx+d and (ax2+cx)+(bx+d)
 
 
@@ -906,15 +907,15 @@ Partial Public Class Example
                 ans = "+" & rest & t.vars & "-" & add & t.vars
 
             ElseIf ran = 2 Then
-                Dim mult As Integer = getRand(2, value - 2)
+                Dim mult As Integer = 1
                 Dim original As Integer
-                For i = 2 To value
+                For i = 2 To value - 1
                     If CInt(value / i) = value / i Then
                         mult = CInt(value / i)
                         original = i
                     End If
                 Next
-                original = value + mult
+                original = value \ mult
 
                 If mult <> "1" Then
                     If t.isNegative Then
