@@ -64,7 +64,7 @@ Partial Public Class Example
         ' Same seed and subject give the same sequence from every method that draws from r.
         r = New Random(seed)
         _subj = subj
-        If (subj.id > 4000 And subj.id < 5000) Then
+        If (subj.id >= 4000 And subj.id < 5000) Then
             drawType = True
         Else
             drawType = False
@@ -187,7 +187,7 @@ Partial Public Class Example
         Do
             ' r.Next(1, 5) gives 1 to 4; the value 4 falls through to the Else branch.
             Dim num As Integer = r.Next(1, 5)
-            Dim num2 As Integer = r.Next(1, 2)
+            Dim num2 As Integer = r.Next(1, 3)
             'Random equation creating for the question
             'N2 + 3H2
             'N2 and H2 is given.  Find mass of H2
@@ -352,7 +352,7 @@ Partial Public Class Example
         molecules.Add("SnCO3") 'Tin(II) Carbonate
         molecules.Add("CuCO3") 'Copper(II Carbonate)
 
-        index = r.Next(0, molecules.Count - 1)
+        index = r.Next(0, molecules.Count)
         mol = molecules(index)
 
         Return mol
@@ -402,7 +402,7 @@ Partial Public Class Example
 
         list.Add("Br") 'Bromine
 
-        index = r.Next(0, list.Count - 1)
+        index = r.Next(0, list.Count)
         e = list(index)
 
         Return e
@@ -446,7 +446,7 @@ Partial Public Class Example
         eqList.Add("NaHCO3=>Na2CO3+H2O+CO2")
         eqList.Add("KI+Cl2=>KCl+I2")
 
-        Dim index As Integer = r.Next(0, eqList.Count - 1)
+        Dim index As Integer = r.Next(0, eqList.Count)
         Return eqList.Item(index)
     End Function
 
@@ -456,7 +456,7 @@ Partial Public Class Example
         eqList.Add("H2(SO4)+K(OH)=>K2(SO4)+H(OH)")
         eqList.Add("H3PO4+Ca(OH)2=>H2O+Ca3(PO4)2")
 
-        Dim index As Integer = r.Next(0, eqList.Count - 1)
+        Dim index As Integer = r.Next(0, eqList.Count)
         Return eqList.Item(index)
     End Function
 
@@ -475,7 +475,7 @@ Partial Public Class Example
         eqList.Add("KClO3=>KCl+O2")
         eqList.Add("NaHCO3=>Na2CO3+H2O+CO2")
 
-        Dim index As Integer = r.Next(0, eqList.Count - 1)
+        Dim index As Integer = r.Next(0, eqList.Count)
         Return eqList.Item(index)
     End Function
 
@@ -532,7 +532,7 @@ Partial Public Class Example
         mass = CStr(r.Next(2, 20)) + "g"
         volume = CStr(r.Next(3, 50)) + "L"
 
-        m = r.Next(0, eqList.Count - 1)
+        m = r.Next(0, eqList.Count)
 
         str = "Find the concentration of " + mass + " of " & _
         eqList.Item(m) & " in " & volume & " of solution"
@@ -557,13 +557,13 @@ Partial Public Class Example
             ' The molarity is built as text from a whole part of 1 to 4 and a decimal part of 2 to
             ' 98.
             str = "How many moles of " & _
-            chem.Item(r.Next(0, chem.Count - 1)) & _
+            chem.Item(r.Next(0, chem.Count)) & _
             " are in " & r.Next(5, 25) & "L of a " & _
             r.Next(1, 5) & "." & _
             r.Next(2, 99) & "M solution"
         Else
             str = "Find the mass of " & _
-              chem.Item(r.Next(0, chem.Count - 1)) & _
+              chem.Item(r.Next(0, chem.Count)) & _
               " that is in " & r.Next(5, 25) & "L of a " & _
               r.Next(1, 5) & "." & _
               r.Next(2, 99) & "M solution"
@@ -677,7 +677,7 @@ Partial Public Class Example
 
     Public Function pvt() As String
         ' Each case lists five of the six P, V, T values for states 1 and 2.
-        Dim num As Integer = r.Next(1, 6)
+        Dim num As Integer = r.Next(1, 7)
         Dim str As String
 
         If num = 1 Then
@@ -757,9 +757,9 @@ Partial Public Class Example
         'Chromium(III) Oxide Cr2O3
         list.Add("Cr=68.42%,O=31.58%")
         'Iron(III) Oxide
-        list.Add("Fe=72.36%,O=27.64%")
+        list.Add("Fe=69.94%,O=30.06%")
 
-        Return list.Item(r.Next(0, list.Count - 1))
+        Return list.Item(r.Next(0, list.Count))
 
     End Function
 
