@@ -297,8 +297,6 @@ Public MustInherit Class ExprOperBase
         For Each s1 As String In sr.used
             simp.replaceVarWithValue(s1, sr(s1))
         Next
-        returnVal.merge(simp)
-
         ' Trig simplification runs only when a trig function remains after the algebraic pass.
         If New PolyStr(simp.last).hasTrig Then
             simp.merge(New TrigPolyOper(simp.last, probInfo, True, False, True, False, False, False).simpThenMinimize)
@@ -407,7 +405,7 @@ Public MustInherit Class ExprOperBase
         End If
 
         ' g' is parenthesised unless it is a single factor, so that it multiplies as one unit.
-        If New ComplexExprStr(namDen).denSingleFactOnly Then
+        If New ComplexExprStr("+1/" & namDen).denSingleFactOnly Then
             deriv &= namDen
         Else
             deriv &= "(" & namDen & ")"
@@ -708,9 +706,6 @@ Public MustInherit Class ExprOperBase
 
         ElseIf insideS <> "" Then
 
-            cCombSt = combSt
-
-
             If var = "u" Or full.hasVariable("u") Then
                 fName = "v"
                 combination = var
@@ -720,6 +715,8 @@ Public MustInherit Class ExprOperBase
             End If
             outsideExpr = replaceVarInTrig(outside, insideS, fName)
             combSt = "d/d" & fName & " " & outsideExpr & "*d/d" & var & " " & insideS
+
+            cCombSt = combSt
 
             step1 = "The chain rule states that the derivative of a composite function #(" & _
                         izName & " o " & gName & ")'# is equal to #(" & _
