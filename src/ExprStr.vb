@@ -40,24 +40,23 @@ Public Class ExprBase
   End If
  End Function
  ''' <summary>
- ''' The sign is read from the addplus form, but the first character of str is always replaced, so
- ''' str must begin with its operator.
+ ''' The sign is read from the addplus form, and the first character of that form is replaced.
  ''' </summary>
  Protected Function changeSignStr() As String
   If Left(_initStr.addplus, 1) = "+" Then
-   Return "-" & Right(_initStr.str, _initStr.str.Length - 1)
+   Return "-" & Right(_initStr.addplus, _initStr.addplus.Length - 1)
   Else
-   Return "+" & Right(_initStr.str, _initStr.str.Length - 1)
+   Return "+" & Right(_initStr.addplus, _initStr.addplus.Length - 1)
   End If
  End Function
  Public ReadOnly Property oper() As String
   Get
    If _initStr.str <> "" Then
     Dim char0 As MathChar
-    ' When the text opens with a fraction tag, the operator is read at index 4 instead of 0.
+    ' When the text opens with a fraction tag, the operator is read at index 3 instead of 0.
     ' Empty text gives "", and a first character that is no operator counts as "+".
     If New TagStr(initStr.subString(0, 3)).isOpenFrac Then
-     char0 = New MathChar(_initStr.str.Chars(4))
+     char0 = New MathChar(_initStr.str.Chars(3))
     Else
      char0 = New MathChar(_initStr.str.Chars(0))
     End If
@@ -252,7 +251,8 @@ End Class
 Public Class ExprStr
  Inherits ExprBase
  ''' <summary>
- ''' numerator is built once and held in _num; denominator is built anew on every read.
+ ''' numerator is held in _num and built again after cleanFraction or addFracMarkers rewrite the
+ ''' text; denominator is built anew on every read.
  ''' </summary>
  Dim _num As TermStr
  Dim _den As TermStr
@@ -263,6 +263,7 @@ Public Class ExprStr
    If hasFracMarks = False Then
     Dim exprString As String = numerator.oper & "<F>" & numerator.removeFrontOper & "/" & denominator.str & "<f>"
     initStr.str = exprString
+    _num = Nothing
     Return exprString
    End If
   End If
@@ -331,11 +332,13 @@ Public Class ExprStr
         fracText = stepH.last
        End If
        returnExpr = New ExprStr(fracText)
-       ' Leaves both loops on the first match. With no match up to 100, returnExpr stays Nothing.
+       ' Leaves both loops on the first match. With no match up to 100, the rounded decimal is
+       ' returned.
        GoTo endF
       End If
      Next n
     Next d
+    returnExpr = New ExprStr(CStr(Math.Round(CDbl(str), roundVar)))
    End If
   Else
    returnExpr = New ExprStr(CStr(Math.Round(CDbl(str), 6)))
@@ -519,10 +522,12 @@ endF:
 
   ' A variable term with coefficient -1 is written with a bare "-", so "-1x" becomes "-x".
   If tmpExpr.numerator.vars <> "" And tmpExpr.numerator.value.isNegOne Then
-   cleanStr = cleanStr.Replace("-1", "-")
+   Dim negOneAt As Integer = numeratorText.IndexOf("-1")
+   If negOneAt >= 0 Then cleanStr = cleanStr.Remove(negOneAt + 1, 1)
   End If
   ' "/+" and "{+" collapse, and the result is stored back into the text.
   _initStr.str = New MathString(cleanStr.Replace("/+", "/").Replace("{+", "{")).addplus
+  _num = Nothing
   Return _initStr.str
  End Function
 
