@@ -1,6 +1,8 @@
 Partial Public Class frmInsert
     Inherits System.Windows.Forms.UserControl
 
+    Private FormattingText As Boolean
+
     Private Sub PeriodicTab_Click(sender As Object, e As EventArgs) Handles PeriodicTab.Click
         ChangePanel(PeriodicTab)
         ' Both overlay panels are hidden so that the periodic table underneath shows through.
@@ -43,8 +45,10 @@ Partial Public Class frmInsert
     Private Sub RichTextBox_TextChanged(sender As Object, e As EventArgs) Handles RichTextBox1.TextChanged, RichTextBox2.TextChanged, RichTextBox3.TextChanged, RichTextBox4.TextChanged, RichTextBox5.TextChanged
         ' sender is typed as Object, so Text, SelectionStart and the selection members are
         ' resolved at run time. Only RichTextBox events are wired to this handler.
+        If FormattingText Then Exit Sub
         Dim Str As String = sender.Text
         Dim StartLoc As Integer = sender.SelectionStart
+        FormattingText = True
         sender.Clear()
         For i As Integer = 0 To Str.Length - 1
             If Char.IsNumber(Str(i)) Then
@@ -69,6 +73,7 @@ Partial Public Class frmInsert
         ' Clearing and retyping moves the caret to the end, so the caret position saved before the
         ' rebuild is put back.
         sender.SelectionStart = StartLoc
+        FormattingText = False
     End Sub
 
     ''' <summary>
