@@ -72,16 +72,17 @@ Public Class GraphEvaluate
             pe2 = EquationStr.Split("?")(0).Split("=")(1)
         End If
         ' t is renamed x so each side can use the one-variable evaluator; x = 2t becomes y=2x.
-        GraphStr = "y=" & pe1.Replace("t", "x")
+        GraphStr = "y=" & System.Text.RegularExpressions.Regex.Replace(pe1, "(?<![a-z])t(?![a-z])", "x")
         xEq = New GraphEvaluate(GraphStr, _xMin, _xMax, False)
-        GraphStr = "y=" & pe2.Replace("t", "x")
+        GraphStr = "y=" & System.Text.RegularExpressions.Regex.Replace(pe2, "(?<![a-z])t(?![a-z])", "x")
         yEq = New GraphEvaluate(GraphStr, _yMin, _yMax, False)
 
         ' t runs from −10 to 10 in steps of 0.01, about 2001 points.
+        points.Clear()
         For i = -10 To 10 Step 0.01
             var1 = xEq.evaluate(i)
             var2 = yEq.evaluate(i)
-            points.add(New GraphPoint(var1, var2))
+            If Not xEq.nothingToGraph And Not yEq.nothingToGraph Then points.add(New GraphPoint(var1, var2))
 
         Next
 
@@ -549,6 +550,12 @@ Public Class GraphEvaluate
         _leftB = 0
         _leftC = 0
         leftVar = False
+        isdy = False
+        _altYEqual = 12345678
+        _hasXyTerm = False
+        _hasXy2Term = False
+        _IsPolar = False
+        _IsSpecialParab = False
         _isHyperbola = False
         _isCircle = False
         _isEllipse = False
@@ -560,7 +567,7 @@ Public Class GraphEvaluate
         v2y = 0
         _centerX = 0
         _centerY = 0
-        _altXEqual = 0
+        _altXEqual = 12345678
         _majRadius = 0
         _minRadius = 0
         _points.Clear()
@@ -664,7 +671,7 @@ Public Class GraphEvaluate
 
                 ' With A·y² + B·y + C = R(x), y is real only when B² ≥ 4·A·(C − R). Otherwise this
                 ' x has no point on the curve.
-                If (_tmpLeftB ^ 2 >= 4 * (_leftA) * (_leftC - total)) Then
+                If (_tmpLeftB ^ 2 >= 4 * (_tmpLeftA) * (_leftC - total)) Then
                     ans = getQuadraticVal(total)
                     _first = False
                     Return ans
@@ -675,10 +682,10 @@ Public Class GraphEvaluate
                 End If
 
             End If
-            ' For a linear left side the value is divided by the y coefficient, so 2y = 4x + 6 at
-            ' x = 1 gives 10 / 2 = 5.
+            ' For a linear left side the left constant is taken away and the value is divided by
+            ' the y coefficient, so 2y = 4x + 6 at x = 1 gives 10 / 2 = 5.
             If _tmpLeftB <> 0 Then
-                total = total / _tmpLeftB
+                total = (total - _leftC) / _tmpLeftB
             Else
                 total = EvaluateExpression(tempString)
 
@@ -765,17 +772,17 @@ Public Class GraphEvaluate
         Dim ans As Double
         Dim A As String
 
-        _negBOver2A = EvaluateExpression("(-1*(" & _tmpLeftB & "))/(2*(" & _leftA & "))")
+        _negBOver2A = EvaluateExpression("(-1*(" & _tmpLeftB & "))/(2*(" & _tmpLeftA & "))")
 
 
         If Me.getPlus Then
-            A = _negBOver2A & "+(sqr((" & _tmpLeftB & ")^2-4*(" & _leftA & ")*(-1*(" & cRight & ")+" & _leftC & "))/(2*(" & _leftA & ")))"
+            A = _negBOver2A & "+(sqr((" & _tmpLeftB & ")^2-4*(" & _tmpLeftA & ")*(-1*(" & cRight & ")+" & _leftC & "))/(2*(" & _tmpLeftA & ")))"
 
             ans = EvaluateExpression(A)
 
 
         Else
-            A = _negBOver2A & "-(sqr((" & _tmpLeftB & ")^2-4*(" & _leftA & ")*(-1*(" & cRight & ")+" & _leftC & "))/(2*(" & _leftA & ")))"
+            A = _negBOver2A & "-(sqr((" & _tmpLeftB & ")^2-4*(" & _tmpLeftA & ")*(-1*(" & cRight & ")+" & _leftC & "))/(2*(" & _tmpLeftA & ")))"
             ans = EvaluateExpression(A)
 
         End If
@@ -1015,7 +1022,11 @@ Public Class GraphEvaluate
 
                     _leftB = newLeftString.getExpr(0).numerator.value.ToDouble / newLeftString.getExpr(0).denominator.value.ToDouble
 
-                    _leftC = CDbl(newLeftString.c("y"))
+                    ' c("y") reads a quadratic only, so the constant terms are added up here.
+                    _leftC = 0
+                    For Each leftTerm As ExprStr In newLeftString.getExprAll
+                        If Not leftTerm.hasVariable Then _leftC += leftTerm.numerator.value.ToDouble / leftTerm.denominator.value.ToDouble
+                    Next
                 Else
                     _leftB = 0
                     _leftC = 0
