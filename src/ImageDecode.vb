@@ -139,6 +139,7 @@ Public Class ImageDecode
                     End If
                 Next
             Loop
+            file.Close()
             ' r2 must be rebuilt before readWeights because its visible layer is 500 + classes
             ' wide, and classes is only known here.
             classes = characters.Count
@@ -335,6 +336,7 @@ Public Class ImageDecode
         finalG.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
         finalG.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         finalG.DrawImage(bmp, New Rectangle(0, 0, ratio * bmp.Width, ratio * bmp.Height), New Rectangle(0, 0, bmp.Width, bmp.Height), GraphicsUnit.Pixel)
+        finalG.Dispose()
         For i = w2 To size - 1
             For j = 0 To size - 1
                 newb.SetPixel(i, j, Color.White)
@@ -363,6 +365,7 @@ Public Class ImageDecode
         finalG.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
         finalG.DrawImage(bmp, New Rectangle(0, 0, ratio * bmp.Width, ratio * bmp.Height), New Rectangle(0, 0, bmp.Width, bmp.Height), GraphicsUnit.Pixel)
+        finalG.Dispose()
         Return newb
     End Function
     ''' <summary>
@@ -829,7 +832,7 @@ Public Class ImageDecode
                 levels.Add(al)
             End If
         Next
-        avgW = tot / sorted.Count
+        avgW = tot / sortedList.Count
         Return levels
     End Function
 
@@ -850,26 +853,16 @@ Public Class ImageDecode
             Dim y2 As Integer
             For Each c As Coordinates In levels(i)
                 c.level = i
-                If c.x1 < x1 Then
-                    x1 = c.x1
-                ElseIf c.x2 > x2 Then
-                    x2 = c.x1
-                ElseIf c.y1 < y1 Then
-                    y1 = c.y1
-                ElseIf c.y2 > y2 Then
-                    y2 = c.y2
-                End If
+                If c.x1 < x1 Then x1 = c.x1
+                If c.x2 > x2 Then x2 = c.x2
+                If c.y1 < y1 Then y1 = c.y1
+                If c.y2 > y2 Then y2 = c.y2
                 If c.exponentId >= 0 Then
                     Dim tmp As Coordinates = locatedChars(c.exponentId)
-                    If tmp.x1 < x1 Then
-                        x1 = tmp.x1
-                    ElseIf tmp.x2 > x2 Then
-                        x2 = tmp.x1
-                    ElseIf tmp.y1 < y1 Then
-                        y1 = tmp.y1
-                    ElseIf tmp.y2 > y2 Then
-                        y2 = tmp.y2
-                    End If
+                    If tmp.x1 < x1 Then x1 = tmp.x1
+                    If tmp.x2 > x2 Then x2 = tmp.x2
+                    If tmp.y1 < y1 Then y1 = tmp.y1
+                    If tmp.y2 > y2 Then y2 = tmp.y2
                 End If
                 If c.isExponent = True Then
                     tmp2.isExponent = True
