@@ -11,8 +11,8 @@ Partial Public Class ImageDecode
     End Class
     ''' <summary>
     ''' Flood fill over 8-connected pixels darker than the threshold, returning the bounding box of
-    ''' the component. Recursion goes one level deeper per newly reached pixel, so depth grows with
-    ''' the size of the component.
+    ''' the component. Newly reached pixels are queued and expanded in turn, so the stack depth does
+    ''' not grow with the size of the component.
     ''' </summary>
     Public Class RangeFinder
         Dim threshHold As Single
@@ -34,13 +34,13 @@ Partial Public Class ImageDecode
             For i = x - 1 To x + 1
                 For j = y - 1 To y + 1
                     If Not (i = x And j = y) And i >= 0 And j >= 0 And i < w And j < h Then
-                        'recursively call on surrounding pts
+                        'queue surrounding pts
                         If used(i, j) = False Then
                             If img(i, j) < threshHold Then
                                 Dim c As New xy
                                 c.x = i
                                 c.y = j
-                                ' Marking before recursing stops neighbors from reaching the same
+                                ' Marking before queuing stops neighbors from reaching the same
                                 ' pixel again.
                                 used(i, j) = True
                                 lst.Add(c)
@@ -50,9 +50,30 @@ Partial Public Class ImageDecode
                 Next
             Next
             Dim al As New ArrayList
-            For Each z As xy In lst
-                al.Add(findPoints(img, z.x, z.y, w, h))
-            Next
+            Dim k As Integer = 0
+            While k < lst.Count
+                Dim z As xy = CType(lst(k), xy)
+                k += 1
+                If z.x < min_x Then min_x = z.x
+                If z.x > max_x Then max_x = z.x
+                If z.y < min_y Then min_y = z.y
+                If z.y > max_y Then max_y = z.y
+                For i = z.x - 1 To z.x + 1
+                    For j = z.y - 1 To z.y + 1
+                        If i >= 0 And j >= 0 And i < w And j < h Then
+                            If used(i, j) = False Then
+                                If img(i, j) < threshHold Then
+                                    Dim c As New xy
+                                    c.x = i
+                                    c.y = j
+                                    used(i, j) = True
+                                    lst.Add(c)
+                                End If
+                            End If
+                        End If
+                    Next
+                Next
+            End While
             For Each c As Coordinates In al
                 'Change bounds based on surrounding points
                 If c.x1 < min_x Then min_x = c.x1
@@ -201,11 +222,11 @@ Partial Public Class ImageDecode
                         ij += 1
                         locatedChars.Add(newC)
                     End If
-                    For j1 = y1 - 1 To y2 + 1
+                    For j1 = Math.Max(y1 - 1, 0) To Math.Min(y2 + 1, h - 1)
                         newBitmap.SetPixel(x1, j1, Color.FromArgb(0, 255, 0))
                         newBitmap.SetPixel(x2, j1, Color.FromArgb(0, 255, 0))
                     Next
-                    For i1 = x1 - 1 To x2 + 1
+                    For i1 = Math.Max(x1 - 1, 0) To Math.Min(x2 + 1, w - 1)
                         newBitmap.SetPixel(i1, y1, Color.FromArgb(0, 0, 255))
                         newBitmap.SetPixel(i1, y2, Color.FromArgb(0, 0, 255))
                     Next
@@ -244,7 +265,10 @@ Partial Public Class ImageDecode
                 locatedChars.Add(c)
             End If
         Next
-        newBitmap.Save("C:\Users\demo\Desktop\Galmevex\Testing\test_scan.bmp")
+        Try
+            newBitmap.Save("C:\Users\demo\Desktop\Galmevex\Testing\test_scan.bmp")
+        Catch ex As System.Runtime.InteropServices.ExternalException
+        End Try
         Return newBitmap
     End Function
 
