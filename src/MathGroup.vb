@@ -39,10 +39,10 @@ Public Class RootBase
       inPara += 1
      ElseIf co.isOpenParen Then
       numPara += 1
-     ElseIf co.isCloseParen Then
-      numPara -= 1
      ElseIf co.isCloseParen And hasRoot2.val Then
       inPara -= 1
+     ElseIf co.isCloseParen Then
+      numPara -= 1
      ElseIf co.str = ";" And numPara = 0 Then
       hasPara2.reverseBoolean()
      ElseIf currentChar = "^" And inPara = 0 Then
