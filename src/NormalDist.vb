@@ -254,7 +254,7 @@ Public Class NormalDist
 
     'Claim told that mean is equal to some value.  Test the claim.
     Public Function claimMeanTwo() As StepHolder
-        ' Exact-mean claim. For positive z, reaching the critical value picks the supporting
+        ' Exact-mean claim. For positive z, reaching the critical value picks the rejecting
         ' message. For z at or below zero, staying below it does.
         Dim stepH As New StepHolder
         stepH.merge(zScoreMean())
@@ -273,7 +273,7 @@ Public Class NormalDist
         If n < 30 Then
             zTest = "t"
             'Still do not know how to find the t value without the lookup table or | n is < 30 .
-            cv = InvStudentTDistribution(n - 1, a)
+            cv = InvStudentTDistribution(n - 1, a / 2)
             'We take the absolute value b/c we don't know the negative
             If z > 0 Then
                 cv = Math.Abs(cv)
@@ -283,7 +283,7 @@ Public Class NormalDist
              "#, since #n<30# use the t-distribution with #n-1=" & n - 1 & "# degrees of freedom.")
         Else
 
-            cv = probToZscore(a)
+            cv = probToZscore(a / 2)
             'Take the absolute values b/c we don't know the negative
             If z > 0 Then
                 cv = Math.Abs(cv)
@@ -303,15 +303,15 @@ Public Class NormalDist
         If z > 0 Then
             'a is >0
             If z >= cv Then
-                stepH.add(z & ">" & cv, good, 1)
-            Else
-                stepH.add(z & "<" & cv, notGood, 1)
-            End If
-        Else
-            If z >= cv Then
                 stepH.add(z & ">" & cv, notGood, 1)
             Else
                 stepH.add(z & "<" & cv, good, 1)
+            End If
+        Else
+            If z >= cv Then
+                stepH.add(z & ">" & cv, good, 1)
+            Else
+                stepH.add(z & "<" & cv, notGood, 1)
             End If
         End If
         Return stepH
@@ -1803,7 +1803,7 @@ Public Class NormalDist
         zlist.Add("0.5", "0.2776,0.2810,0.2843,0.2877,0.2912,0.2946,0.2981,0.3015,0.3050,0.3085".Split(","))
         zlist.Add("0.4", "0.3121,0.3156,0.3192,0.3228,0.3264,0.3300,0.3336,0.3372,0.3409,0.3446".Split(","))
         zlist.Add("0.3", "0.3483,0.3520,0.3557,0.3594,0.3632,0.3669,0.3707,0.3745,0.3783,0.3821".Split(","))
-        zlist.Add("0.2", "0.3829,0.3897,0.3936,0.3974,0.4013,0.4052,0.4090,0.4129,0.4168,0.4207".Split(","))
+        zlist.Add("0.2", "0.3859,0.3897,0.3936,0.3974,0.4013,0.4052,0.4090,0.4129,0.4168,0.4207".Split(","))
         zlist.Add("0.1", "0.4247,0.4286,0.4325,0.4364,0.4404,0.4443,0.4483,0.4522,0.4562,0.4602".Split(","))
         zlist.Add("0.0", "0.4641,0.4681,0.4721,0.4761,0.4801,0.4840,0.4880,0.4920,0.4960,0.5000".Split(","))
 
@@ -1833,7 +1833,7 @@ Public Class NormalDist
         Else
             stepH.merge(zScore(range.center.str, meanin, sigmain))
             Dim perfZ As String = stepH.rightSide
-            stepH.merge(probZscore(perfZ & range.equal1 & perfZ))
+            stepH.merge(probZscore("z" & range.equal1 & perfZ))
         End If
 
         Return stepH
@@ -1956,7 +1956,7 @@ Public Class NormalDist
             If zVal >= (x - mean) / sigma Then
                 Exit For
             End If
-            area = area + prob(zVal) * 0.001
+            area = area + probz(zVal) * 0.001
         Next
     End Function
 
