@@ -163,7 +163,7 @@ Public Class PolyOper
                 ' twice.
                 If tempSteps.last <> "" Then
                     If cPolyTxt.hasLog Then
-                        Dim tempSteps2 As StepHolder = New LogExprOper(cPolyTxt.str, probInfo, False, False).factor()
+                        Dim tempSteps2 As StepHolder = New LogExprOper(tempSteps.last, probInfo, False, False).factor()
                         If tempSteps2.last <> tempSteps.last Then
                             tempSteps.merge(tempSteps2)
                         End If
@@ -266,6 +266,7 @@ Public Class PolyOper
             Dim s As New SimplePolyOper(cPolyTxt.str, probInfo, _forceToSingle, _orig, _divideIt, False, False, False, _dontFactor, _noRational, False, False, _noExpand, False)
             s.factorCloseParenType = factorCloseParenType
             s.factorOpenParenType = factorOpenParenType
+            tempSteps2 = s.simplify()
             tempSteps.merge(tempSteps2)
             If tempSteps.problemComplete Then
                 Return tempSteps
@@ -286,6 +287,7 @@ Public Class PolyOper
                 End If
                 If Not cPolyTxt.isComplex Then
                     Dim s3 As New SimplePolyOper(cPolyTxt.str, probInfo, _forceToSingle, _orig, _divideIt, False, False, False, _dontFactor, False, False, False, _noExpand, False)
+                    tempSteps.merge(s3.simplify())
                     If tempSteps.problemComplete Then
                         Return tempSteps
                     End If
@@ -300,6 +302,7 @@ Public Class PolyOper
         End If
         If cPolyTxt.hasTrigExpr And tempSteps.last <> "" And tempSteps.last <> origStr Then
             Dim ts As New TrigPolyOper(cPolyTxt.str, probInfo, True, probInfo.pName.isCalculus And Not cPolyTxt.hasCoTrig, _noDoubleTriple, _divideIt, _noMinimize, False)
+            steps = ts.simplify()
             tempSteps.merge(steps)
         End If
         If tempSteps.last <> "" Then
