@@ -246,6 +246,7 @@ Public Class PolyStr : Inherits PolyBase
         Else
             ' With no quadratic variable, the second term's exponent must be half the first's: x^6
             ' with x^3 gives 6/2 = 3.
+            If Not (Me.numberOfTerms = 3 And Not hasComplexExp And Me.hasVariable And Not hasFraction) Then Return False
             Dim var As String = getExpr(0).getVar(0)
             Dim b2 As ExprStr = New ExprStr(New PolyOper("(" & getExpr(0).numerator.getPower(CChar(var), 1).str & ")/2", probInfo).simplify.last)
             If getExpr(1).numerator.getPower(CChar(var), 1).insideParen.str <> b2.str Then Return False
@@ -265,7 +266,7 @@ Public Class PolyStr : Inherits PolyBase
                 maxPow = expr.numerator.getPower(CChar(var), 1)
                 If Not maxPow.insideParen.isComplex Then
                     If Not maxPow.insideParen.getExpr(0).isFraction Then
-                        If maxPow.insideParen.str > maxOrder Then maxOrder = maxPow.insideParen.str
+                        If maxOrder Is Nothing OrElse Val(maxPow.insideParen.str) > Val(maxOrder) Then maxOrder = maxPow.insideParen.str
                     End If
                 End If
             Next
@@ -411,11 +412,15 @@ Public Class PolyStr : Inherits PolyBase
                     newRealExpr = getExpr(0)
                 End If
             Else
+                Dim conj As String = ""
                 For Each expr As ExprStr In getExprAll()
-
-                    If hasVariable("i") Then
+                    If expr.hasVariable("i") Then
+                        conj &= conjImagTerm(New ExprStr(expr.getExprExceptVar("i")))
+                    Else
+                        conj &= expr.str
                     End If
                 Next
+                Return New PolyStr(conj)
             End If
             Dim imOp As String
             If newImagExpr.isOne Then
@@ -432,6 +437,12 @@ Public Class PolyStr : Inherits PolyBase
             newPoly = str
         End If
         Return New PolyStr(newPoly)
+    End Function
+    Private Function conjImagTerm(ByVal coef As ExprStr) As String
+        If coef.isOne Then Return "-i"
+        If coef.isNegOne Then Return "+i"
+        If coef.isNegative Then Return "+" & coef.absNoSign & "i"
+        Return "-" & coef.absNoSign & "i"
     End Function
     ''' <summary>
     ''' Collects the terms whose exponent of the first variable equals pow, ignoring a leading plus.
