@@ -257,6 +257,8 @@ Partial Public Class Problem
         Return s.TrimEnd(" "c)
     End Function
 
+    Private Shared ReadOnly changeOnceFont As New Font("Microsoft Sans Serif", 12)
+
     Shared Function changeOnce(ByVal w As WordInfo) As String
         Dim s As String = ""
 
@@ -268,7 +270,7 @@ Partial Public Class Problem
             gFprintForSolver.AllowedKeyString = "1234567890abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ()[]./*+-^~,`|{<>=?:&_%!;"
             gFprintForSolver.AllowedPhrases = ""
             gFprintForSolver.Explanation = ""
-            gFprintForSolver.Font = New Font("Microsoft Sans Serif", 12)
+            gFprintForSolver.Font = changeOnceFont
 
             Dim newS As String
 
