@@ -293,9 +293,9 @@ Partial Public Class Problem
         Dim skipPos As Boolean = Not getTrue
         ' Randomize reseeds Rnd from the system timer on every call.
         Randomize()
-        ' Assigning Rnd() * 3 to an Integer rounds rather than truncates. q is picked once before
+        ' Int truncates Rnd() * 3, so q is 0, 1 or 2. q is picked once before
         ' the loop, so every outer pass tries the same kind of figure.
-        Dim q As Integer = Rnd() * 3
+        Dim q As Integer = CInt(Int(Rnd() * 3))
         Dim id1, id2 As Integer
         Dim newId1, newId2 As String
         Dim goForever As Boolean
@@ -569,12 +569,12 @@ Partial Public Class Problem
         ' A plus sign standing alone before a bracket is dropped: "a +(b)" becomes "a (b)".
         retVal = retVal.Replace(" +(", " (")
         ' For example "y-intercept 3" becomes " (0,3) ", a point on the y axis.
-        retVal = Regex.Replace(retVal, "y[\- ]*intercept *([\+\-0-9])+", " (0,$1) ")
-        retVal = Regex.Replace(retVal, "y[\- ]*intercept *([\+\-0-9])+", " (0,$1) ")
+        retVal = Regex.Replace(retVal, "y[\- ]*intercept *([\+\-0-9]+)", " (0,$1) ")
+        retVal = Regex.Replace(retVal, "y[\- ]*intercept *([\+\-0-9]+)", " (0,$1) ")
 
         ' "[of]*" matches any run of the letters o and f, so "slope of 2" and "slope 2" both give
         ' "m=2".
-        retVal = Regex.Replace(retVal, "slope *[of]* *([\+\-0-9\/])+", "m=$1")
+        retVal = Regex.Replace(retVal, "slope *[of]* *([\+\-0-9\/]+)", "m=$1")
         retVal = retVal.Replace("m=+m=", "m=")
         ' {2}? matches exactly two letters, so a hyphen between letter pairs becomes a space:
         ' "re-do" gives "re do".
