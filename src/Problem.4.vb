@@ -823,7 +823,7 @@ Partial Public Class Problem
 
         h.merge(New FunctionOper(probIn, probInfo).solve(False))
         If h.last <> "" Then
-            p = New FunctionStr(probIn)
+            p = New FunctionStr(h.last)
         End If
         ' Bounds are found only when the right side is not complex.
         If p.rightSide.isComplex = False Then
