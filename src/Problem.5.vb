@@ -16,8 +16,8 @@ Partial Public Class Problem
     Public Function funcAllZeros() As StepHolder
         Dim sh As New StepHolder(Nothing)
         Dim equalStr As New EquationStr(probIn)
-        ' The simplification steps are shown after the left side of the equation.
-        sh.startPoly = equalStr.leftSide.str
+        ' The simplification steps are shown after the left side and the equals sign.
+        sh.startPoly = equalStr.leftSide.str & equalStr.equal
         sh.merge(New PolyOper(equalStr.rightSide.str, probInfo).simplify)
         If sh.last <> "" Then
             ' Create a new equation out of the simplification of the problem.
@@ -646,6 +646,7 @@ Partial Public Class Problem
         If _ptProb Then
             Dim answer As String
             Do
+                If Not chosenArrayList.Contains(False) Then Exit Do
                 Dim burnNum As Integer
                 Do
                     ' This uses the same index formula as the first pick. It keeps drawing until
@@ -663,7 +664,8 @@ Partial Public Class Problem
                 ' The "+" signs are removed so that answers are compared and stored in one form.
                 answer = sh.last.Replace("+", "")
                 ' Two different place values can round to the same text. A repeat is not added, so
-                ' the loop keeps drawing until there are three distinct alternative answers.
+                ' the loop keeps drawing until there are three distinct alternative answers or
+                ' every place value has been used.
                 If Not s.altAnswers.Contains(answer) Then
                     s.altAnswers.Add(answer)
                 End If
