@@ -391,7 +391,6 @@ Partial Public Class Problem
 				stepOut.merge(firstStep)
 				allEq = New EquationSystemStr(firstStep.last)
 				If (firstStep.noSolution Or firstStep.alwaysTrue) And New EquationStr(part2).hasVariableNoConst Then
-					stepOut.merge(firstStep)
 					Return stepOut
 				End If
 			End If
