@@ -381,8 +381,9 @@ Microsoft.VisualBasic.ChrW(3)
                         expStr = expStr & curChar
                     Loop Until (endTagFound = True And oCnt = 0) Or pos > prob.Length - 1
                     '"pos" should equal the position of the last character in the exponent
-                    expStr = expStr.TrimStart("("c)
-                    expStr = expStr.TrimEnd(")"c)
+                    While isWrappedInParens(expStr)
+                        expStr = expStr.Substring(1, expStr.Length - 2)
+                    End While
 
                     Dim polyPart As String = replaceExpTags(expStr, False)
                     If New PolyStr(polyPart).numberOfTerms > 1 Or New ExprStr(polyPart).isFraction Or New ExprStr(polyPart).hasExp Then
@@ -402,6 +403,16 @@ Microsoft.VisualBasic.ChrW(3)
 
         Next
         Return temp
+    End Function
+    Private Function isWrappedInParens(ByVal s As String) As Boolean
+        If s Is Nothing OrElse s.Length < 2 OrElse s.Chars(0) <> "("c OrElse s.Chars(s.Length - 1) <> ")"c Then Return False
+        Dim depth As Integer = 0
+        For i As Integer = 0 To s.Length - 1
+            If s.Chars(i) = "("c Then depth += 1
+            If s.Chars(i) = ")"c Then depth -= 1
+            If depth = 0 And i < s.Length - 1 Then Return False
+        Next
+        Return depth = 0
     End Function
     ''' <summary>
     ''' Expects roots already written as "~". Each "~" toggles open or closed at the current paren
@@ -917,6 +928,7 @@ Microsoft.VisualBasic.ChrW(3)
         ' lets the fold happen when "MIXED" sits at index 0.
         If stack.IndexOf("X") >= 0 And stack.IndexOf("x") >= 0 And stack.IndexOf("MIXED") <= 0 Then
             stack = stack.Replace("X", "x")
+            stack = stack.Replace("MATRIx", "MATRIX")
         End If
         Return stack
     End Function
