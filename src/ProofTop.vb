@@ -253,7 +253,9 @@ doneProving:
             End If
 
         Else
-            sh1.merge(buildStepList(buildStepsStart(aShortSt, 999, 0, cDrawStr), False))
+            Dim stepsList As New ArrayList
+            stepsList.Add(buildStepsStart(aShortSt, 999, 0, cDrawStr))
+            sh1.merge(buildStepList(buildSingleArray(stepsList), False))
 
         End If
         If badOne Then
@@ -711,7 +713,9 @@ doneProving:
             For cc As Integer = 0 To cDrawStr.gD._proofSteps.Count - 1
                 ab.Add(cc)
             Next
-            shTop.merge(buildStepList(ab, False))
+            Dim abList As New ArrayList
+            abList.Add(ab)
+            shTop.merge(buildStepList(buildSingleArray(abList), False))
 
         ElseIf s1 <> "" Then
             steps1x = buildSingleArray(stepsList)
@@ -726,8 +730,8 @@ doneProving:
     End Function
 
     ''' <summary>
-    ''' Removes repeated step ids across all lists. Display numbers go into stepNums in first-seen
-    ''' order, but the ids are returned sorted. For example, [5,2] and [2,9] give 5→1, 2→2 and 9→3,
+    ''' Removes repeated step ids across all lists. Display numbers go into stepNums in sorted id
+    ''' order, and the ids are returned sorted. For example, [5,2] and [2,9] give 2→1, 5→2 and 9→3,
     ''' and the return value is [2,5,9]. stepNums is reset on every call, so buildStepList uses the
     ''' numbering from the most recent call.
     ''' </summary>
@@ -735,17 +739,18 @@ doneProving:
         stepNums = New Hashtable
 
         Dim [single] As New ArrayList
-        Dim cc As Integer = 1
+        Dim cc As Integer
         For Each ar As ArrayList In a
             For Each i As Integer In ar
                 If Not [single].Contains(i) Then
                     [single].Add(i)
-                    stepNums.Add(i, cc)
-                    cc += 1
                 End If
             Next
         Next
         [single].Sort()
+        For cc = 0 To [single].Count - 1
+            stepNums.Add([single](cc), cc + 1)
+        Next
         Return [single]
 
     End Function
