@@ -221,7 +221,7 @@ Public Class QuadrilateralOper
                         eqstr = New EquationStr(lEq.last).rightSide.str
                         lEq.replaceVarWithValue("x", "m" & g4.name, "")
                         step1 = topDraw.gD.addProofStep(lEq.last, "Find m" & g4.name, "Find m" & g4.name, step1)
-                        topDraw.angle(CInt(noId)).addNewMeasure(eqstr, CInt(step1), g1.id & "," & g2.id, (g1.name & "," & g2.name))
+                        topDraw.angle(CInt(noId)).addNewMeasure(eqstr, CInt(step1), g1.id & "," & g2.id & "," & g3.id, (g1.name & "," & g2.name & "," & g3.name))
                     Next
                 Next
             Next
