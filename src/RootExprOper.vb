@@ -593,7 +593,7 @@ Public Class RootExprOper
 
         End If
         For Each fact As FactorStr In nStr.getFactors
-            ' Factors with complex or fractional exponents are neither pulled out nor kept in
+            ' Factors with complex or fractional exponents are not pulled out; they stay in
             ' outSideFrontStr.
             If Not (fact.power.isComplex Or fact.power.hasFracExp) Then
                 Dim openParen As String = fact.getOpenParenType
@@ -620,6 +620,8 @@ Public Class RootExprOper
                 Else
                     outSideFrontStr &= fact.str
                 End If
+            Else
+                outSideFrontStr &= fact.str
             End If
             ' Once anything has been pulled out, a detail step is added for every factor; retFront
             ' keeps growing across the loop.
