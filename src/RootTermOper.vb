@@ -86,9 +86,9 @@ Public Class RootTermOper
                 roott += "i"
             End If
             Dim ph As StepHolder = New PolyOper(roott, probInfo).simplify()
-            If cRootTxt.index = 3 And ack < 0 Then
-                sh.add(ph.last + "(+1+i~(+3)~)", "Calculate the root of #" + cf.frontTerm.str _
-                       + "#.  In this case, the root is #" + roott + "#.", 2)
+            If cRootTxt.index = 3 And cf.frontTerm.value.ToDouble < 0 Then
+                sh.add("-" + ph.last.TrimStart("+"c), "Calculate the root of #" + cf.frontTerm.str _
+                       + "#.  In this case, the root is #-" + roott + "#.", 2)
             Else
                 sh.add(ph.last, "Calculate the root of #" + cf.frontTerm.str _
                    + "#.  In this case, the root is #" + roott + "#.", 2)
@@ -320,11 +320,12 @@ Public Class RootTermOper
             outBtxt = val & "^(1/" & index & ")"
             aFact = "The index of the radical expression can be represented as a fractional exponent."
             f.add(outBtxt, aFact, 2)
+            Dim negRoot As Boolean = (index = 2 And val < 0 And Not _varInRoot)
             If index = 2 And val < 0 And Not _varInRoot Then
                 val = Math.Abs(val)
             End If
             outBtxt = val & "^" & 1 / index & "^"
-            If index = 2 And val < 0 And Not _varInRoot Then
+            If negRoot Then
                 outBtxt += "i"
             End If
             aFact = "Divide #1# by " & index & " to get " & outBtxt & "."
