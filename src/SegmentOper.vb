@@ -599,7 +599,7 @@ Public Class SegmentOper
                         End If
                     End If
                 Next
-                addStep = CStr(topDraw.gD.addProofStep(cSegmentStr.nameMes + "=" + measVal, "Substitute in the known  measures.", "The measure of " + cSegmentStr.name + " is equal to " + expr + ".", addStep))
+                addStep = CStr(topDraw.gD.addProofStep(cSegmentStr.nameMes + "=" + measVal, "Substitute in the known  measures.", "The measure of " + cSegmentStr.name + " is equal to " + measVal + ".", addStep))
                 ' A Simplify step is added only when PolyOper produces a simpler form.
                 Dim tempS As StepHolder = New PolyOper(measVal, probInfo).simplify()
                 If tempS.last <> "" Then
@@ -987,8 +987,8 @@ Public Class SegmentOper
                 For Each point1 As String In cSegmentStr.includesPoints
                     s2id = topDraw.gD.getSegmentId(point1 + cSegmentStr.endPoint1)
                     createExtraParallel(s2id, s1id, spite2.stepId)
-                    s2id = topDraw.gD.getSegmentId(point1 + cSegmentStr.endPoint1)
-                    createExtraParallel(cSegmentStr.id, s1id, spite2.stepId)
+                    s2id = topDraw.gD.getSegmentId(point1 + cSegmentStr.endPoint2)
+                    createExtraParallel(s2id, s1id, spite2.stepId)
                     For Each point4 As String In cSegmentStr.includesPoints
                         If point4 <> point1 Then
                             s2id = topDraw.gD.getSegmentId(point1 + point4)
@@ -1534,8 +1534,8 @@ Public Class SegmentOper
             Next
             For Each s As String In vertAng1c1.sameAngle
                 setAlternateExt(s, vertAng2c2.id, clcmt, temporary)
-                If vertAng1s <> "" Then
-                    setCorresponding(opp1.id, vertAng2c2.id, clcmt, temporary)
+                If vertAng2s <> "" Then
+                    setCorresponding(s, opp2.id, clcmt, temporary)
                 End If
             Next
         End If
