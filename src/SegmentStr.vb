@@ -166,7 +166,7 @@ Public Class SegmentStr
         sp.stepId = stepId
         For Each s As SegStepPair In _bis
             If s.name = seg.name Then
-                steps.Add(gD.getSegmentId(s.name))
+                steps.Add(s.stepId)
             End If
         Next
         steps.Add(stepId)
@@ -238,7 +238,7 @@ Public Class SegmentStr
         sp.name = seg.name
         sp.stepId = stepid
         Dim notInsert As Boolean
-        For Each s As SegStepPair In _par
+        For Each s As SegStepPair In _per
             If s.name = seg.name And stepid = s.stepId Then
                 notInsert = True
             End If
@@ -378,24 +378,28 @@ Public Class SegmentStr
                     d = Me._name & "<PERP>" & val
                     id = gD.addProofStep(d, "Given", "Given", "")
                 End If
+                _per.Add(makePair(val, id))
             ElseIf what = "bis" Then
                 Dim d As String
                 If id = -1 Then
                     d = val & "is the bisector of " & Me._name
                     id = gD.addProofStep(d, "Given", "Given", "")
                 End If
+                _bis.Add(makePair(val, id))
             ElseIf what = "perpbis" Then
                 Dim d As String
                 If id = -1 Then
                     d = val & "is the perpendicular bisector of " & Me._name
                     id = gD.addProofStep(d, "Given", "Given", "")
                 End If
+                _perpBis.Add(makePair(val, id))
             ElseIf what = "par" Then
                 Dim d As String
                 If id = -1 Then
                     d = val & "<PAR>" & Me._name
                     id = gD.addProofStep(d, "Given", "Given", "")
                 End If
+                _par.Add(makePair(val, id))
             ElseIf what = "inc" Then
                 ' Included points are stored without underscores, the form
                 ' checkIfPointOnSegment compares against.
@@ -575,7 +579,8 @@ Public Class SegmentStr
             Dim thisAngle As Single = Me.approxAngle(endPoint1)
             Dim compAngle As Single = Me.topLevel.segment(id).approxAngle(Me.topLevel.segment(id).endPoint2)
             'they are parallel
-            If System.Math.Abs(thisAngle - compAngle) < 5 Then
+            Dim diff As Single = System.Math.Abs(thisAngle - compAngle)
+            If diff < 5 Or System.Math.Abs(diff - 180) < 5 Or diff > 355 Then
                 Return True
             End If
             Return False
@@ -731,6 +736,13 @@ Public Class SegmentStr
 
     Public Function getMidPointStep() As Integer
         Return _midStep
+    End Function
+
+    Private Function makePair(ByVal n As String, ByVal stepId As Integer) As SegStepPair
+        Dim sp As New SegStepPair
+        sp.name = n
+        sp.stepId = stepId
+        Return sp
     End Function
 
     Public Function congruentTo() As Hashtable
