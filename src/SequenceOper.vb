@@ -175,6 +175,10 @@ Public Class SequenceOper
             If Not diffTerms(i).initStr.replaceFrontPlus = diffTerms(i - 1).initStr.replaceFrontPlus Then isArith = False
             If Not ratioTerms(i).initStr.replaceFrontPlus = ratioTerms(i - 1).initStr.replaceFrontPlus Then isGeom = False
         Next
+        If diffTerms.Count = 0 Then
+            isArith = False
+            isGeom = False
+        End If
         ' Arithmetic is tested first, so a constant sequence, which has both d=0 and r=1, is
         ' reported as arithmetic.
         If isArith Then
@@ -263,7 +267,7 @@ Public Class SequenceOper
         Try
             cont.merge(Me.simplify)
             Dim multiplied As String = _str.Replace(",", "*")
-            cont.add("~;" & New MathString(multiplied).charCount("*") & ";(" & multiplied & ")~", "The geometric mean of a set of numbers is the #nth# root of the product of each terms, where #n# is the number of terms in the set.")
+            cont.add("~;" & terms.Count & ";(" & multiplied & ")~", "The geometric mean of a set of numbers is the #nth# root of the product of each terms, where #n# is the number of terms in the set.")
             cont.merge(New PolyOper(cont.last, probInfo).simplify)
             cont.merge(New RootTermOper(cont.last, probInfo, False, False, True).simplify)
         Catch ex As Exception
@@ -296,9 +300,11 @@ Public Class SequenceOper
         cont.merge(median(False))
         Dim medianStr As String = cont.last
         cont.startPoly = ""
-        If meanStr > medianStr Then
+        Dim meanVal As Double = CDbl(New algebra2Solved06.ExprStr(mean().last).makeDecimalAndSimplify(False))
+        Dim medianVal As Double = CDbl(New algebra2Solved06.ExprStr(median(False).last).makeDecimalAndSimplify(False))
+        If meanVal > medianVal Then
             cont.add("Positively Skewed", "Since the mean is greater than the median, the data set is positively skewed.")
-        ElseIf medianStr > meanStr Then
+        ElseIf medianVal > meanVal Then
             cont.add("Negatively Skewed", "Since the mean is less than the median, the data set is negatively skewed.")
         Else
             cont.add("Symmetric", "Since the mean is equal to the median, the data set is symmetric.")
@@ -324,7 +330,7 @@ Public Class SequenceOper
         For Each a As String In _str.Split(",")
             inside &= "+[" & a & "-" & meanStr & "]^+2^"
         Next
-        cont.startPoly = "s="
+        cont.startPoly = "s^2^="
         ' Divides by the count minus one. For example four values give "/(4-1)".
         organizedVersion = "(" & inside & ")/(" & _str.Split(",").Length & "-1)"
         fourm = organizedVersion
