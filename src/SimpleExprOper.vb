@@ -168,7 +168,7 @@ Public Class SimpleExprOper
                 R.add(cAns, "The derivative of #e^x^# is #e^x^#.  This is true because #d/dx a^x^=a^x^ln(a)#. In this case, the base is #e# and #ln(e)=1#, so the derivative is #e^x^#.")
             Else
                 Dim usedName As New ArrayList
-                Dim fPrime As StepHolder
+                Dim fPrime As New StepHolder
                 Dim firstPart As String
                 If cExprTxt.numerator.value.hasVarInExp(implicit.respectToVar) Then
                     fPrime = New PolyOper(cExprTxt.numerator.value.power.str, probInfo).derivative(implicit.respectToVar, implicit, usedName)
@@ -182,6 +182,7 @@ Public Class SimpleExprOper
                     Next
                 End If
 
+                If fPrime.last = "" Then Return R
                 ' The derivative of the exponent may come back as an equation. Only its right side
                 ' is the factor used.
                 If New EquationStr(fPrime.last).initStr.isEquation Then
@@ -366,7 +367,7 @@ Public Class SimpleExprOper
                     tStepHolder = New PolyOper(cExprTxt.numerator.value.power.insideParen.str, probInfo).derivative(var, implicit, usedName)
                     tStr2 = New EquationStr(tStepHolder.last).rightSide.initStr.replaceFrontPlus
                     tStr = cExprTxt.str & "*@log" & Chr(2) & "e" & Chr(3) & "(" & cExprTxt.numerator.value.numOnly & ")&"
-                    If tStr2 <> "1" Then tStr2 &= "*" & tStr2
+                    If tStr2 <> "1" Then tStr &= "*" & tStr2
 
                     R.add(tStr, "The derivative of #" & cExprTxt.str & "# is #" & tStr & "#.")
                 ElseIf cExprTxt.numerator.constant.str = "e^+" & var & "^" Then
@@ -736,10 +737,10 @@ Public Class SimpleExprOper
         ' from it and extends it with the next dividend digit.
         tempStr = cDividend.initStr.replaceFrontPlus.Chars(place)
 
-        If cDividend.isZero Then
+        If cDivisor.isZero Then
             R.add("Undefined", "Any number divided by #0# is undefined.")
             Return R
-        ElseIf cDivisor.isZero Then
+        ElseIf cDividend.isZero Then
             R.add("0", "#0# divided by any number is #0#.")
             Return R
         Else
@@ -805,10 +806,10 @@ Public Class SimpleExprOper
                 End If
 
                 curSub = "<D>" & cDivisor.str & "," & cDividend.str & ","
-            End If
 
-            R.startPoly = curSub
-            R.add(tStr3, "Move the decimal point in the divisor and dividend #" & spaceStr & "# decimal place to the right.")
+                R.startPoly = curSub
+                R.add(tStr3, "Move the decimal point in the divisor and dividend #" & spaceStr & "# decimal place to the right.")
+            End If
 
             ' Worked run for 12/5. The first digit 1 is less than 5 and no quotient digit exists
             ' yet, so the else branch brings down 2. Then 12 gives digit 2, product 10 and
@@ -993,6 +994,7 @@ Public Class SimpleExprOper
         If cExprTxt.numerator.hasInfinity Then
             ' INFINITY over INFINITY is flagged as indeterminate instead of being given a value.
             If cExprTxt.denominator.hasInfinity Then
+                tLim = cExprTxt.str
                 R.add(tLim, "#INFINITY/INFINITY# is an indeterminate form.")
                 R.indeterminateForm = True
             ElseIf cExprTxt.isFraction Then
@@ -1062,7 +1064,7 @@ Public Class SimpleExprOper
         If Not (term.value.isOne Or term.str = "+1") Then
             '----if the term is negative add parentheses.
             If term.isNegative Then
-                tempStr = "+(" & tempStr & ")^"
+                tempStr = "+(" & term.value.numOnly & ")^"
             Else
                 tempStr = term.value.numOnly & "^"
             End If
@@ -1185,6 +1187,7 @@ Public Class SimpleExprOper
 
         tStr = New SimplePolyOper(cExprTxt.str & "*" & tDenom, probInfo).multiplyTerms.last
         tempStr = New SimpleExprOper(tStr, probInfo).simplify.last
+        R = New ExprStr(tempStr)
 
         Return R
     End Function
@@ -1490,7 +1493,7 @@ Public Class SimpleExprOper
                 Else
                     'takes the common variable values out
                     Dim str2, str3, str4 As String
-                    str3 = cExprTxt.numerator.constant.str & cExprTxt.numerator.vars & "/" & cExprTxt.numerator.constant.str & cExprTxt.denominator.vars
+                    str3 = cExprTxt.numerator.constant.str & cExprTxt.numerator.vars & "/" & cExprTxt.denominator.constant.str & cExprTxt.denominator.vars
                     str4 = str3.TrimEnd("/")
 
                     str2 = cExprTxt.oper & "(" & num2 & "/" & den1 & ")^" & cExprTxt.denominator.value.power().insideParen.str & "^"
@@ -3446,6 +3449,8 @@ Public Class SimpleExprOper
             R.merge(newExpr)
         Else
             tStr = tStr & "1/" & denom2.numerator.str
+            R.add(tStr, "Dividing by a fraction is the same as multiplying by its reciprocal.")
+            R.merge(New PolyOper(tStr, probInfo).simplify)
         End If
 
         Return R
