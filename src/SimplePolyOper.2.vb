@@ -168,11 +168,15 @@ Partial Public Class SimplePolyOper
                 If (New ExprStr(denominPoly.last)).isNegative Then
                     multiNEx = New ExprStr(multipliedPoly.last + exprDiv + denominPoly.last)
                     stepText = "Multiply #" + prevExpr.str + "# by #" + term.removeMultDot.str + "# to get #" + multiNEx.str + "#."
-                    oneStart = multiNEx.numerator.str + exprDiv + "(" + multiNEx.denominator.str + ")"
-                    multPoly.add(oneStart, stepText, 2, "", detailStep, False, False, False)
-                    multPoly.merge((New ExprOper(oneStart, probInfo, False, False, False, False, False, False, False, False, False, False, False, False, False, False)).simplify())
+                    Dim negEx As String = multiNEx.oper + multiNEx.numerator.absNoSign + exprDiv + "(" + multiNEx.denominator.str + ")"
+                    multPoly.startPoly = oneStart
+                    multPoly.endPoly = poly.getRemainingExpr(term)
+                    multPoly.add(negEx, stepText, 2, "", detailStep, False, False, False)
+                    multPoly.merge((New ExprOper(negEx, probInfo, False, False, False, False, False, False, False, False, False, False, False, False, False, False)).simplify())
                     multPoly.changeDetailLevel(3, False)
                     multPoly.changeDetailLevelLastStep(2, stepText)
+                    oneStart += multiNEx.oper + multiNEx.absNoSign
+                    actionOn = True
                 ElseIf multipliedPoly.last <> "" Then
                     multiNEx = New ExprStr(multipliedPoly.last + exprDiv + denominPoly.last)
                     multiNEx.cleanFraction()
@@ -268,6 +272,7 @@ Partial Public Class SimplePolyOper
                 ' out together with its exponent.
                 If reduced.getPower(varst, 1).str = term.getPower(varst, 1).str And reduced.getPower(varst, 1).isNotOne Then
                     crossout += subVal + "<X>" + varst + "<E>" + term.getPower(varst, 1).removeFrontOper + "<e><x>"
+                    subVal = ""
                 Else
                     ' For a partly removed power, the old exponent is struck through. Unless the
                     ' result is 1, the new exponent follows inside the same superscript.
@@ -289,7 +294,8 @@ Partial Public Class SimplePolyOper
                 End If
             End If
         Next
-        ' A bare coefficient of 1 is left out when a variable was crossed out.
+        crossout += subVal
+        ' A bare coefficient of 1 is left out when a variable follows it.
         If (New TermStr(firstPart)).isOne And crossout <> "" Then
             setupCrossout = crossout
         Else
