@@ -142,7 +142,7 @@ Partial Public Class SimplePolyOper
                                         url = "Simplifying_Algebraic_Expressions.htm"
                                         combineFirstTerms = "Since #" & term1.str & "# and #" & term2.str & "# are like terms, "
                                         url = "Simplifying_Algebraic_Expressions.htm"
-                                        If term1.numerator.value.ToDouble > 0 Then
+                                        If term2.numerator.value.ToDouble >= 0 Then
                                             combineFirstTerms = combineFirstTerms & "add #" & term2.str & "# to #" & term1.str & "#"
                                         Else
                                             combineFirstTerms = combineFirstTerms & "subtract #" & term2.removeFrontOper & "# from #" & term1.str & "#"
@@ -306,7 +306,7 @@ Partial Public Class SimplePolyOper
                 ElseIf (expr1.value.hasVarInExp Or expr1.value.hasFracExp) And expr2.value.isOne Then
                     combinedValue = expr1.value.str
                     exprT1HasFrac = True
-                ElseIf (expr2.value.hasVarInExp Or expr1.value.hasFracExp) And expr1.value.isOne Then
+                ElseIf (expr2.value.hasVarInExp Or expr2.value.hasFracExp) And expr1.value.isOne Then
                     combinedValue = expr2.value.str
                     exprT2HasFrac = True
 
