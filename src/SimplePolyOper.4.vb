@@ -33,7 +33,7 @@ Partial Public Class SimplePolyOper
 
         Dim p As New PolyStr(q2.TrimStart("+").TrimStart("0"))
         ' firstLoop stays True only when no bottom-row coefficient is negative. bottom is cleared
-        ' when a nonnegative coefficient follows one counted as positive.
+        ' when two neighbouring coefficients have the same sign.
         For Each c In p.getExprAll
             If c.isNegative Then firstLoop = False
             If c.id = 0 Then
@@ -42,7 +42,7 @@ Partial Public Class SimplePolyOper
                 If Not c.isNegative Then bottom = False
                 first = False
             Else
-                If c.isNegative Then firstLoop = False
+                If c.isNegative Then bottom = False
                 first = True
             End If
         Next
@@ -135,6 +135,7 @@ Partial Public Class SimplePolyOper
                     Else
                         curTop = pa.carry(i)
                     End If
+                    kp = CStr(curTop)
 
                 Else
                     If pa.carry(i) = "" Then
@@ -197,9 +198,9 @@ Partial Public Class SimplePolyOper
             End If
 
         Next
-        ' Removing 'V' and converting through CSng drops leading zeros. For 105-100, "V05" becomes
+        ' Removing 'V' and converting through CDbl drops leading zeros. For 105-100, "V05" becomes
         ' 5.
-        s2 = CStr(CSng(s2.Replace("V", "")))
+        s2 = CStr(CDbl(s2.Replace("V", "")))
         retSH.add(s2, "The result of #" & cPolyTxt.str & "# is #" & s2 & "#.", 2)
 
         Return retSH
@@ -504,10 +505,10 @@ Partial Public Class SimplePolyOper
         For i As Integer = topBot.Length - 1 To 0 Step -1
             ' The point goes in once leng digits have been placed from the right. With "408" and
             ' leng 3 the result is ".408".
+            finalResult = topBot.Chars(i) & finalResult
             If finalResult.Length = leng And leng <> 0 Then
                 finalResult = "." & finalResult
             End If
-            finalResult = topBot.Chars(i) & finalResult
         Next
         retSH.endPoly = ""
         retSH.startPoly = ""
