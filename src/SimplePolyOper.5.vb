@@ -55,7 +55,11 @@ Partial Public Class SimplePolyOper
                         End If
                     Else
                         If tempCarry.Length = 1 Then
-                            str_answer = "<B>2<b><Q><S>" & tempCarry & "<s><q>" & str_answer
+                            If str_answer.IndexOf("<B>") >= 0 Then
+                                str_answer = "<Q><S>" & tempCarry & "<s><q>" & str_answer
+                            Else
+                                str_answer = "<B>2<b><Q><S>" & tempCarry & "<s><q>" & str_answer
+                            End If
                         Else
                             If str_answer.IndexOf("<B>") >= 0 Then
                                 str_answer = "<S>" & tempCarry & "<s>" & str_answer
@@ -711,7 +715,7 @@ Partial Public Class SimplePolyOper
 
             ' An empty rangeHigh marks an indefinite integral, and only then is PLUSC appended. A
             ' term that took more than one step also gets an explanation of the constant.
-            If tempAnswer.stepCount <> 1 And intStr.rangeHigh.str = "" Then
+            If tempAnswer.stepCount > 1 And intStr.rangeHigh.str = "" Then
                 answer.merge(tempAnswer)
                 ' The constant is appended only if the term's result lacks it, so a term that
                 ' already carries PLUSC does not show two.
