@@ -70,7 +70,14 @@ Partial Public Class SimplePolyOper
             sh.merge(gcfH)
             If gcfH.stepCount > 0 Then wasFactored = True
             ' When an exponent contains a variable, only the GCF step is attempted.
-            If cPolyTxt.hasVarInExp Then Return sh
+            If cPolyTxt.hasVarInExp Then
+                If wasFactored Then
+                    For Each v In sr.used
+                        sh.replaceVarWithValue(v, sr(v))
+                    Next
+                End If
+                Return sh
+            End If
             ' Strategies are tried in this fixed order and the first one that adds any step stops
             ' the chain, so reordering them changes which factorization the student sees.
             If wasFactored = False Then
@@ -208,7 +215,7 @@ Partial Public Class SimplePolyOper
             r = "There are " & r & " positive roots."
             explanation = "Since there are #" & CInt(signChanges) & "# sign changes from the highest order term to the lowest, there are at most #" & CInt(signChanges) & "# positive roots (Descartes' Rule of Signs)."
         End If
-        If r.IndexOf(",") >= 0 Then
+        If signChanges >= 2 Then
             explanation &= "  The other possible numbers of positive roots are found by subtracting off pairs of roots (e.g. #" & CInt(signChanges) & "#-#2#)."
         End If
         sh.add(r, explanation, 2)
@@ -269,7 +276,7 @@ Partial Public Class SimplePolyOper
             r = "There are " & r & " possible negative roots."
             explanation = "Since there are #" & CInt(signChanges) & "# sign changes from the highest order term to the lowest, there are at most #" & CInt(signChanges) & "# negative roots (Descartes' Rule of Signs)."
         End If
-        If r.IndexOf(",") >= 0 Then
+        If signChanges >= 2 Then
             explanation &= "  The other possible numbers of positive roots are found by subtracting off pairs of roots (e.g. #" & CInt(signChanges) & "#-#2#)."
         End If
         sh.add(r, explanation, 2)
@@ -370,10 +377,11 @@ Partial Public Class SimplePolyOper
             Dim poly As String
 
             sh.merge(simplify)
-            sh.merge(allZeros)
+            eSH = allZeros()
+            sh.merge(eSH)
             ' This relies on the "Can't" wording that allZeros uses when there is no constant
             ' term.
-            If sh.last.IndexOf("Can't") >= 0 Or sh.last = "" Then
+            If sh.last.IndexOf("Can't") >= 0 Or eSH.last = "" Then
                 Return New StepHolder(Nothing)
             End If
             Dim v2 As String = cPolyTxt.getVar(0) 'v2 is the variable
