@@ -426,7 +426,7 @@ Partial Public Class SimplePolyOper
     End Function
     Public Function factorIntoDiffOfSquares() As StepHolder
         Dim stpH As New StepHolder(Nothing)
-        If cPolyTxt.numberOfTerms >= 3 Or cPolyTxt.numberOfTerms <= 5 Then
+        If cPolyTxt.numberOfTerms >= 3 And cPolyTxt.numberOfTerms <= 5 Then
             If cPolyTxt.varList.Count = 2 Then
                 Dim var1 As String = "", var2 As String = "", v As String
                 Dim varInOneTerm As Boolean
