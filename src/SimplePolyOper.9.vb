@@ -120,7 +120,7 @@ Partial Public Class SimplePolyOper
                 'if there's a variable and a value, then do NOT factor out the value
                 returnStr = term1.value.str
                 If term1.hasVariable(varAndVal) Then
-                    returnStr = returnStr & varAndVal & holder.getPowerWithCarets(CChar(varAndVal))
+                    returnStr = returnStr & varAndVal & term1.getPowerWithCarets(CChar(varAndVal))
                 End If
                 If returnStr <> "" Then returnStr = "/" & returnStr
                 ' The numerator keeps its value and adds only the chosen variable's power. The
@@ -313,8 +313,9 @@ Partial Public Class SimplePolyOper
                 holder.endPoly = tmpStr
                 holder.merge(plist)
                 'factor every poly in the list to reduce terms
-                plist.merge(New PolyOper(plist.last, probInfo).factor)
-                holder.merge(plist) 'merge the new list into the liststeps list
+                Dim refactored As StepHolder = New PolyOper(plist.last, probInfo).factor
+                plist.merge(refactored)
+                holder.merge(refactored) 'merge the new list into the liststeps list
                 expr = plist.last 'replace the expression with the factored one
             End If
             oldExpr = oldExpr & expr & ","
@@ -419,7 +420,7 @@ Partial Public Class SimplePolyOper
 
             ' These are term2 exponent parts that had no match in term1, so they are added to the
             ' exponent.
-            For Each expr2 As TermStr In sml2 'these values increase the exponent
+            For Each expr2 As ExprStr In sml2 'these values increase the exponent
                 sml = sml & expr2.str
             Next
             'add the common weighted part
