@@ -402,6 +402,7 @@ Partial Public Class SimplePolyOper
                 If power > highPower Then
                     highPower = power
                     bestVars = varStr
+                    bestOper = expr.oper
                 ElseIf power = highPower And (bestOper = "-" And expr.oper = "+" Or forceAlpha) Then
                     If varStr.Length < bestVars.Length Then
                         bestVars = varStr
@@ -506,7 +507,7 @@ Partial Public Class SimplePolyOper
                     loopStep.startPoly = startStr
                     loopStep.endPoly = cPolyTxt.getRemainingExpr(expr)
                     loopStep.merge(combineEqualBasesOnce(prevExpr, expr))
-                ElseIf expr.numerator.value.hasFracExp Or expr.numerator.value.hasFracExp Then
+                ElseIf expr.numerator.value.hasFracExp Or prevExpr.numerator.value.hasFracExp Then
                     loopStep.startPoly = startStr
                     loopStep.endPoly = cPolyTxt.getRemainingExpr(expr)
                     loopStep.merge(combineEqualBasesOnce(prevExpr, expr))
