@@ -58,25 +58,25 @@ Public Class SimpleTrigTermOper
                 Dim dispStr As String
 
                 If cTrigTxt.isTan() Then
-                    ' A lim containing "^-" gives -INFINITY. Any other lim, including one with no
-                    ' side marker, gives INFINITY.
+                    ' A lim containing "^-" gives INFINITY. Any other lim, including one with no
+                    ' side marker, gives -INFINITY.
                     If lim.IndexOf("^-") >= 0 Then
-                        infStr = "-INFINITY"
+                        infStr = "INFINITY"
                         dispStr = "The limit of #" & cTrigTxt.str & "# as #" & var & "# approaches #" & lim & "# from the negative side is #" & infStr & "#."
                     Else
-                        infStr = "INFINITY"
+                        infStr = "-INFINITY"
                         dispStr = "The limit of #" & cTrigTxt.str & "# as #" & var & "# approaches #" & lim & "# from the positive side is #" & infStr & "#."
                     End If
                     returnStep.add(infStr, dispStr, DetailLevelEnum.NOT_VERY_DETAILED)
 
                 ElseIf cTrigTxt.isCot() Then
-                    ' For cot the markers are read the other way: "^+" gives -INFINITY and
-                    ' anything else gives INFINITY.
+                    ' For cot the markers are read the other way: "^+" gives INFINITY and
+                    ' anything else gives -INFINITY.
                     If lim.IndexOf("^+") >= 0 Then
-                        infStr = "-INFINITY"
+                        infStr = "INFINITY"
                         dispStr = "The limit of #" & cTrigTxt.str & "# as #" & var & "# approaches #" & lim & "# from the positive side is #" & infStr & "#."
                     Else
-                        infStr = "INFINITY"
+                        infStr = "-INFINITY"
                         dispStr = "The limit of #" & cTrigTxt.str & "# as #" & var & "# approaches #" & lim & "# from the negative side is #" & infStr & "#."
                     End If
 
@@ -223,12 +223,12 @@ Public Class SimpleTrigTermOper
             ElseIf cTrigTxt.isCsc() Then
                 dFunStr = "-@csc" & cTrigTxt.insideWithParen & "&@cot" & cTrigTxt.insideWithParen & "&"
             ElseIf cTrigTxt.isArcCsc() Then
-                dFunStr = "-1/" & var & "~;2;(" & var & "^+2^+1)~"
+                dFunStr = "-1/" & var & "~;2;(" & var & "^+2^-1)~"
 
             ElseIf cTrigTxt.isSec() Then
                 dFunStr = "+@sec" & cTrigTxt.insideWithParen & "&@tan" & cTrigTxt.insideWithParen & "&"
             ElseIf cTrigTxt.isArcSec() Then
-                dFunStr = "+1/" & var & "~;2;(" & var & "^+2^+1)~"
+                dFunStr = "+1/" & var & "~;2;(" & var & "^+2^-1)~"
 
             ElseIf cTrigTxt.isCot() Then
                 dFunStr = "-@csc^+2^" & cTrigTxt.insideWithParen & "&"
@@ -260,14 +260,14 @@ Public Class SimpleTrigTermOper
                 If cTrigTxt.power.str = "-1" Then
                     dFunStr = "-1/" & var & "~;2;(" & var & "^+2^+1)~"
                 Else
-                    dFunStr = "+@csh" & cTrigTxt.insideWithParen & "&@cth" & cTrigTxt.insideWithParen & "&"
+                    dFunStr = "-@csh" & cTrigTxt.insideWithParen & "&@cth" & cTrigTxt.insideWithParen & "&"
                 End If
 
             ElseIf cTrigTxt.isSech() Then
                 If cTrigTxt.power.str = "-1" Then
                     dFunStr = "+1/" & var & "~;2;(" & var & "^+2^+1)~"
                 Else
-                    dFunStr = "+@seh" & cTrigTxt.insideWithParen & "&@tah" & cTrigTxt.insideWithParen & "&"
+                    dFunStr = "-@seh" & cTrigTxt.insideWithParen & "&@tah" & cTrigTxt.insideWithParen & "&"
                 End If
             ElseIf cTrigTxt.isCoth() Then
                 If cTrigTxt.power.str = "-1" Then
@@ -333,16 +333,16 @@ Public Class SimpleTrigTermOper
                     integ = "+@tan" & cTrigTxt.insideWithParen & "&"
                 End If
             ElseIf cTrigTxt.isTan() Then
-                If Not cTrigTxt.power.isNotOne Then integ = "+@log" & ChrW(2) & "e" & ChrW(3) & "(|@cos" & cTrigTxt.insideWithParen & "&|)&"
+                If Not cTrigTxt.power.isNotOne Then integ = "-@log" & ChrW(2) & "e" & ChrW(3) & "(|@cos" & cTrigTxt.insideWithParen & "&|)&"
             ElseIf cTrigTxt.isCot() Then
-                If Not cTrigTxt.power.isNotOne Then integ = "-@csc^+2^" & cTrigTxt.insideWithParen & "&"
+                If Not cTrigTxt.power.isNotOne Then integ = "+@log" & ChrW(2) & "e" & ChrW(3) & "(|@sin" & cTrigTxt.insideWithParen & "&|)&"
             ElseIf cTrigTxt.isSinh() Then
                 If Not cTrigTxt.power.isNotOne Then integ = "@coh" & cTrigTxt.insideWithParen & "&"
             ElseIf cTrigTxt.isCosh() Then
                 If Not cTrigTxt.power.isNotOne Then integ = "@sih" & cTrigTxt.insideWithParen & "&"
             ElseIf cTrigTxt.isCsch() Then
                 If cTrigTxt.power.str = "+2" Then
-                    integ = "+@cth" & cTrigTxt.insideWithParen & "&"
+                    integ = "-@cth" & cTrigTxt.insideWithParen & "&"
                 End If
             ElseIf cTrigTxt.isSech() Then
                 If Not cTrigTxt.power.isNotOne Then
@@ -350,9 +350,9 @@ Public Class SimpleTrigTermOper
                     integ = "+@tah" & cTrigTxt.insideWithParen & "&"
                 End If
             ElseIf cTrigTxt.isTanh() Then
-                If Not cTrigTxt.power.isNotOne Then integ = "+@log" & ChrW(2) & "e" & ChrW(3) & "(|@cos" & cTrigTxt.insideWithParen & "&|)&"
+                If Not cTrigTxt.power.isNotOne Then integ = "+@log" & ChrW(2) & "e" & ChrW(3) & "(@coh" & cTrigTxt.insideWithParen & "&)&"
             ElseIf cTrigTxt.isCoth() Then
-                If Not cTrigTxt.power.isNotOne Then integ = "-@csc^+2^" & cTrigTxt.insideWithParen & "&"
+                If Not cTrigTxt.power.isNotOne Then integ = "+@log" & ChrW(2) & "e" & ChrW(3) & "(|@sih" & cTrigTxt.insideWithParen & "&|)&"
             End If
 
             ' A constant coefficient is folded into the table result in the same way as in
@@ -403,13 +403,13 @@ Public Class SimpleTrigTermOper
                     inIntcommonVar = "(+1-@sin^+2^" & cTrigTxt.insideWithParen & "&)"
                     sinCosIntegrand = "+1-@sin^+2^" & cTrigTxt.insideWithParen & "&"
                 ElseIf cTrigTxt.isSec() Then
-                    frontSinCos = "@sin" & cTrigTxt.insideWithParen & "&"
-                    inIntcommonVar = "(+1-@sin^+2^" & cTrigTxt.insideWithParen & "&)"
-                    sinCosIntegrand = "+1-@sin^+2^" & cTrigTxt.insideWithParen & "&"
+                    frontSinCos = "@tan" & cTrigTxt.insideWithParen & "&"
+                    inIntcommonVar = "(+1+@tan^+2^" & cTrigTxt.insideWithParen & "&)"
+                    sinCosIntegrand = "+1+@tan^+2^" & cTrigTxt.insideWithParen & "&"
                 ElseIf cTrigTxt.isTan() Then
                     frontSinCos = "@sec" & cTrigTxt.insideWithParen & "&"
-                    inIntcommonVar = "(+1-@sec^+2^" & cTrigTxt.insideWithParen & "&)"
-                    sinCosIntegrand = "+1-@sin^+2^" & cTrigTxt.insideWithParen & "&"
+                    inIntcommonVar = "(+@sec^+2^" & cTrigTxt.insideWithParen & "&-1)"
+                    sinCosIntegrand = "+@sec^+2^" & cTrigTxt.insideWithParen & "&-1"
                 End If
 
                 ' An odd power n keeps one factor of the function and writes the rest as
@@ -453,7 +453,7 @@ Public Class SimpleTrigTermOper
                     End If
 
                     If doubleAngleExpCos <> "" Then
-                        doubleAngleIntegrand = cTrigTxt.numerator.frontTerm.str
+                        doubleAngleIntegrand = ""
                         If cTrigTxt.isSin() Then
                             doubleAngleIntegrand &= "(+1-" & doubleAngleExpCos & ")"
                         ElseIf cTrigTxt.isCos() Then
@@ -461,12 +461,6 @@ Public Class SimpleTrigTermOper
                         End If
 
                         Dim denom As String = "2"
-
-                        ' A denominator other than 1 is folded into the 2; for example, sin^2(x)/3
-                        ' gets the denominator (3*2).
-                        If Not cTrigTxt.denominator.frontTerm.isOne Then
-                            denom = "(" & cTrigTxt.denominator.frontTerm.str & "*2)"
-                        End If
 
                         doubleAngleExp = doubleAngleIntegrand & "/" & denom
                         ' powerOf2 is a String. The power text is converted to a number by the
@@ -478,9 +472,18 @@ Public Class SimpleTrigTermOper
                         If powerOf2 <> 1 Then
                             doubleAngleExp = "(" & doubleAngleExp & ")^" & powerOf2 & "^"
 
-                            doubleAngleIntegrand = New PolyOper("(" & doubleAngleIntegrand & ")^" & powerOf2 & "^", probInfo, False, False, False, False, False, False, False, True, True).simplify.last
+                            doubleAngleIntegrand = "(" & New PolyOper("(" & doubleAngleIntegrand & ")^" & powerOf2 & "^", probInfo, False, False, False, False, False, False, False, True, True).simplify.last & ")"
                             denom = New PolyOper("(" & denom & ")^" & powerOf2 & "^", probInfo, False, False, False, False, False, False, False, True, True).simplify.last.Replace("/+", "/")
 
+                        End If
+
+                        ' The coefficient and a denominator other than 1 are applied after the
+                        ' power; for example, sin^2(x)/3 gets the denominator (3*2).
+                        doubleAngleExp = cTrigTxt.numerator.frontTerm.str & doubleAngleExp
+                        doubleAngleIntegrand = cTrigTxt.numerator.frontTerm.str & doubleAngleIntegrand
+                        If Not cTrigTxt.denominator.frontTerm.isOne Then
+                            doubleAngleExp &= "/" & cTrigTxt.denominator.frontTerm.str
+                            denom = "(" & cTrigTxt.denominator.frontTerm.str & "*" & New MathString(denom).replaceFrontPlus & ")"
                         End If
                         returnStep.add(intstr(doubleAngleExp), "Since the power of #" & cTrigTxt.type & "# is even, use the double angle identity to simplify the integrand.", DetailLevelEnum.MILD_DETAIL)
 
@@ -533,6 +536,8 @@ Public Class SimpleTrigTermOper
                     ' tan^2 = sec^2 - 1, which is then integrated term by term.
                     Dim integrandWithU As String = "+@sec^+2^" & cTrigTxt.insideWithParen & "&-1"
                     If Not cTrigTxt.frontExpr.isOne And cTrigTxt.frontExpr.str <> "" Then
+                        integrandWithU = cTrigTxt.numerator.frontTerm.str & "(" & integrandWithU & ")"
+                        If cTrigTxt.isFraction() Then integrandWithU &= "/" & cTrigTxt.denominator.str
                     End If
 
                     returnStep.add(intstr(integrandWithU), "Replace #" & cTrigTxt.str & "# with #+@sec^+2^" & cTrigTxt.insideWithParen & "&-1#.")
@@ -646,7 +651,7 @@ Public Class SimpleTrigTermOper
                 Dim angle As String = New PolyOper("2*" & singleInside.str, probInfo).simplify.last
                 ' The half-angle case is entered for an even denominator or when forced. The
                 ' argument is doubled first, so x/2 becomes x before halfAngle is called; cot
-                ' reuses cotDoubleAngle here.
+                ' uses csc(x)+cot(x) here.
                 If cTrigTxt.isSin() Then
                     angStep = New SinOper(probInfo).halfAngle(angle)
                 ElseIf cTrigTxt.isCos() Then
@@ -654,7 +659,8 @@ Public Class SimpleTrigTermOper
                 ElseIf cTrigTxt.isTan() Then
                     angStep = New TanOper(probInfo).halfAngle(angle)
                 ElseIf cTrigTxt.isCot() Then
-                    angStep = cotDoubleAngle(angle)
+                    angStep = New StepHolder(Nothing)
+                    angStep.add("@csc(" & angle & ")&+@cot(" & angle & ")&", "Simplify the expression using the half angle formula.")
                 End If
             End If
 
@@ -687,7 +693,9 @@ Public Class SimpleTrigTermOper
     Public Function cotDoubleAngle(ByVal inside As String) As StepHolder
         'cot(2x)=[cot(x)-tan(x)]/2
         Dim returnStep As StepHolder = New StepHolder(Nothing)
-        Dim doubleExp As String = "(@cot(x)&-@tan(x)&)/2"
+        Dim arg As String = inside
+        If Not New ExprStr(inside).hasParen Then arg = "(" & inside & ")"
+        Dim doubleExp As String = "(@cot" & arg & "&-@tan" & arg & "&)/2"
         returnStep.add(doubleExp, "Simplify the expression using the double angle formula.")
 
         Return returnStep
@@ -766,7 +774,7 @@ Public Class SimpleTrigTermOper
                 'period, amplitude, and phase shift
                 Dim periodStep As StepHolder = New StepHolder(Nothing)
                 ' Example: 3sin(2x+4)-1 gives a=+3, b=+2, c=+4 and d=-1, and the phase shift below
-                ' is (+4)/(+2), which is 2.
+                ' is -(+4)/(+2), which is -2.
                 periodStep.add("y=a" & cTrigTxt.type & "(b" & var & "+c)+d<N>a=" & amp & "<n><N>b=" & per & "<n><N>c=" & ps & "<n><N>d=" & vSh & "<n>", disM)
 
                 Dim periodStr As String = "Period=2`/|b|"
@@ -808,21 +816,21 @@ Public Class SimpleTrigTermOper
 
                 returnStep.add(periodStr, explanationStr)
 
-                periodStr = "Amplitude=" & amp
-                explanationStr = "The amplitude of the function is #" & amp & "#."
+                periodStr = "Amplitude=" & New ExprStr(amp).absNoSign
+                explanationStr = "The amplitude of the function is #" & New ExprStr(amp).absNoSign & "#."
 
                 returnStep.add(periodStr, explanationStr)
 
                 explanationPeriodStr &= "<N>" & returnStep.last & "<n>"
 
                 'phase shift calculation
-                periodStr = "Phase Shift=c/b"
-                explanationStr = "The phase shift of the function can be calculated from #c/b#, where #b# and #c# are taken from the #a" & cTrigTxt.type & "(b" & cTrigTxt.getVar(0) & "+c)# form of the function."
+                periodStr = "Phase Shift=-c/b"
+                explanationStr = "The phase shift of the function can be calculated from #-c/b#, where #b# and #c# are taken from the #a" & cTrigTxt.type & "(b" & cTrigTxt.getVar(0) & "+c)# form of the function."
 
                 returnStep.startPoly = ""
                 returnStep.add(periodStr, explanationStr)
 
-                periodStr = "(" & ps & ")/(" & per & ")"
+                periodStr = "-(" & ps & ")/(" & per & ")"
                 returnStep.startPoly = "Phase Shift="
                 returnStep.add(periodStr, "Replace the values of #c# and #b# in the equation for phase shift.")
 
@@ -836,7 +844,7 @@ Public Class SimpleTrigTermOper
                     returnStep.merge(periodSolved)
 
                     ' The direction note is appended to the text of the last step and chosen by
-                    ' the sign of c/b.
+                    ' the sign of -c/b.
                     If New ExprStr(periodSolved.last).isNegative Then
                         returnStep.stepTextUnformat(returnStep.stepCount - 1) &= " (i.e. " & New ExprStr(periodSolved.last).absNoSign & " to the left)"
 
