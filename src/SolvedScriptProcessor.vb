@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Text.RegularExpressions
 
 ''' <summary>
@@ -92,6 +93,7 @@ Public Class SolvedScriptProcessor
                 End If
             ElseIf ifCount > 0 Then
                 'if statement
+                If newCommand.IndexOf("&if") >= 0 Then ifCount += 1
                 If newCommand.IndexOf("&end if") >= 0 Then
                     ifCount -= 1
                     If ifCount = 0 Then
@@ -203,12 +205,12 @@ Public Class SolvedScriptProcessor
         End If
     End Sub
     ''' <summary>
-    ''' Keys are replaced as plain substrings in Hashtable order, which is not defined. A name that
-    ''' is a prefix of another, such as $expr1 inside $expr10, can be replaced first.
+    ''' Keys are replaced as plain substrings, longest first, so a name that is a prefix of another,
+    ''' such as $expr1 inside $expr10, does not replace part of the longer name.
     ''' </summary>
     Function updateVariables(ByVal ins As String) As String
         Dim key As String
-        For Each key In variables.Keys
+        For Each key In variables.Keys.Cast(Of String)().OrderByDescending(Function(k) k.Length)
             ins = ins.Replace(key, variables(key))
         Next
 
