@@ -912,7 +912,7 @@ Public Class StepHolder
         Dim lastStep As String = Last
         If Last.IndexOf("bar") >= 0 Then
             Dim ps As probStep = localStep(localStep.Count - 1)
-            lastStep = ip.removeAtagsBar(ps.stepText)
+            lastStep = ip.removeAtagsBar(lastStep)
         End If
         Return lastStep
     End Function
@@ -1255,9 +1255,8 @@ Public Class StepHolder
                         curStepStr = ""
 
                         ' Characters are compared one at a time with a one-character lag, so only
-                        ' a var of exactly one character matches here. A longer var leaves the
-                        ' step text as it was, while the explanations still pass through
-                        ' replaceVar.
+                        ' a var of exactly one character matches here. A longer var is replaced
+                        ' in the step text as a whole string below.
                         For Each c In curStep.stepText
                             curStepStr = pc
                             pc = c
@@ -1274,6 +1273,7 @@ Public Class StepHolder
                         If pc <> "" Then
                             If pc = var Then newStepStr = newStepStr + val Else newStepStr = newStepStr + pc
                         End If
+                        If var.Length > 1 Then newStepStr = curStep.stepText.Replace(var, val)
                         curStep.stepText = newStepStr
                         For i = 1 To 5
                             curStep.setExpl(stepRemovePlus(replaceVar(curStep.getExpl(i), var, valForExpl)), i)
@@ -1690,7 +1690,7 @@ Public Class StepHolder
             cleanExpl = cleanStr.ToString()
             cleanExpl = cleanExpl.Replace("#", "")
             cleanExpl = cleanExpl.Replace("<ANGLE>", "}")
-            If ProductInfo.isGeometry Then cleanExpl = removeSegment(cleanStr.ToString)
+            If ProductInfo.isGeometry Then cleanExpl = removeSegment(cleanExpl)
         Else
             cleanExpl = expl
         End If
@@ -2003,8 +2003,7 @@ Public Class StepHolder
             'we save the step removed here and whenan ending xtra step is hit in TF the steps are backed up
             If newSteps._saveCrossout <> "" Then saveCrossoutStep = newSteps.saveCrossoutStep
             If newSteps._reduceRemoved <> "" Then reduceStepRemoved = newSteps.reduceStepRemoved
-            ' strIndex is the step count before merging. The tutorials below are written at
-            ' strIndex + i.
+            ' strIndex is the step count before merging.
             Dim strIndex As Integer = stepCount
             merge = False
 
@@ -2021,8 +2020,9 @@ Public Class StepHolder
                     ' The raw step text is passed so that add cleans it once. merge becomes True
                     ' if at least one step was added. A step equal to the one before it is skipped
                     ' by add.
-                    merge = merge Or add(newSteps.stepTextUnformat(i), newSteps.explText(i, newSteps.detailLevel(i)), _
+                    Dim added As Boolean = add(newSteps.stepTextUnformat(i), newSteps.explText(i, newSteps.detailLevel(i)), _
                   newSteps.detailLevel(i), newSteps.preStepText(i), newSteps.tutorial(i, newSteps.detailLevel(i)), newSteps(i).squeezeThereomStep, True, newSteps(i).dontFormat)
+                    merge = merge Or added
                     'First check for test step becaus add sets textOnly
                     If newSteps.textOnly(i) Then setLastAsTextOnly()
                     If newSteps.testStep(i) Then
@@ -2039,11 +2039,10 @@ Public Class StepHolder
 
                     End If
                     If newSteps.fillInBlank(i) Then setLastAutoEnterStep()
-                    ' All three tutorial levels are copied once at least one step has been added
-                    ' in this merge.
-                    If stepCount > strIndex Then
+                    ' All three tutorial levels are copied to the step just added.
+                    If added Then
                         For j = 1 To 3
-                            tutorial(strIndex + i, j) = newSteps.tutorial(i, j)
+                            tutorial(stepCount - 1, j) = newSteps.tutorial(i, j)
                         Next
 
                     End If
@@ -2088,9 +2087,8 @@ Public Class StepHolder
             'we save the step removed here and whenan ending xtra step is hit in TF the steps are backed up
             If newSteps.saveCrossoutStep <> "" Then saveCrossoutStep = newSteps.saveCrossoutStep
             If newSteps.reduceStepRemoved <> "" Then reduceStepRemoved = newSteps.reduceStepRemoved
-            ' graphInput is taken from newSteps only when this holder already has graph input of
-            ' its own.
-            If graphInput <> "" Then graphInput = newSteps._graphInput
+            ' graphInput is taken from newSteps only when newSteps has graph input of its own.
+            If newSteps._graphInput <> "" Then graphInput = newSteps._graphInput
 
 
             For i As Integer = 0 To newSteps.stepCount - 1
@@ -2142,7 +2140,7 @@ Public Class StepHolder
             noRounding = inSteps.noRounding
             If inSteps.saveCrossoutStep <> "" Then saveCrossoutStep = inSteps.saveCrossoutStep
             If inSteps.reduceStepRemoved <> "" Then reduceStepRemoved = inSteps.reduceStepRemoved
-            If graphInput <> "" Then graphInput = inSteps._graphInput
+            If inSteps._graphInput <> "" Then graphInput = inSteps._graphInput
             Dim sstr As String
 
             Dim ps As New ExprStr
