@@ -11,7 +11,7 @@ Public Class Subject
     Private isGraphSubj As Boolean
     Public prob, _actProb, _magicWord As String
     Public _hasSetExample As Boolean
-    Private ex1, ex2, ex3 As Boolean
+    Private ex1, ex2, ex3 As String
 
     Public ReadOnly Property title() As String
         Get
