@@ -133,7 +133,7 @@ skipNext:
         Dim subjIds As New ArrayList
         Dim surrOpIds As New ArrayList
         Dim tmp As New ArrayList
-        Dim problemPart1 As String
+        Dim problemPart1 As String = ""
         Dim breakdown As ProblemBreakdown = New ProblemBreakdown(prob, False)
         words = breakdown.breakdownWords()(0)
         Dim remaining As New ArrayList
