@@ -342,7 +342,7 @@ Public Class SubjectOrdering
     Public Function getBias(ByVal data As ArrayList)
         Dim delimiter As New System.Text.RegularExpressions.Regex(";;;")
         For i = 0 To Me.classes - 1
-            Dim perceptron As Perceptron = perceptrons(i)
+            Dim perceptron As Perceptron = If(i < perceptrons.Count, perceptrons(i), Nothing)
 
             Dim _data As New ArrayList
             Dim label As String = labels(i)
@@ -374,6 +374,7 @@ Public Class SubjectOrdering
         ' The weights file is deleted first, so AppendText starts it fresh with one weight per
         ' line, rounded to 5 decimals.
         System.IO.File.Delete(file)
+        System.IO.File.Delete(file.Replace("_weights", "_labels"))
         Dim sw As System.IO.StreamWriter = System.IO.File.AppendText(file)
 
         For Each p As Perceptron In perceptrons
@@ -383,8 +384,8 @@ Public Class SubjectOrdering
         Next
         sw.Close()
         ' The labels file path is the weights path with "_weights" replaced by "_labels". Without
-        ' that substring the label lines go into the weights file itself. This file is appended to
-        ' rather than deleted, so earlier label lines stay ahead of the new ones.
+        ' that substring the label lines go into the weights file itself. This file is deleted
+        ' along with the weights file at the start, so it holds only the new label lines.
         sw = System.IO.File.AppendText(file.Replace("_weights", "_labels"))
         For i = 0 To labels.Count - 1
             sw.WriteLine(labels(i) & "," & biases(i))
@@ -516,7 +517,7 @@ Public Class SubjectOrdering
             Else
                 bonus = 0
             End If
-            result.Add(label, score + biases(i))
+            result.Add(label, score + biases(i) + bonus)
         Next
         Return result
     End Function
