@@ -47,7 +47,7 @@ Public Class TagStr
     ''' Only positions 0 and 2 are looked at, so any text shaped "&lt;?&gt;" counts as a tag.
     ''' </summary>
     Public Function isTag() As Boolean
-        If _intxt(0) = "<" And _intxt(2) = ">" Then Return True
+        If _intxt IsNot Nothing AndAlso _intxt.Length >= 3 AndAlso _intxt(0) = "<" AndAlso _intxt(2) = ">" Then Return True
         Return False
     End Function
     ''' <summary>
