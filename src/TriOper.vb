@@ -218,6 +218,7 @@ Public Class TriOper
                             ' the included-side test below.
                             If ang4 <> "" Then
 
+                                dPair = Me.createDoublePair(ang1, ang2, ang3, ang4)
                                 dPair.id1_1 = ang1
                                 dPair.id1_2 = ang2
                                 dPair.id2_1 = ang3
@@ -259,9 +260,9 @@ Public Class TriOper
                         seqLines = Me.topDraw.gD.addProofStep(Me.cTriTxt.triName & "@" & tri.triName, cName, eqStr, uses)
 
                         Me.topDraw.triangle(Me.cTriTxt.id).setCongruent(tri.id, seqLines, Me.topDraw)
-                        If Me.topDraw.triangle(Me.cTriTxt.id).checkCongruent(tri.id) = False Then
+                        If Me.topDraw.triangle(tri.id).checkCongruent(cTriTxt.id) = False Then
 
-                            Me.topDraw.triangle(cTriTxt.id).setCongruent(tri.id, seqLines, Me.topDraw)
+                            Me.topDraw.triangle(tri.id).setCongruent(cTriTxt.id, seqLines, Me.topDraw)
                         End If
                     End If
                     Exit For
@@ -800,6 +801,8 @@ Public Class TriOper
                 pt = sides1.endPoint1
             ElseIf sides1.endPoint2 = sides2.endPoint2 Then
                 pt = sides1.endPoint2
+            ElseIf sides1.endPoint2 = sides2.endPoint1 Then
+                pt = sides1.endPoint2
             End If
             For Each ang1 In Me.cTriTxt.angles
                 If ang1.pivotPoint <> pt Then
@@ -822,7 +825,7 @@ Public Class TriOper
     End Sub
     Private Sub resultOfSimilarity()
         Dim id As Integer
-        For Each cId As String In Me.cTriTxt.congruent
+        For Each cId As String In Me.cTriTxt.similar
             id = CInt(Me.topDraw.gD.getTriangleId(cId))
             If topDraw.triangle(Me.cTriTxt.id).checkSimilar(id) Then
                 setupAllSim(id)
@@ -914,7 +917,7 @@ Public Class TriOper
                     as1 = t1.oppSide(a2.id).id
                     as2 = Me.cTriTxt.oppSide(a1.id).id
 
-                    If as1 <> as2 Then
+                    If as1 <> as2 And topDraw.triangle(Me.cTriTxt.id).checkCongruent(t1.id) Then
                         If topDraw.segment(as1).checkCongruent(as2) Then
                         Else
                             sideStep = topDraw.segment(as1).name & "@" & Me.topDraw.segment(as2).name
@@ -1038,7 +1041,7 @@ Public Class TriOper
                     For Each m3 In a3.measures
                         If m1.mval.hasVariable Or m2.mval.hasVariable Or m3.mval.hasVariable Then
                             s1 = "180=m" & a1.name & "+m" & a2.name & "+m" & a3.name
-                            lastStep = Me.topDraw.gD.addProofStep(s1, "Sum of Triangle Angles", "The sum of the angles of a triangle is #180#.", m1.stepId & "," & m2.stepId)
+                            lastStep = Me.topDraw.gD.addProofStep(s1, "Sum of Triangle Angles", "The sum of the angles of a triangle is #180#.", m1.stepId & "," & m2.stepId & "," & m3.stepId)
                             s1 = "180=" & m1.mval.addplus & m2.mval.addplus & m3.mval.addplus
                             lastStep = Me.topDraw.gD.addProofStep(s1, "Substitute", "Substitute in the known angle measures.", lastStep)
                             Me.topDraw.triangle(Me.cTriTxt.id).addEquation(s1, lastStep)
