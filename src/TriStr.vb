@@ -254,7 +254,7 @@ Public Class TriStr
                 'check to see if exists already
                 Dim b As String = gd.getAngleId(s)
                 If b = "" Then
-                    Dim _ar As ArrayList
+                    Dim _ar As New ArrayList
                     _ar.Add("")
                 Else
                     ar.Add(topLevel.angle(CInt(b)))
