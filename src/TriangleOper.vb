@@ -128,7 +128,7 @@ Public Function getTan(ByVal side As String, ByVal ang As TriangleAngle, ByVal o
     ' ang.value must be a number of degrees. CDbl throws on an empty value, so the angle must be
     ' known before this is called. The trig value is worked out up front and used only in the
     ' final simplify.
-    Dim angRads As String = CStr(CDbl(ang.value) * 3.14159159 / 180)
+    Dim angRads As String = CStr(CDbl(ang.value) * Math.PI / 180)
     Dim tempAns As String = New PolyOper("@tan(" & angRads & ")&", probInfo).simplify.last
 
     '"describe tangent"
@@ -171,7 +171,7 @@ Public Function getSin(ByVal side As String, ByVal ang As TriangleAngle, ByVal o
     Dim temp As String, temp2 As String
     Dim returnSteps As New StepHolder(Nothing)
     ' ang.value must be a known number of degrees, since CDbl throws on an empty value.
-    Dim angRads As String = CStr(CDbl(ang.value) * 3.14159159 / 180)
+    Dim angRads As String = CStr(CDbl(ang.value) * Math.PI / 180)
     Dim tempAns As String = New PolyOper("@sin(" & angRads & ")&", probInfo).simplify.last
 
     '"describe sinE"
@@ -213,7 +213,7 @@ End Function
 Public Function getCos(ByVal side As String, ByVal ang As TriangleAngle, ByVal adj As TriangleSide, ByVal hyp As TriangleSide) As StepHolder
     Dim temp As String, temp2 As String, tempAns As String
     Dim returnSteps As New StepHolder(Nothing)
-    Dim angRads As String = CDbl(ang.value) * 3.14159159 / 180
+    Dim angRads As String = CDbl(ang.value) * Math.PI / 180
     Dim strH As New piStr(angRads)
     Dim cosValWSym As String = ("@cos(" & strH.checkStandardAngle.str & ")&")
     tempAns = New PolyOper(cosValWSym, probInfo).simplify.last
@@ -286,7 +286,7 @@ End Function
             tempSol.changeDetailLevelLastStep(2, "Solve the equation for #" & desiredAng & "#.")
 
             'complete the steps to find the answer.
-            cTriTxt.setAngle(desiredAng, New EquationStr(returnSteps.last).rightSide.str.Replace(" degrees", ""))
+            cTriTxt.setAngle(desiredAng, New EquationStr(tempSol.last).rightSide.str.Replace(" degrees", ""))
             returnSteps.merge(tempSol)
             '----Detect an invalid triangle------
             If New EquationStr(tempSol.last).rightSide.getExpr(0).isNegative Then
@@ -496,7 +496,7 @@ End Function
             ' Each case needs the two sides that meet at the given angle. If either side is
             ' missing, temp stays unset and the function returns no steps.
             If ang = "A" And sideB <> "" And sideC <> "" Then
-                temp = "a^2^=b^2^+c^2^-2abcos(A) where a=CB,b=AC,c=AB"
+                temp = "a^2^=b^2^+c^2^-2bccos(A) where a=CB,b=AC,c=AB"
                 temp2 = "a=~(b^2^+c^2^-2bccos(A))~"
                 temp3 = "a=~((" & sideB & ")^2^+(" & sideC & ")^2^-2(" & sideB & ")(" & sideC & ")(@cos(" & cTriTxt.angle("A").value & ")&))~"
                 desSide = "CB"
