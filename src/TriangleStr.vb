@@ -60,12 +60,10 @@ Public Class TriangleStr
         Next
 
 
-        ' Angle values are keyed by the name fields as written, not passed through cleanIn, while
-        ' names are keyed A, C and B. Lookups by A, B and C find values only when the names read
-        ' A, C and B. Duplicate names make Add throw.
-        _angles.Add(arr(7), cleanIn(arr(1)))
-        _angles.Add(arr(8), cleanIn(arr(2)))
-        _angles.Add(arr(9), cleanIn(arr(3)))
+        ' Angle values and names are both keyed A, C and B, matching the field order of str().
+        _angles.Add("A", cleanIn(arr(1)))
+        _angles.Add("C", cleanIn(arr(2)))
+        _angles.Add("B", cleanIn(arr(3)))
 
         _len.Add("AC", cleanIn(arr(4)))
         _len.Add("CB", cleanIn(arr(5)))
