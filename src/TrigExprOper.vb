@@ -17,7 +17,7 @@ Public Class TrigExprOper
     ''' </summary>
     Public Sub New(ByVal inStr As String, ByVal pInfo As ProblemInfo, Optional ByVal lastTerm As Boolean = False, Optional ByVal noSinCos As Boolean = False, Optional ByVal noDoubleTriple As Boolean = False, Optional ByVal noMinimize As Boolean = False)
         cTrigTxt = New TrigExprStr(inStr)
-        _noSinCos = True
+        _noSinCos = noSinCos
         probInfo = pInfo
         _noMinimize = noMinimize
         _noDoubleTriple = noDoubleTriple
@@ -297,8 +297,7 @@ Public Class TrigExprOper
                             For Each s As String In repStr.used
                                 Dim trigFunc As TrigTermStr = New TrigTermStr(repStr(s))
                                 ' Only sin and cos get the -1..1 bound. For any other type,
-                                ' leftLim and rightLim stay unset when the inequality step
-                                ' below is built.
+                                ' the squeeze theorem is not attempted.
                                 If (trigFunc.type = "sin" Or trigFunc.type = "cos") Then
                                     errOut.add("-1<=" & repStr(s) & "<=1", "The #" & trigFunc.type & "# function always has a value between #-1# and #1# inclusive.", 2, "", "", True, False, False)
                                     ' Each bound is the placeholder form of the whole
@@ -307,6 +306,8 @@ Public Class TrigExprOper
                                     ' x^2(1).
                                     leftLim = repLim.Replace(s, "(-1)")
                                     rightLim = repLim.Replace(s, "(1)")
+                                Else
+                                    Return errOut
                                 End If
                             Next
                             Dim leftIneq As String = leftLim & "<=" & cTrigTxt.str & "<=" & rightLim
@@ -591,10 +592,10 @@ Public Class TrigExprOper
             Dim cosVal As Single = Math.Cos(inVal)
             sinValStr = (New PiStr(sinVal)).checkStandardValues().str
             cosValStr = (New PiStr(cosVal)).checkStandardValues().str
-            If inVal <= 90 And inVal > 0 Then
-            ElseIf inVal >= 90 And inVal < 180 Then
+            If inVal <= Math.PI / 2 And inVal > 0 Then
+            ElseIf inVal >= Math.PI / 2 And inVal < Math.PI Then
                 cosValStr = "-" & cosValStr
-            ElseIf inVal >= 90 And inVal < 180 Then
+            ElseIf inVal >= Math.PI And inVal < 3 * Math.PI / 2 Then
                 cosValStr = "-" & cosValStr
                 sinValStr = "-" & sinValStr
             Else
@@ -635,7 +636,8 @@ Public Class TrigExprOper
             term1 = startStr & "-" & s
             Dim strOp As StepHolder = New PolyOper(term1, probInfo).simplify()
             If strOp.last = valu Then Return term1
-            Return splitIntoTerms(term1, valu)
+            term2 = splitIntoTerms(term1, valu)
+            If term2 <> "" Then Return term2
         Next
         Return ""
     End Function
@@ -824,6 +826,7 @@ Public Class TrigExprOper
                 errOut.startPoly = cTrigTxt.numerator.str & "/"
                 errOut.merge(innerOut)
             End If
+            If errOut.last <> "" Then Return errOut
         End If
         If cTrigTxt.denominator.factorCount = 1 And (cTrigTxt.denominator.hasTrigFactor()) Then
             Dim trigFact As New TrigTermStr(cTrigTxt.denominator.str)
@@ -934,6 +937,7 @@ Public Class TrigExprOper
                     stepNecessary = True
                 ElseIf trigFunc.isCot Then
                     repNum = repNum + 1
+                    startNum = trigFunc.type & trigFunc.insideWithParen
                     If newNum = "+1" Then newNum = "+"
                     If newNum = "-1" Then newNum = "-"
                     If trigFunc.power.isNotOne Then
@@ -998,6 +1002,7 @@ Public Class TrigExprOper
                     stepNecessary = True
                 ElseIf trigFunc.isCot Then
                     repNum = repNum + 1
+                    startNum = trigFunc.type & trigFunc.insideWithParen
                     If newNum = "+1" Then newNum = "+"
                     If newNum = "-1" Then newNum = "-"
                     If trigFunc.power.isNotOne Then
@@ -1297,7 +1302,7 @@ Public Class TrigExprOper
                                 ' sin^2(x)·tan(x).
                                 If denTrig.isCos And denTrig.inside.isEquivalentTo(numTrig.inside, False) Then
                                     'remove both based on the smaller degree
-                                    If denTrig.power.str > numTrig.power.str Then
+                                    If CSng(denTrig.power.str) > CSng(numTrig.power.str) Then
                                         denDeg = numTrig.power.str
                                         subVal = New MathString(CStr(CSng(denTrig.power.str) - CSng(numTrig.power.str))).addplus
                                         If subVal <> "+1" Then
@@ -1305,7 +1310,7 @@ Public Class TrigExprOper
                                         Else
                                             newDen = newDen & "@" & denTrig.type & denTrig.insideWithParen & "&"
                                         End If
-                                    ElseIf numTrig.power.str > denTrig.power.str Then
+                                    ElseIf CSng(numTrig.power.str) > CSng(denTrig.power.str) Then
                                         denDeg = denTrig.power.str
                                         subVal = New MathString(CStr(CSng(numTrig.power.str) - CSng(denTrig.power.str))).addplus
                                         If subVal <> "+1" Then
@@ -1343,7 +1348,7 @@ Public Class TrigExprOper
                                 ' cot.
                                 If denTrig.isSin And denTrig.inside.isEquivalentTo(numTrig.inside, False) Then
                                     'remove both based on the smaller degree
-                                    If denTrig.power.str > numTrig.power.str Then
+                                    If CSng(denTrig.power.str) > CSng(numTrig.power.str) Then
                                         denDeg = numTrig.power.str
                                         subVal = New MathString(CStr(CSng(denTrig.power.str) - CSng(numTrig.power.str))).addplus
                                         If subVal <> "+1" Then
@@ -1351,7 +1356,7 @@ Public Class TrigExprOper
                                         Else
                                             newDen = newDen & "@" & denTrig.type & denTrig.insideWithParen & "&"
                                         End If
-                                    ElseIf numTrig.power.str > denTrig.power.str Then
+                                    ElseIf CSng(numTrig.power.str) > CSng(denTrig.power.str) Then
                                         denDeg = denTrig.power.str
                                         subVal = New MathString(CStr(CSng(numTrig.power.str) - CSng(denTrig.power.str))).addplus
                                         If subVal <> "+1" Then
