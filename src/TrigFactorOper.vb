@@ -202,7 +202,7 @@ Public Class TrigFactorOper
                                 End If
                             End If
                         End If
-                        If setupStr <> "" Then total.add(intStr(setupStr, False), _
+                        If setupStr <> "" And uStr <> "" Then total.add(intStr(setupStr, False), _
                             "Setup the integrand so that a substitution of #u=" & uStr & "# will allow the expression to be integrated." _
                             & "  The setup will enable the remaining factors to cancel after finding #du# and subsitituting in for #dx#.")
                         If rewriteStr <> "" Then total.add(intStr(rewriteStr, False), "Rewrite the  expression using idenities to keep the" & _
@@ -664,6 +664,7 @@ Public Class TrigFactorOper
 
                 If sHold.last <> "" Then
                     trigStr &= fact.getOpenParenType & sHold.last & fact.getCloseParenType
+                    If fact.power.isNotOne Then trigStr &= "^" & fact.power.str & "^"
                 Else
                     trigStr &= fact.str
                 End If
