@@ -787,6 +787,7 @@ Public Class TrigPolyOper
                 tempStr1 = "Replace #sec^2^" & sinTermStr & "-tan^2^" & sinTermStr & "# with #1# using the identity #sec^2^(x)=1+tan^2^(x)#."
 
             End If
+            If Not (cTrigTxt.getExpr(sec2ID).frontExpr.isOne Or cTrigTxt.getExpr(sec2ID).frontExpr.isNegOne) Then replacementStr = cTrigTxt.getExpr(sec2ID).frontExpr.str
             For Each sinTerm In cTrigTxt.getExprAll()
                 If sinTerm.id <> sec2ID And sinTerm.id <> tan2ID Then
                     replacementStr = replacementStr & sinTerm.str
@@ -794,21 +795,25 @@ Public Class TrigPolyOper
             Next
             returnStep.add(replacementStr, tempStr1, 2)
         ElseIf csc2ID >= 0 And negone >= 0 And Not negativeCsc2 Then
-            replacementStr = "+@cot^+2^" & sinTermStr & "&"
-            For Each sinTerm In cTrigTxt.getExprAll()
-                If (sinTerm.id <> csc2ID) And (sinTerm.id <> negone) Then
-                    replacementStr = replacementStr & sinTerm.str
-                End If
-            Next
-            returnStep.add(replacementStr, "Replace #csc^+2^" & sinTermStr & "-1# with #cot^2^" & sinTermStr & "# using the identity #csc^2^(x)=1+cot^+2^(x)#.", 2)
+            If cTrigTxt.getExpr(csc2ID).frontExpr.isOne And cTrigTxt.getExpr(negone).frontExpr.isNegOne Then
+                replacementStr = "+@cot^+2^" & sinTermStr & "&"
+                For Each sinTerm In cTrigTxt.getExprAll()
+                    If (sinTerm.id <> csc2ID) And (sinTerm.id <> negone) Then
+                        replacementStr = replacementStr & sinTerm.str
+                    End If
+                Next
+                returnStep.add(replacementStr, "Replace #csc^+2^" & sinTermStr & "-1# with #cot^2^" & sinTermStr & "# using the identity #csc^2^(x)=1+cot^+2^(x)#.", 2)
+            End If
         ElseIf cot2ID >= 0 And one >= 0 And Not negativeCot2 Then
-            replacementStr = "+@csc^+2^" & sinTermStr & "&"
-            For Each sinTerm In cTrigTxt.getExprAll()
-                If (sinTerm.id <> cot2ID) And (sinTerm.id <> one) Then
-                    replacementStr = replacementStr & sinTerm.str
-                End If
-            Next
-            returnStep.add(replacementStr, "Replace #1+cot^+2^" & sinTermStr & "# with #csc^2^" & sinTermStr & "# using the identity #csc^2^(x)=1+cot^+2^(x)#.", 2)
+            If cTrigTxt.getExpr(cot2ID).frontExpr.isOne Then
+                replacementStr = "+@csc^+2^" & sinTermStr & "&"
+                For Each sinTerm In cTrigTxt.getExprAll()
+                    If (sinTerm.id <> cot2ID) And (sinTerm.id <> one) Then
+                        replacementStr = replacementStr & sinTerm.str
+                    End If
+                Next
+                returnStep.add(replacementStr, "Replace #1+cot^+2^" & sinTermStr & "# with #csc^2^" & sinTermStr & "# using the identity #csc^2^(x)=1+cot^+2^(x)#.", 2)
+            End If
         ElseIf compareTerms(csc2ID, cot2ID) And cot2ID >= 0 And csc2ID >= 0 And (negativeCot2 Xor negativeCsc2) Then
             If negativeCsc2 Then
                 replacementStr = "-1"
@@ -817,6 +822,7 @@ Public Class TrigPolyOper
                 replacementStr = "+1"
                 tempStr1 = "Replace #csc^2^" & sinTermStr & "-cot^2^" & sinTermStr & "# with #1# using the identity #csc^2^(x)=1+cot^2^(x)#."
             End If
+            If Not (cTrigTxt.getExpr(csc2ID).frontExpr.isOne Or cTrigTxt.getExpr(csc2ID).frontExpr.isNegOne) Then replacementStr = cTrigTxt.getExpr(csc2ID).frontExpr.str
             For Each sinTerm In cTrigTxt.getExprAll()
                 If sinTerm.id <> csc2ID And sinTerm.id <> cot2ID Then
                     replacementStr = replacementStr & sinTerm.str
@@ -897,9 +903,9 @@ Public Class TrigPolyOper
             End If
         Next
         sinTermStr = New ExprStr(sinTermStr).initStr.replaceFrontPlus
-        ' When a squared sine and a +1 term are both present, both are replaced by cos of
+        ' When a squared sine with coefficient -2 and a +1 term are both present, both are replaced by cos of
         ' twice the argument. The argument is doubled by simplifying +2*x, which gives 2x.
-        If sin2ID >= 0 And sin2 >= 0 Then
+        If sin2ID >= 0 AndAlso sin2 >= 0 AndAlso negativeSin2 AndAlso cTrigTxt.getExpr(sin2ID).numerator.frontTerm.absNoSign = "2" Then
             replStr1 = New PolyOper("+2*" & sinTermStr, probInfo).simplify.last
             replStr = "+@cos(" & replStr1 & ")&"
             replacementStr = replStr
@@ -944,7 +950,7 @@ Public Class TrigPolyOper
                     replStr = "-"
                 End If
             Else
-                replStr = cTrigTxt.getExpr(sin2ID).frontExpr.str
+                replStr = cTrigTxt.getExpr(cos2ID).frontExpr.str
             End If
             replStr1 = New PolyOper("+2*" & sinTermStr, probInfo).simplify.last
             replacementStr = replStr & "@cos(" & replStr1 & ")&"
