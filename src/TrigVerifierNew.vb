@@ -109,6 +109,7 @@ Public Class TrigVerifierNew
         Dim tryer As Integer
 
         Do
+            lastCTrigTxt = cTrigTxt.str
             ' The classifier scores the whole equation text, not the current left side, so the
             ' ranking only changes between passes when cTrigEqTxt changes.
             Dim ht As MyHashTable = pr.predict(cTrigEqTxt.str)
@@ -152,7 +153,7 @@ Public Class TrigVerifierNew
                     Case "minimizeAll" : simps.merge(minimizeAll)
                     Case "divideEachByOneTerm" : simps.merge(divideEachByOneTerm())
                     Case "factor" : simps.merge(factor)
-                    Case "factorAndReduce" : simps.merge(factor)
+                    Case "factorAndReduce" : simps.merge(factorAndReduce)
                     Case "simplifyFalseFalse" : simps.merge(simplify(False, False))
                     Case "simplifyTrueFalse" : simps.merge(simplify(True, False))
                     Case "simplifyFalseTrue" : simps.merge(simplify(False, True))
@@ -161,8 +162,8 @@ Public Class TrigVerifierNew
                     Case "simplifyTrueFalseFalseFalseFalse" : simps.merge(regularSimplify(True, False, False, False, False))
                     Case "simplifyFalseTrueFalseFalseFalse" : simps.merge(regularSimplify(False, True, False, False, False))
 
-                    Case "simplifyFalseFalseFalseFalseTrue" : simps.merge(regularSimplify(False, True, False, False, False))
-                    Case "simplifyFalseFalseFalseFalseFalse" : simps.merge(regularSimplify(False, True, False, False, False))
+                    Case "simplifyFalseFalseFalseFalseTrue" : simps.merge(regularSimplify(False, False, False, False, True))
+                    Case "simplifyFalseFalseFalseFalseFalse" : simps.merge(regularSimplify(False, False, False, False, False))
                     ' Labels not listed here run no strategy, so each case string must match the
                     ' classifier's label name exactly.
                     Case Else : tryer = 1
@@ -183,11 +184,11 @@ Public Class TrigVerifierNew
                     ' Counts strategies that have produced no step so far. After the third miss,
                     ' labels are drawn at random from pr.labels instead of following the ranking.
                     times += 1
-                    If times > 2 Then
-                        sumDiffFinished = True
-                    ElseIf times > 4 Then
+                    If times > 4 Then
                         sumDiffFinished = False
                         Exit For
+                    ElseIf times > 2 Then
+                        sumDiffFinished = True
                     End If
                 End If
 
@@ -200,7 +201,7 @@ Public Class TrigVerifierNew
                 gg.Add(0)
             End If
 
-        Loop Until checkIfDone(simps.last) Or lastCTrigTxt = ret.last Or itters > 10
+        Loop Until checkIfDone(simps.last) Or lastCTrigTxt = cTrigTxt.str Or itters > 10
 
         ' Steps are returned only when the last step matches the right side. Otherwise the caller
         ' gets an empty StepHolder.
@@ -283,6 +284,7 @@ Public Class TrigVerifierNew
         Dim simp As New StepHolder
         Dim sr As New StepReplacer(False, True)
 
+        replacedWith = sr.replaceOutExpr(interTrigTxt)
         simp.merge(New PolyOper(replacedWith, probInfo, False, False, False, False, False, False, dontFactor, False, False, False, False, nosincos).simplify)
         Dim var As String
         For Each var In sr.getUsed()
@@ -369,7 +371,9 @@ Public Class TrigVerifierNew
                     ret.merge(cRet)
 
                     ' The numerator result is re-parsed so the denominator pass starts from it.
-                    cTryp = New TrigExprStr(ret.last)
+                    If ret.last <> "" Then
+                        cTryp = New TrigExprStr(ret.last)
+                    End If
                     ret.startPoly = cTryp.numerator.str & "/("
                     ret.endPoly = ")"
                     cPoly = ""
@@ -474,6 +478,7 @@ Public Class TrigVerifierNew
         Dim sDp As New StepHolder
         If ins = "" Then
             interTrigTxt = New TrigPolyStr(cTrigTxt.str)
+        Else
             interTrigTxt = New TrigPolyStr(ins)
         End If
 
@@ -518,7 +523,9 @@ Public Class TrigVerifierNew
         ' Applies only to a left side that is a single fractional term.
         If cTrigTxt.numberOfTerms = 1 And cTrigTxt.hasFraction Then
             ret.merge(New TrigExprOper(cTrigTxt.str, probInfo).rationalizeNumerator())
-            interTrigTxt = New TrigPolyStr(ret.last)
+            If ret.last <> "" Then
+                interTrigTxt = New TrigPolyStr(ret.last)
+            End If
         End If
         Return ret
     End Function
@@ -528,7 +535,9 @@ Public Class TrigVerifierNew
         Dim ret As New StepHolder
         If cTrigTxt.numberOfTerms = 1 And cTrigTxt.hasFraction Then
             ret.merge(New TrigExprOper(cTrigTxt.str, probInfo).rationalizeDenominator())
-            interTrigTxt = New TrigPolyStr(ret.last)
+            If ret.last <> "" Then
+                interTrigTxt = New TrigPolyStr(ret.last)
+            End If
         End If
         Return ret
     End Function
@@ -587,14 +596,18 @@ Public Class TrigVerifierNew
             For Each var In cSR.getUsed
                 ret.replaceVarWithValue(var, cSR.getValue(var))
             Next
-            interTrigTxt = New TrigPolyStr(ret.last)
+            If ret.last <> "" Then
+                interTrigTxt = New TrigPolyStr(ret.last)
+            End If
         Else
             If interTrigTxt.numberOfTerms = 1 Then
                 ret.merge(New TrigExprOper(nPolyStr, probInfo).factorAndReduce)
                 For Each var In cSR.getUsed
                     ret.replaceVarWithValue(var, cSR.getValue(var))
                 Next
-                interTrigTxt = New TrigPolyStr(ret.last)
+                If ret.last <> "" Then
+                    interTrigTxt = New TrigPolyStr(ret.last)
+                End If
             End If
         End If
 
@@ -642,6 +655,7 @@ Public Class TrigVerifierNew
 
                     Dim key As String
                     For Each key In cSR.getUsed()
+                        simp = New StepHolder
                         Dim newPolyNum, newPolyDenom, middle As String
                         Dim cExpr As ExprStr
                         newPolyNum = ""
