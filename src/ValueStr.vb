@@ -107,7 +107,7 @@ Public Class ValueStr
     Public ReadOnly Property isOne() As Boolean
         Get
             ' An empty string and a bare "+" both count as one.
-            If str = "+" Or str = "+1" Or str = "1" Or str = "" Or numOnly() = "1" Then Return True
+            If str = "+" Or str = "+1" Or str = "1" Or str = "" Or (numOnly() = "1" And InStr(str, "/") = 0) Then Return True
             Return False
         End Get
     End Property
