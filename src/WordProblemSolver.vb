@@ -267,6 +267,7 @@ Public Class WordInfo
         ret.text = _text
         ret.isWord = isWord
         ret.isProblem = isProblem
+        ret.isVar = isVar
         ret.isMisspelled = isMisspelled
         ret.ignoreCommon = ignoreCommon
         ret.isPunctuation = isPunctuation
@@ -459,7 +460,7 @@ Public Class ProblemBreakdown
                 wrd = cleanPunctuation(wrd)
                 Dim trigCheck As String
                 trigCheck = ";sin;cos;tan;cot;sec;csc;log;ln;"
-                Dim isProb As Boolean = isProblem(wrd)
+                Dim isProb As Boolean = isProblem(wrd) And wrd <> "<n>"
                 Dim isProbETC As Boolean = False
                 ' A one-character token counts as math only when it is the first token or
                 ' follows a math run. The trig check compares the original-case text, so only
@@ -479,6 +480,11 @@ Public Class ProblemBreakdown
                         tmp.text = tmp.text + "(" + wi.text + ")"
                         wi.isProblem = True
                         wordIsProblem = False
+                        Do While retArr.Count - 1 > prevProblemIndex
+                            Dim tmpSp As WordInfo = retArr(retArr.Count - 1)
+                            If tmpSp.text <> " " Then Exit Do
+                            retArr.RemoveAt(retArr.Count - 1)
+                        Loop
                         retArr(prevProblemIndex) = tmp
                     ElseIf isProblemETC And i <> 0 Then
                         Dim tmp1 As WordInfo = retArr(prevProblemIndex)
@@ -491,13 +497,13 @@ Public Class ProblemBreakdown
                         retArr(prevProblemIndex) = tmp1
                     Else
                         retArr.Add(wi)
+                        prevProblemIndex = retArr.Count - 1
                     End If
                     isProblemETC = True
-                    prevProblemIndex = retArr.Count - 1
                     ' wi is the same object stored in retArr when it was added, so the trim
                     ' applies to that entry; merged text keeps its period.
                     wi.text = wi.text.TrimEnd(".")
-                ElseIf wrd = " " Or wrd = "." Or wrd = vbCrLf Or wrd = "<N>" Or wrd = "?" Or wrd = ":" Then
+                ElseIf wrd = " " Or wrd = "." Or wrd = vbCrLf Or wrd = "<n>" Or wrd = "?" Or wrd = ":" Then
                     wi.isPunctuation = True
                     retArr.Add(wi)
                     ' Spaces do not end a math run; any other punctuation does.
@@ -619,7 +625,7 @@ Public Class ProblemBreakdown
     Private Function checkSimpleWords(ByVal word As String) As Boolean
         Dim checkStr As String = ",write,by,all,solutions,number,using,the,teh,find,of,real,test,for,to,if,and,polynomial,from,given,is,was,were,when,what,"
         Dim retStr As String
-        If Regex.IsMatch(checkStr, "," + word + ",") Then
+        If Regex.IsMatch(checkStr, "," + Regex.Escape(word) + ",") Then
             retStr = True
         Else
             retStr = False
