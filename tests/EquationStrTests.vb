@@ -20,7 +20,8 @@ Public Class EquationStrTests
     <InlineData("|x-2|=5", "equation,xyequation,linear")>
     <InlineData("<R>x+1<r>=3", "equation,xyequation,linear")>
     <InlineData("<F>1/x<f>+<F>1/(x+1)<f>=1", "equation,xyequation,linear")>
-    <InlineData("x+y=5<N>x-y=1<n>", ",systems,systems_graph,systems_variation,,systems,systems_graph")>
+    <InlineData("x+y=5<N>x-y=1<n>", ",systems,systems_graph,systems_variation")>
+    <InlineData("p+q=5<N>p-q=1<n>", ",systems,systems_graph,systems_variation")>
     <InlineData("x<E>2<e>-5x+6=0", "equation,xyequation,quadratic")>
     <InlineData("2x-3>5", "inequality")>
     <InlineData("-2<x<=5", "multi_ineq")>

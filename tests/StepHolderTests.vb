@@ -47,6 +47,30 @@ Public Class StepHolderTests
     End Sub
 
     <Fact>
+    Public Sub MergeGivesEachAddedStepItsTutorial()
+        Dim inner As New StepHolder(Nothing)
+        inner.add("+x=2", "Same as the last.", 2)
+        inner.add("+x=3", "Next.", 2)
+        inner.setTutorialLastStep(2, "Solving_Equations.htm")
+        Dim outer As New StepHolder(Nothing)
+        outer.add("+x=2", "Start.", 2)
+        outer.merge(inner)
+        Assert.Equal(2, outer.stepCount)
+        Assert.Equal("Solving_Equations.htm", outer.tutorial(1, 2))
+    End Sub
+
+    <Fact>
+    Public Sub MergeWithoutGraphInputKeepsTheGraph()
+        Dim outer As New StepHolder(Nothing)
+        outer.add("+y=2x+1", "Start.", 1)
+        outer.graphInput = "y=2x+1"
+        Dim inner As New StepHolder(Nothing)
+        inner.add("+y=2x+1+0", "Next.", 1)
+        outer.merge(inner, True)
+        Assert.Equal("y=2x+1", outer.graphInput)
+    End Sub
+
+    <Fact>
     Public Sub FactoringMergeCarriesWhatLeavesTheRadical()
         Dim inner As New FactoringStepHolder()
         inner.add("+36*2", "Find all the perfect root terms within the radical.", 3)
