@@ -18,8 +18,10 @@ Public Class EngineAbsRationalTests
     <InlineData("107", "2=3+|c+3|", "No Solution")>
     <InlineData("107", "2a=4|2a+3|", "No Solution")>
     <InlineData("107", "2=|x+3|+2", "x=-3")>
+    <InlineData("107", "|2x-1|=((x+|3|))", "x=4,-<F>2/3<f>")>
     <InlineData("205", "<R>32<r>", "4<R>2<r>")>
     <InlineData("205", "(1+<R>2<r>)<E>2<e>", "2<R>2<r>+3")>
+    <InlineData("205", "<R><I>3<i>-0.008<r>", "-0.2")>
     <InlineData("206", "<F>(1+<R>2<r>)/(1-<R>2<r>)<f>", "-2<R>2<r>-3")>
     <InlineData("110", "<R>x+3<r>=5", "x=22")>
     <InlineData("206", "<F>3/<R>2<r><f>", "<F>3<R>2<r>/2<f>")>
@@ -34,6 +36,7 @@ Public Class EngineAbsRationalTests
     <InlineData("201", "<F>(x+1)/(x<E>2<e>-4)<f>", "x$2,x$-2<N>(-<Z>I<z>,-2) U (-2,2) U (2,<Z>I<z>)<n>")>
     <InlineData("201", "<F>1/<R>x-1<r><f>", "x$1,x>=1<N>(1,<Z>I<z>)<n>")>
     <InlineData("201", "<R>x-2<r>+<R>5-x<r>", "x>=2 and x<=5<N>[2,5]<n>")>
+    <InlineData("201", "<R>x<E>2<e>-4<r>+<R>x<E>2<e>-9<r>", "x<=-2 or x>=2,x<=-3 or x>=3")>
     Public Sub EachTopicGivesItsAnswer(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
