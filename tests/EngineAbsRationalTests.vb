@@ -19,6 +19,7 @@ Public Class EngineAbsRationalTests
     <InlineData("107", "2a=4|2a+3|", "No Solution")>
     <InlineData("107", "2=|x+3|+2", "x=-3")>
     <InlineData("107", "|2x-1|=((x+|3|))", "x=4,-<F>2/3<f>")>
+    <InlineData("107", "|2x-1|=|x-0.5|", "x=0.5")>
     <InlineData("205", "<R>32<r>", "4<R>2<r>")>
     <InlineData("205", "(1+<R>2<r>)<E>2<e>", "2<R>2<r>+3")>
     <InlineData("205", "<R><I>3<i>-0.008<r>", "-0.2")>

@@ -33,6 +33,7 @@ Public Class SolveTests
     ''' </summary>
     <Theory>
     <InlineData("202", "3x<E>2<e>-2x+1<N>x=2<n>", "9")>
+    <InlineData("202", "x+1<N>x=x+1<n>", "No Solution")>
     <InlineData("23", "<F>(x<E>2<e>+5x+6)/(x+2)<f>", "x+3")>
     <InlineData("213", "x<E>2<e>+5x+6", "(x+3)(x+2)")>
     <InlineData("205", "<R>12x<E>3<e><r>", "2x<R>3x<r>")>
@@ -53,6 +54,12 @@ Public Class SolveTests
         For detail As Integer = 1 To 3
             prob.detail = detail
             Assert.Equal(answer, prob.results.answer)
+            ' No step is shown twice.
+            For i As Integer = 1 To prob.results.stepCount
+                For j As Integer = 0 To i - 1
+                    Assert.NotEqual(prob.results.stepText(j), prob.results.stepText(i))
+                Next
+            Next
         Next
     End Sub
 
