@@ -1231,7 +1231,7 @@ Public Class TrigVerifier
 
         If cTrigTxt.numberOfTerms = 1 And cTrigTxt.hasFraction Then
             retStep.merge(New TrigExprOper(cTrigTxt.str, probInfo, False, False, False, False).rationalizeNumerator())
-            interTrigTxt = New TrigPolyStr(retStep.last)
+            If retStep.last <> "" Then interTrigTxt = New TrigPolyStr(retStep.last)
             retStep.merge(New TrigExprOper(interTrigTxt.str, probInfo, False, False, False, False).checkForPhythag())
             If Not checkIfDone(retStep.last) Then
                 retStep.merge(divideEach(retStep.last))
@@ -1242,7 +1242,7 @@ Public Class TrigVerifier
                     ' from the unmodified left side.
                     retStep = New StepHolder(Nothing)
                     retStep.merge(New TrigExprOper(cTrigTxt.str, probInfo, False, False, False, False).rationalizeDenominator())
-                    interTrigTxt = New TrigPolyStr(retStep.last)
+                    If retStep.last <> "" Then interTrigTxt = New TrigPolyStr(retStep.last)
                     retStep.merge(New TrigExprOper(interTrigTxt.str, probInfo, False, False, False, False).checkForPhythag())
                     interTrigTxt = New TrigPolyStr(retStep.last)
                     If Not checkIfDone(retStep.last) Then
@@ -1357,7 +1357,7 @@ Public Class TrigVerifier
             For Each vari In replacer.used
                 retStep.replaceVarWithValue(vari, replacer(vari), "")
             Next
-            interTrigTxt = New TrigPolyStr(retStep.last)
+            If retStep.last <> "" Then interTrigTxt = New TrigPolyStr(retStep.last)
         ElseIf (interTrigTxt.numberOfTerms = 1) Then
 
             ' A complex form is factored and reduced only when it is a single term. A complex form
@@ -1373,7 +1373,7 @@ Public Class TrigVerifier
             If retStep.last <> "" Then
                 retStep.labels.Add(interTrigTxt.str & ",factorAndReduce")
             End If
-            interTrigTxt = New TrigPolyStr(retStep.last)
+            If retStep.last <> "" Then interTrigTxt = New TrigPolyStr(retStep.last)
 
         End If
 
