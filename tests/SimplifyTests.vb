@@ -32,7 +32,8 @@ Public Class SimplifyTests
     ''' together and then each is written as a power; a one-term divisor divides each term; a
     ''' lone bracket is removed and a power of a product keeps its variable; the factors of an LCD
     ''' come in the order of the denominators. A fourth power is expanded by the binomial theorem,
-    ''' whose coefficients come from factorials.
+    ''' whose coefficients come from factorials. Equal multiples of squared sec and tan (or csc and
+    ''' cot) of opposite signs leave their common coefficient.
     ''' </summary>
     <Theory>
     <InlineData("211", "<F>(2-2x<E>2<e>-x)/(x-5)<f>", "-2x-11-<F>53/x-5<f>")>
@@ -47,6 +48,8 @@ Public Class SimplifyTests
     <InlineData("251", "(2x)<E><F>1/2<f><e>", "x<E><F>1/2<f><e><R>2<r>")>
     <InlineData("212", "<F>11/(y-12)<f>,<F>y/(y+9)<f>,<F>13/(y-14)<f>", "(y-12)(y+9)(y-14)")>
     <InlineData("2", "(x+1)<E>4<e>", "x<E>4<e>+4x<E>3<e>+6x<E>2<e>+4x+1")>
+    <InlineData("2", "3sec<E>2<e>(x)-3tan<E>2<e>(x)", "3")>
+    <InlineData("2", "3csc<E>2<e>(x)-3cot<E>2<e>(x)", "3")>
     Public Sub MendedFaults(ByVal id As String, ByVal typed As String, ByVal answer As String)
         Dim prob As Problem = SolveTests.Solve(id, typed)
         Assert.True(prob.success)
