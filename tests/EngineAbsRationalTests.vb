@@ -27,6 +27,7 @@ Public Class EngineAbsRationalTests
     <InlineData("110", "<R>x+3<r>=5", "x=22")>
     <InlineData("206", "<F>3/<R>2<r><f>", "<F>3<R>2<r>/2<f>")>
     <InlineData("206", "<F><R>2<r>/(<R>2<r>+1)<f>", "-<R>2<r>+2")>
+    <InlineData("206", "<F>1/((1+<R>2<r>)(1+<R>3<r>))<f>", "<F><R>6<r>-<R>2<r>-<R>3<r>+1/2<f>")>
     <InlineData("207", "<F>(4b-6)/(2b)<f>", "<F>2b-3/b<f>")>
     <InlineData("207", "<F>(x+1)<R>x-1<r>/((x+1)(x-1))<f>", "<F><R>x-1<r>/x-1<f>")>
     <InlineData("221", "<F>2/(x-2)<f>+<F>4/(x+1)<f>", "<F>6(x-1)/(x-2)(x+1)<f>")>
