@@ -57,6 +57,17 @@ Public Class SimplifyTests
     End Sub
 
     ''' <summary>
+    ''' Like terms whose second coefficient is positive are added, as the sum shows, even when the
+    ''' first is negative.
+    ''' </summary>
+    <Fact>
+    Public Sub LikeTermsWithAPositiveSecondTermAreAdded()
+        Dim prob As Problem = SolveTests.Solve("203", "-3x+5x")
+        Assert.Equal("2x", prob.results.answer)
+        Assert.Contains("are like terms, add ", prob.results.explText(1))
+    End Sub
+
+    ''' <summary>
     ''' The simplification under every chapter: a numerator factored to a negative gets no lone
     ''' "+" in front, a result of several terms is not read as one expression, a number brought to
     ''' a plain LCD keeps its sign, and the rational roots test reads a leading coefficient of 1.
