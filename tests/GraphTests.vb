@@ -113,12 +113,13 @@ Public Class GraphTests
     End Sub
 
     ' The value of a function over the window: sin and cos through their stored calls, log base 10
-    ' through the change of base.
+    ' through the change of base, a line with a constant on the y side less that constant.
     <Theory>
     <InlineData("y=sin(x)", 1, 0.8415)>
     <InlineData("y=2cos(x)+1", 0, 3)>
     <InlineData("y=log(x)", 100, 2)>
     <InlineData("y=log(x)+1", 1000, 4)>
+    <InlineData("y+3=x", 5, 2)>
     Public Sub FunctionsHaveTheirValues(ByVal equation As String, ByVal x As Double, ByVal y As Double)
         Dim graph As New GraphEvaluate(equation, -10, 10)
         Assert.True(graph.checkValid)
