@@ -85,33 +85,14 @@ Partial Public Class ComplexExprOper
 
         ' A non-complex result is finished here. The second reduce and the polynomial
         ' multiplication are skipped.
-        If Not cExprTxt.isComplex Then
-            For Each var As String In replace.used
-                hold.replaceVarWithValue(var, replace(var), "")
-            Next
-            If hold.last <> "" Then
-                cExprTxt = New ComplexExprStr(hold.last)
-            Else : cExprTxt = New ComplexExprStr(newvar)
-            End If
-            Return hold
-        End If
+        If Not cExprTxt.isComplex Then Return restoreReplaced(hold, replace, newvar)
 
         If Not _noReduce Then
             hold.merge(reduce())
             hold.merge(complexReduce())
         End If
 
-        If hold.problemComplete Then
-            For Each var As String In replace.used
-                hold.replaceVarWithValue(var, replace(var), "")
-            Next
-
-            If hold.last <> "" Then
-                cExprTxt = New ComplexExprStr(hold.last)
-            Else : cExprTxt = New ComplexExprStr(newvar)
-            End If
-            Return hold
-        End If
+        If hold.problemComplete Then Return restoreReplaced(hold, replace, newvar)
 
         If Not _noMultiply Then
         If Not cExprTxt.isFraction Then
@@ -130,14 +111,7 @@ Partial Public Class ComplexExprOper
 
         ' Placeholders must be put back before checkZeroFactor and cleanAnyRootPowers see the
         ' expression again.
-        For Each var As String In replace.used
-            hold.replaceVarWithValue(var, replace(var), "")
-        Next
-
-        If hold.last <> "" Then
-            cExprTxt = New ComplexExprStr(hold.last)
-        Else : cExprTxt = New ComplexExprStr(newvar)
-        End If
+        restoreReplaced(hold, replace, newvar)
 
         hold.merge(checkZeroFactor())
 
