@@ -31,25 +31,11 @@ Partial Public Class ImageDecode
             Dim min_y = y
             Dim max_y = y
             Dim lst As New ArrayList
-            For i = x - 1 To x + 1
-                For j = y - 1 To y + 1
-                    If Not (i = x And j = y) And i >= 0 And j >= 0 And i < w And j < h Then
-                        'queue surrounding pts
-                        If used(i, j) = False Then
-                            If img(i, j) < threshHold Then
-                                Dim c As New xy
-                                c.x = i
-                                c.y = j
-                                ' Marking before queuing stops neighbors from reaching the same
-                                ' pixel again.
-                                used(i, j) = True
-                                lst.Add(c)
-                            End If
-                        End If
-                    End If
-                Next
-            Next
-            Dim al As New ArrayList
+            Dim start As New xy
+            start.x = x
+            start.y = y
+            used(x, y) = True
+            lst.Add(start)
             Dim k As Integer = 0
             While k < lst.Count
                 Dim z As xy = CType(lst(k), xy)
@@ -61,11 +47,14 @@ Partial Public Class ImageDecode
                 For i = z.x - 1 To z.x + 1
                     For j = z.y - 1 To z.y + 1
                         If i >= 0 And j >= 0 And i < w And j < h Then
+                            'queue surrounding pts
                             If used(i, j) = False Then
                                 If img(i, j) < threshHold Then
                                     Dim c As New xy
                                     c.x = i
                                     c.y = j
+                                    ' Marking before queuing stops neighbors from reaching the same
+                                    ' pixel again.
                                     used(i, j) = True
                                     lst.Add(c)
                                 End If
@@ -74,13 +63,6 @@ Partial Public Class ImageDecode
                     Next
                 Next
             End While
-            For Each c As Coordinates In al
-                'Change bounds based on surrounding points
-                If c.x1 < min_x Then min_x = c.x1
-                If c.x2 > max_x Then max_x = c.x2
-                If c.y1 < min_y Then min_y = c.y1
-                If c.y2 > max_y Then max_y = c.y2
-            Next
             ret = New Coordinates
             ret.x1 = min_x
             ret.x2 = max_x
