@@ -103,7 +103,7 @@ Public Class MultipleFunctionOper
         Return ""
     End Function
 
-    Private Shared Function matching(ByVal txt As String, ByVal open As Integer) As Integer
+    Friend Shared Function matching(ByVal txt As String, ByVal open As Integer) As Integer
         Dim depth As Integer = 0
         For i As Integer = open To txt.Length - 1
             If txt.Chars(i) = "("c Then depth += 1

@@ -381,7 +381,7 @@ Microsoft.VisualBasic.ChrW(3)
                         expStr = expStr & curChar
                     Loop Until (endTagFound = True And oCnt = 0) Or pos > prob.Length - 1
                     '"pos" should equal the position of the last character in the exponent
-                    While isWrappedInParens(expStr)
+                    While expStr.StartsWith("(") AndAlso MultipleFunctionOper.matching(expStr, 0) = expStr.Length - 1
                         expStr = expStr.Substring(1, expStr.Length - 2)
                     End While
 
@@ -403,16 +403,6 @@ Microsoft.VisualBasic.ChrW(3)
 
         Next
         Return temp
-    End Function
-    Private Function isWrappedInParens(ByVal s As String) As Boolean
-        If s Is Nothing OrElse s.Length < 2 OrElse s.Chars(0) <> "("c OrElse s.Chars(s.Length - 1) <> ")"c Then Return False
-        Dim depth As Integer = 0
-        For i As Integer = 0 To s.Length - 1
-            If s.Chars(i) = "("c Then depth += 1
-            If s.Chars(i) = ")"c Then depth -= 1
-            If depth = 0 And i < s.Length - 1 Then Return False
-        Next
-        Return depth = 0
     End Function
     ''' <summary>
     ''' Expects roots already written as "~". Each "~" toggles open or closed at the current paren
