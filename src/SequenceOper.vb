@@ -294,14 +294,14 @@ Public Class SequenceOper
         ' startPoly labels the merged mean and median steps. It is cleared before the verdict so
         ' the verdict has no prefix.
         cont.startPoly = "<Z>mu<z>="
-        cont.merge(mean())
-        Dim meanStr As String = cont.last
+        Dim meanSteps As StepHolder = mean()
+        cont.merge(meanSteps)
         cont.startPoly = "Median="
-        cont.merge(median(False))
-        Dim medianStr As String = cont.last
+        Dim medianSteps As StepHolder = median(False)
+        cont.merge(medianSteps)
         cont.startPoly = ""
-        Dim meanVal As Double = CDbl(New algebra2Solved06.ExprStr(mean().last).makeDecimalAndSimplify(False))
-        Dim medianVal As Double = CDbl(New algebra2Solved06.ExprStr(median(False).last).makeDecimalAndSimplify(False))
+        Dim meanVal As Double = CDbl(New algebra2Solved06.ExprStr(meanSteps.last).makeDecimalAndSimplify(False))
+        Dim medianVal As Double = CDbl(New algebra2Solved06.ExprStr(medianSteps.last).makeDecimalAndSimplify(False))
         If meanVal > medianVal Then
             cont.add("Positively Skewed", "Since the mean is greater than the median, the data set is positively skewed.")
         ElseIf medianVal > meanVal Then
