@@ -219,10 +219,6 @@ Public Class TriOper
                             If ang4 <> "" Then
 
                                 dPair = Me.createDoublePair(ang1, ang2, ang3, ang4)
-                                dPair.id1_1 = ang1
-                                dPair.id1_2 = ang2
-                                dPair.id2_1 = ang3
-                                dPair.id2_2 = ang4
                                 dpList.Add(dPair)
 
                             End If
