@@ -1,4 +1,3 @@
-Imports System.Linq
 Imports System.Text.RegularExpressions
 
 ''' <summary>
