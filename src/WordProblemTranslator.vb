@@ -47,12 +47,13 @@ Public Class WordProblemTranslator
         category = probCategory
         checkProblem = checkProblems
         If gTranslations.Count = 0 Then
-            Dim tReader As IO.StreamReader = IO.File.OpenText("..\..\Solved! 2006\translations.txt")
-            Dim tempL As String
-            While tReader.Peek >= 0
-                tempL = tReader.ReadLine()
-                gTranslations.Add(tempL)
-            End While
+            Using tReader As IO.StreamReader = IO.File.OpenText("..\..\Solved! 2006\translations.txt")
+                Dim tempL As String
+                While tReader.Peek >= 0
+                    tempL = tReader.ReadLine()
+                    gTranslations.Add(tempL)
+                End While
+            End Using
         End If
         For Each translation As String In gTranslations
             If translation.StartsWith(category) Or translation.StartsWith("numbers") Or translation.StartsWith("reduce") Or translation.StartsWith("replace") Or (checkProblem And translation.StartsWith("problems")) Then
@@ -138,7 +139,7 @@ Public Class WordProblemTranslator
                         ' duplicateVars instead of becoming a second variable.
                         If akey.ToLower = var.ToLower And akey <> var Then
                             pnoun = True
-                            duplicateVars.Add(var, akey)
+                            duplicateVars(var) = akey
                             Exit For
                         End If
                     Next
@@ -280,7 +281,7 @@ Public Class WordProblemTranslator
             Dim p1, p2, p3 As String
             Dim newVar As String
             Dim num, index1, index2, index3 As Integer
-            Dim oldList, newList As ArrayList
+            Dim oldList, newList, firstList As ArrayList
             Dim retString As String
             For Each p3 In startOut.Split(" ")
                 If p2 & " " & p3 = expr Or p1 & " " & p2 & " " & p3 = expr Or p3 = expr Then  'this is the one
@@ -311,6 +312,18 @@ Public Class WordProblemTranslator
                         newList.RemoveAt(index2)
                         oldList.RemoveAt(index1 - 1)
                         varCount(p2) -= 1
+                        If p1 & " " & p2 & " " & p3 = expr Then
+                            firstList = replacedVars(p1)
+                            If res = "NAME" Or res = "PNAME" Then
+                                newVar = firstList(varCount(p1) - 1) & " " & newVar
+                            Else
+                                newVar = firstList(varCount(p1) - 1) & newVar
+                            End If
+                            firstList.RemoveAt(varCount(p1) - 1)
+                            varCount(p1) -= 1
+                            If p1 = res Then index3 = index3 - 1
+                            retString = retString.Substring(0, retString.Length - p1.Length - 1)
+                        End If
                     Else
                         newVar = newList(index2)
                         newList.RemoveAt(index2)
@@ -394,7 +407,7 @@ Public Class WordProblemTranslator
         If expr.IndexOf(exprVar) >= 0 Then
             getValueorVar = rx.getValue(str, replacexy(expr.Replace(exprVar, "([0-9\/]+)"), True), True)
             If getValueorVar = "" Then
-                getValueorVar = rx.getValue(str, replacexy(expr.Replace(exprVar, "(\{[A-Z]\})"), False), True)
+                getValueorVar = rx.getValue(str, replacexy(expr.Replace(exprVar, "(\{[A-Z]\})"), True), True)
             End If
         End If
     End Function
@@ -689,10 +702,11 @@ Public Class WordProblemTranslator
 
 
     ''' <summary>
-    ''' Collapses each @...&amp; span into one placeholder {A}, {B}, ... so later rule passes treat
-    ''' an already translated phrase as a single value. tVars keeps the full span for
-    ''' replaceTmpVars. Every "@" needs a later "&amp;", or reading past the end throws. An empty
-    ''' "@&amp;" span is dropped from the output.
+    ''' Collapses each @...&amp; span into one placeholder {A}, {B}, ..., after any letters createVars
+    ''' gave, so later rule passes treat an already translated phrase as a single value. Identical
+    ''' spans share one placeholder. tVars keeps the full span for replaceTmpVars. Every "@" needs a
+    ''' later "&amp;", or reading past the end throws. An empty "@&amp;" span is dropped from the
+    ''' output.
     ''' </summary>
     Public Function createTmpVars(ByVal str As String) As String
         Dim tempVar As String
@@ -707,11 +721,11 @@ Public Class WordProblemTranslator
                     realChar = str.Chars(i)
                 Loop Until realChar = "&"
                 ' The letter follows the number of spans stored so far on this instance, starting
-                ' at A.
-                Dim letter As String = Chr(65 + tVars.Count)
+                ' after any letters createVars gave past {Z}.
+                Dim letter As String = Chr(65 + tVars.Count + Math.Max(0, vars.Count - 3))
                 If tempVar <> "@" Then
-                    tVars.Add(tempVar & realChar, "{" & letter & "}")
-                    createTmpVars = createTmpVars & "{" & letter & "}"
+                    If Not tVars.ContainsKey(tempVar & realChar) Then tVars.Add(tempVar & realChar, "{" & letter & "}")
+                    createTmpVars = createTmpVars & tVars(tempVar & realChar)
                 End If
             Else
                 createTmpVars = createTmpVars & realChar
@@ -885,10 +899,10 @@ Public Class WordProblemTranslator
                         numE += 1
                     Loop Until numE > 7
                 Loop Until sEx.IndexOf("EX") < 0
-                If sent.IndexOf("=") > 0 Then
-                    algs.Add(sent)
-                ElseIf sent.IndexOf("result=") >= 0 Then
+                If sent.IndexOf("result=") >= 0 Then
                     result = sent
+                ElseIf sent.IndexOf("=") > 0 Then
+                    algs.Add(sent)
                 End If
             Next
             solveList = nameList
@@ -1025,6 +1039,7 @@ Public Class WordProblemTranslator
                     For Each eq As String In mergedArray
 
                         For i As Integer = 1 To solveList.Count
+                            If holdIndex > solveList.Count Then Exit For
 
                             Dim oeq As String = eq
                             eq = eq.Replace("EX" & i, solveList(holdIndex - 1))
@@ -1361,6 +1376,7 @@ Public Class WordProblemTranslator
                     trc = token
                 ElseIf p2.IndexOf("=") >= 0 Then  ' check for something like y=5, f(x) = 3x+5, x=3...
                     ' A comma list of equations, like "x=1,y=2", is tagged part by part.
+                    trc = ""
                     For Each str As String In p2.Split(",")
                         trc = trc & transformProb(str) & " "
                     Next
@@ -1379,7 +1395,7 @@ Public Class WordProblemTranslator
                 trc = "PERCENT"
             ElseIf p2.IndexOf("$") >= 0 Then
                 trc = "MONEY"
-            ElseIf Text.RegularExpressions.Regex.IsMatch(p2, " sin|cos|tan|sec|csc|cot") Then
+            ElseIf Text.RegularExpressions.Regex.IsMatch(p2, "sin|cos|tan|sec|csc|cot") Then
                 If p2.IndexOf("=") > 0 Then
                     trc = "TRIGEQ"
                 ElseIf Text.RegularExpressions.Regex.IsMatch(p2, "[0-9\+\-\*\[\(\^\~]+") Then
@@ -1467,7 +1483,7 @@ Public Class WordProblemTranslator
                 End If
             End If
             If str.IndexOf("/") > 0 Then
-                out = Text.RegularExpressions.Regex.Replace(out, "([0-9]+) ([0-9+])/([0-9+])", "$1;$2/$3")
+                out = Text.RegularExpressions.Regex.Replace(out, "([0-9]+) ([0-9]+)/([0-9]+)", "$1;$2/$3")
             End If
             If out.IndexOf("percent") > 0 Then
                 out = Text.RegularExpressions.Regex.Replace(out, "([0-9]+) percent", "$1%")
