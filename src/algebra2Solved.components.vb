@@ -63,6 +63,13 @@ Public Class RBMf
                     End If
                 Next
             Next
+        Else
+            For i As Integer = 0 To ic - 1
+                vv.Add(0.0)
+            Next
+            For i As Integer = 0 To fc - 1
+                hh.Add(0.0)
+            Next
         End If
     End Sub
 
@@ -105,23 +112,24 @@ Public Class RBMf
 
     Public Function readWeights(ByVal file As String)
         Try
-            Dim sw As StreamReader = IO.File.OpenText(file)
-            Dim vc As Single
-            Dim vi, hi As Integer
+            Using sw As StreamReader = IO.File.OpenText(file)
+                Dim vc As Single
+                Dim vi, hi As Integer
 
-            For vi = 0 To Me.ic - 1
-                For hi = 0 To fc - 1
-                    vc = sw.ReadLine
-                    weights(vi, hi) = vc
+                For vi = 0 To Me.ic - 1
+                    For hi = 0 To fc - 1
+                        vc = sw.ReadLine
+                        weights(vi, hi) = vc
+                    Next
                 Next
-            Next
 
-            Dim hb As Single
-            For hi = 0 To fc - 1
-                hb = sw.ReadLine
-                biasesh(hi) = hb
-            Next
-            sw.Close()
+                Dim hb As Single
+                For hi = 0 To fc - 1
+                    hb = sw.ReadLine
+                    biasesh(hi) = hb
+                Next
+                sw.Close()
+            End Using
         Catch ex As Exception
             'do nothing
         End Try
@@ -141,8 +149,7 @@ Public Class RBMf
 
         Dim vi, hi As Integer
         For vi = 0 To Me.ic - 1
-            ' vv and hh are indexed here but are only filled by the constructor when noweight is
-            ' False.
+            ' vv and hh are indexed here and are filled by the constructor.
             vv(vi) = v1(vi) - res(vi)
             If v1(vi) <> res(vi) Then
                 ' Running sum of squared reconstruction errors over all samples trained so far.
@@ -153,7 +160,7 @@ Public Class RBMf
                 hv1(vi, hi) += h1(hi) * v1(vi)
                 hv2(vi, hi) += h2(hi) * res(vi)
                 If vi = 0 Then
-                    hh(hi) = h1(hi) - h2(hi)
+                    hh(hi) += h1(hi) - h2(hi)
                 End If
             Next
         Next
@@ -169,6 +176,7 @@ Public Class RBMf
         Dim vc As Single
         For hi = 0 To fc - 1
             biasesh(hi) += (alpha * hh(hi) / trainingCount)
+            hh(hi) = 0.0
             For vi = 0 To Me.ic - 1
                 vc = hv1(vi, hi) / trainingCount - hv2(vi, hi) / trainingCount
                 weights(vi, hi) += alpha * vc
@@ -201,11 +209,11 @@ Public Class RBMf
         End If
     End Function
 
-    Public Function invSigmoid(ByVal dec As Single) As Integer
+    Public Function invSigmoid(ByVal dec As Single) As Single
         Dim t As Single
-        If dec > 1 Then
+        If dec >= 1 Then
             t = 1
-        ElseIf dec < 0 Then
+        ElseIf dec <= 0 Then
             t = 0
         Else
             t = Math.Log(dec / (1 - dec))
