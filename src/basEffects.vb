@@ -741,14 +741,16 @@ Public Module basEffects
     Public Sub GlobalPrintGraphPaper(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal GetColor As Color, ByVal GridStep As Integer)
 
         Dim xText As Integer = e.PageBounds.Height
-        For y = GridStep To xText Step GridStep
-            e.Graphics.DrawLine(New Pen(GetColor), 0, y, e.PageBounds.Width, y)
-        Next
+        Using gridPen As New Pen(GetColor)
+            For y = GridStep To xText Step GridStep
+                e.Graphics.DrawLine(gridPen, 0, y, e.PageBounds.Width, y)
+            Next
 
-        xText = e.PageBounds.Width
-        For x = GridStep To xText Step GridStep
-            e.Graphics.DrawLine(New Pen(GetColor), x, 0, x, e.PageBounds.Height)
-        Next
+            xText = e.PageBounds.Width
+            For x = GridStep To xText Step GridStep
+                e.Graphics.DrawLine(gridPen, x, 0, x, e.PageBounds.Height)
+            Next
+        End Using
 
     End Sub
 
@@ -863,7 +865,8 @@ Public Module basEffects
 
 
         'add page number on bottom of page
-        fPrint.Font = New Font(GetFont.Name, GetFont.Size - 2)
+        Dim footerFont As New Font(GetFont.Name, GetFont.Size - 2)
+        fPrint.Font = footerFont
         fPrint.IsFormatted = False
         fPrint.X = (fPrint.ObjectDimensions.X / 2) - (e.Graphics.MeasureString("Page " & pageCount, fPrint.Font, 1000, StringFormat.GenericTypographic).Width * 0.5)
         fPrint.Y = fPrint.ObjectDimensions.Y - e.Graphics.MeasureString("Page " & pageCount, fPrint.Font, 1000, StringFormat.GenericTypographic).Height - (fPrint.ObjectDimensions.Y * 0.025)
@@ -874,6 +877,9 @@ Public Module basEffects
         fPrint.IsFormatted = True
         fPrint.X = 50
         fPrint.Y = 80
+        fPrint.Font = GetFont
+        footerFont.Dispose()
+        NewGraph.Dispose()
 
         ' A final entry of one space ends the job instead of producing a page holding only a blank
         ' line.
