@@ -178,8 +178,8 @@ Public Class CircleOper
             segment1.topLevel = Me.topDraw
 
             For Each circle2 In Me.topDraw.circles
-                ' Circles already congruent are skipped. This test sits outside the radius loop,
-                ' so several matching radius pairs of one circle2 each add a step.
+                ' Circles already congruent are skipped. The radius loop stops at the first
+                ' matching radius pair of one circle2, so only one step is added.
                 If Not Me.cCircleStr.checkCongruent(circle2.id) Then 'not congruent
                     If Not circle2.id = Me.cCircleStr.id Then 'not same circle
                         For Each radiusId2 In circle2.radii
@@ -195,6 +195,7 @@ Public Class CircleOper
                                 Me.topDraw.circle(Me.cCircleStr.id).setCongruent(circle2.id, CInt(stepId), Me.topDraw)
 
                                 Me.topDraw.circle(circle2.id).setCongruent(Me.cCircleStr.id, CInt(stepId), Me.topDraw)
+                                Exit For
 
                             End If
 
@@ -309,8 +310,8 @@ Public Class CircleOper
 
                     If radius1.checkPerp(chord1.id) Then
                         For Each chord2Id In cir2.chords
-                            ' Excludes the same chord. Within one circle each pair is still
-                            ' reached in both orders.
+                            ' Excludes the same chord. Within one circle each pair is reached
+                            ' in both orders; the second finds the chords already congruent.
                             If Not chord2Id = chord1Id Then
 
                                 chord2 = Me.topDraw.segment(chord2Id)
@@ -321,7 +322,7 @@ Public Class CircleOper
                                         radius2 = Me.topDraw.segment(radius2Id)
                                         If radius2.checkPerp(chord2.id) Then
 
-                                            If radius1.checkCongruent(radius2.id) Then
+                                            If radius1.checkCongruent(radius2.id) And Not chord1.checkCongruent(chord2.id) Then
 
                                                 justification = "In a circle or in congruent circles, if two chords are the same distance from the center, then they are congruent."
                                                 conclusion = String.Concat(chord1.name, "@", chord2.name)
@@ -388,7 +389,7 @@ Public Class CircleOper
                 ' Only segments that cCircleStr accepts as chords are tested against each of its
                 ' radii.
                 If Me.cCircleStr.checkIfChord(chord) Then
-                    If chord.checkPerp(radius.id) And Not chord.checkBis(chord.id) Then
+                    If chord.checkPerp(radius.id) And Not chord.checkBis(radius.id) Then
 
 
                         conclusion = String.Concat(radius.name, " bisects ", chord.name)
