@@ -50,11 +50,13 @@ Partial Public Class clsFprint
             End If
             ' Start 180 and sweep 180 draw the upper half of an ellipse one third of the text
             ' height tall.
-            If useArc = True Then
-                gr.DrawArc(New Pen(whichBrush, 1), tempX + gr.MeasureString(getString, Font).Height * 0.17F, Y + (gr.MeasureString(getString, Font).Height * rmdr * 2), X - (tempX + gr.MeasureString(getString, Font).Height * 0.17F), gr.MeasureString(getString, Font).Height / 3, 180, 180)
-            Else
-                gr.DrawLine(New Pen(whichBrush, 1), tempX + gr.MeasureString(getString, Font).Height * 0.17F, Y + (gr.MeasureString(getString, Font).Height * rmdr), X, Y + (gr.MeasureString(getString, Font).Height * rmdr))
-            End If
+            Using linePen As New Pen(whichBrush, 1)
+                If useArc = True Then
+                    gr.DrawArc(linePen, tempX + gr.MeasureString(getString, Font).Height * 0.17F, Y + (gr.MeasureString(getString, Font).Height * rmdr * 2), X - (tempX + gr.MeasureString(getString, Font).Height * 0.17F), gr.MeasureString(getString, Font).Height / 3, 180, 180)
+                Else
+                    gr.DrawLine(linePen, tempX + gr.MeasureString(getString, Font).Height * 0.17F, Y + (gr.MeasureString(getString, Font).Height * rmdr), X, Y + (gr.MeasureString(getString, Font).Height * rmdr))
+                End If
+            End Using
             gr.SmoothingMode = Drawing2D.SmoothingMode.None
         End If
     End Sub
@@ -147,10 +149,14 @@ Partial Public Class clsFprint
         If printIt = True Then
             If Font.Name = "GalmevexFont" Then
                 gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                gr.DrawLine(New Pen(whichBrush, 2), rootBottomX2, rootBottomY + gr.MeasureString("_", Font).Height * 0.72F, ansR, rootBottomY + gr.MeasureString("_", Font).Height * 0.72F)
+                Using barPen As New Pen(whichBrush, 2)
+                    gr.DrawLine(barPen, rootBottomX2, rootBottomY + gr.MeasureString("_", Font).Height * 0.72F, ansR, rootBottomY + gr.MeasureString("_", Font).Height * 0.72F)
+                End Using
             Else
                 gr.SmoothingMode = Drawing2D.SmoothingMode.None
-                gr.DrawLine(New Pen(whichBrush, 1), rootBottomX2, rootBottomY + gr.MeasureString("_", Font).Height * 0.85F, ansR, rootBottomY + gr.MeasureString("_", Font).Height * 0.85F)
+                Using barPen As New Pen(whichBrush, 1)
+                    gr.DrawLine(barPen, rootBottomX2, rootBottomY + gr.MeasureString("_", Font).Height * 0.85F, ansR, rootBottomY + gr.MeasureString("_", Font).Height * 0.85F)
+                End Using
             End If
 
             ' end of big root
@@ -170,6 +176,7 @@ Partial Public Class clsFprint
             ' Start 270 and sweep 180 draw the right half of a 6-pixel-wide ellipse, which gives
             ' the ")" of the bracket.
             gr.DrawArc(rootPen, rootBottomX2, betweenDots, 6, bottomY + (gr.MeasureString(getStringSplit(1), Font).Height * rootOffset) - betweenDots, 270, 180)
+            rootPen.Dispose()
             gr.SmoothingMode = Drawing2D.SmoothingMode.None
         End If
         If printIt = True Then
@@ -213,6 +220,7 @@ Partial Public Class clsFprint
             gr.DrawLine(arrowPen, X, Y + (gr.MeasureString("+", Font).Height / width3), X + gr.MeasureString("_", Font).Width, Y + (gr.MeasureString("+", Font).Height / width3))
             gr.DrawLine(arrowPen, X + gr.MeasureString("_", Font).Width, Y + (gr.MeasureString("+", Font).Height / width3), X + gr.MeasureString("_", Font).Width / 2, Y + (gr.MeasureString("+", Font).Height / width2))
             gr.DrawLine(arrowPen, X + gr.MeasureString("_", Font).Width, Y + (gr.MeasureString("+", Font).Height / width3), X + gr.MeasureString("_", Font).Width / 2, Y + (gr.MeasureString("+", Font).Height / width4))
+            arrowPen.Dispose()
         End If
         X = X + (gr.MeasureString("_", Font).Width * 1.1)
     End Sub
@@ -269,6 +277,7 @@ Partial Public Class clsFprint
         Y = y1
         X = x1
         X = X + (gr.MeasureString("*", Font).Width * 0.75)
+        fontBigger.Dispose()
     End Sub
 
     Private Sub fSubscript(ByVal getString As String, ByVal printIt As Boolean)
@@ -285,6 +294,7 @@ Partial Public Class clsFprint
         getString = getString.Replace("<F>", "").Replace("<f>", "")
         fControl(getString, printIt, False)
         Font = SaveFont
+        fontSmaller.Dispose()
         Y = Y1
     End Sub
 
@@ -309,6 +319,7 @@ Partial Public Class clsFprint
                         fControl("o", printIt, False)
                         Y = Y - (gr.MeasureString("o", Font).Height * 0.05)
                         X = X + (gr.MeasureString("o", Font).Width * 0.2)
+                        Font.Dispose()
                         Font = SaveFont
                     End If
                 Next
