@@ -261,6 +261,7 @@ Partial Public Class clsFprint
                             Else
                                 Dim f1 As Font
                                 f1 = New Font("Microsoft Sans Serif", Font.Size)
+                                Dim p1 As New Pen(whichBrush, 1)
                                 If getChar(ix) = "\" Then
                                     gr.DrawString("+", f1, whichBrush, X, Y)
                                     gr.DrawString("_", f1, whichBrush, X, Y - gr.MeasureString("+", f1).Height * 0.12)
@@ -270,12 +271,13 @@ Partial Public Class clsFprint
                                     ' At size exactly 8 the two bars are 1-pixel lines instead of
                                     ' scaled "I" glyphs.
                                     If f1.Size = 8 Then
-                                        gr.DrawLine(New Pen(whichBrush, 1), CSng(X + gr.MeasureString("~", f1).Width * 0.48), CSng(Y + gr.MeasureString("i", f1).Height * 0.38), CSng(X + gr.MeasureString("~", f1).Width * 0.48), CSng(Y + gr.MeasureString("i", f1).Height * 0.75))
-                                        gr.DrawLine(New Pen(whichBrush, 1), CSng(X + gr.MeasureString("~", f1).Width * 0.68), CSng(Y + gr.MeasureString("i", f1).Height * 0.42), CSng(X + gr.MeasureString("~", f1).Width * 0.68), CSng(Y + gr.MeasureString("i", f1).Height * 0.75))
+                                        gr.DrawLine(p1, CSng(X + gr.MeasureString("~", f1).Width * 0.48), CSng(Y + gr.MeasureString("i", f1).Height * 0.38), CSng(X + gr.MeasureString("~", f1).Width * 0.48), CSng(Y + gr.MeasureString("i", f1).Height * 0.75))
+                                        gr.DrawLine(p1, CSng(X + gr.MeasureString("~", f1).Width * 0.68), CSng(Y + gr.MeasureString("i", f1).Height * 0.42), CSng(X + gr.MeasureString("~", f1).Width * 0.68), CSng(Y + gr.MeasureString("i", f1).Height * 0.75))
                                     Else
                                         gr.DrawString("I", f2, whichBrush, X + gr.MeasureString("~", f1).Width * 0.18, Y + gr.MeasureString("i", f1).Height * 0.2)
                                         gr.DrawString("I", f2, whichBrush, X + gr.MeasureString("~", f1).Width * 0.38, Y + gr.MeasureString("i", f1).Height * 0.24)
                                     End If
+                                    f2.Dispose()
                                 ElseIf getChar(ix) = "$" Then  'strike out
                                     gr.DrawString("=", f1, whichBrush, X, Y)
                                     gr.DrawString("/", f1, whichBrush, X + gr.MeasureString("=", f1).Width * 0.15, Y)
@@ -287,14 +289,16 @@ Partial Public Class clsFprint
                                     gr.DrawString("=", f1, whichBrush, X, Y)
                                     gr.DrawString("~", f1, whichBrush, X, Y)
                                 ElseIf getChar(ix) = "}" Then
-                                    gr.DrawLine(New Pen(whichBrush, 1), CSng(X + gr.MeasureString("_", f1).Width * 0.2), CSng(Y + gr.MeasureString("_", f1).Width * 1.05), CSng(X + gr.MeasureString("_", f1).Width * 0.8), CSng(Y + gr.MeasureString("_", f1).Width * 1.05))
+                                    gr.DrawLine(p1, CSng(X + gr.MeasureString("_", f1).Width * 0.2), CSng(Y + gr.MeasureString("_", f1).Width * 1.05), CSng(X + gr.MeasureString("_", f1).Width * 0.8), CSng(Y + gr.MeasureString("_", f1).Width * 1.05))
                                     ' Only the slanted stroke is antialiased, and the mode is then
                                     ' set to None, not to what it was before.
                                     gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                                    gr.DrawLine(New Pen(whichBrush, 1), CSng(X + gr.MeasureString("_", f1).Width * 0.2), CSng(Y + gr.MeasureString("_", f1).Width * 1.05), CSng(X + gr.MeasureString("_", f1).Width * 0.8), CSng(Y + gr.MeasureString("_", f1).Width * 0.4))
+                                    gr.DrawLine(p1, CSng(X + gr.MeasureString("_", f1).Width * 0.2), CSng(Y + gr.MeasureString("_", f1).Width * 1.05), CSng(X + gr.MeasureString("_", f1).Width * 0.8), CSng(Y + gr.MeasureString("_", f1).Width * 0.4))
 
                                     gr.SmoothingMode = Drawing2D.SmoothingMode.None
                                 End If
+                                p1.Dispose()
+                                f1.Dispose()
                             End If
                             'end special math symbols
                             currentY = Y
