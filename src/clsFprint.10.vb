@@ -128,17 +128,15 @@ Partial Public Class clsFprint
                 If j < InsertQMarks.Length - 1 Then
                     If InsertQMarks.Chars(j + 1) = "."c Or Char.IsLetter(InsertQMarks.Chars(j + 1)) Or InsertQMarks.Chars(j + 1) = "`"c Then
 
-                        If j > 5 Then
-                            ' A ")" exactly six past "sin^(", as in "sin^(2)x", gets no "*". The j
-                            ' > 5 guard keeps j - 6 a valid start index.
-                            If j - InsertQMarks.IndexOf("sin^(", j - 6) = 6 Or _
+                        ' A ")" exactly six past "sin^(", as in "sin^(2)x", gets no "*". The j
+                        ' > 5 guard keeps j - 6 a valid start index.
+                        If j > 5 AndAlso (j - InsertQMarks.IndexOf("sin^(", j - 6) = 6 Or _
                                 j - InsertQMarks.IndexOf("cos^(", j - 6) = 6 Or _
-                                j - InsertQMarks.IndexOf("tan^(", j - 6) = 6 Then
-                            ElseIf Not isChemistry Then
-                                If InsertQMarks.Chars(j + 1) <> "U" And InsertQMarks.Chars(j + 1) <> "O" Then
-                                    ' ")x" becomes ")*x". In math mode U and O never get the "*".
-                                    InsertQMarks = InsertQMarks.Insert(j + 1, "*")
-                                End If
+                                j - InsertQMarks.IndexOf("tan^(", j - 6) = 6) Then
+                        ElseIf Not isChemistry Then
+                            If InsertQMarks.Chars(j + 1) <> "U" And InsertQMarks.Chars(j + 1) <> "O" Then
+                                ' ")x" becomes ")*x". In math mode U and O never get the "*".
+                                InsertQMarks = InsertQMarks.Insert(j + 1, "*")
                             End If
                         End If
 
