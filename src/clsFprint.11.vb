@@ -71,7 +71,10 @@ Partial Public Class clsFprint
                                 Exit Do
                             End If
                             fNum -= 1
-                        ElseIf InStr("+-*{=$><", tempString.Chars(searchInt)) And parensNum = 0 And bracketsNum = 0 And fNum = 0 Then
+                        ElseIf InStr("+-*{=$><", tempString.Chars(searchInt)) And parensNum = 0 And bracketsNum = 0 And fNum = 0 _
+                            And tempString.IndexOf("<F>", searchInt) <> searchInt And Not (searchInt > 1 AndAlso tempString.IndexOf("<f>", searchInt - 2) = searchInt - 2) Then
+                            ' The '<' of '<F>' and the '>' of '<f>' belong to the group and end no
+                            ' argument; a '<' or '>' comparison sign does.
                             tempString = tempString.Insert(searchInt + 1, "<J>")
                             tempInt += 3
                             Exit Do
@@ -184,6 +187,7 @@ Partial Public Class clsFprint
                             tempString = tempString.Remove(tempInt - 1, 2).Insert(tempInt - 1, "<V>")
                         End If
                         tempString = tempString.Remove(tempInt2 + 1, 1).Insert(tempInt2 + 1, "<v>")
+                        tempString = tempString.Substring(0, tempInt + 2) & tempString.Substring(tempInt + 2, tempInt2 - tempInt - 1).Replace("!", "<P>Q<p>") & tempString.Substring(tempInt2 + 1)
                         tempInt += 5
                         Exit For
                     ElseIf tempString.Chars(tempInt2) = "?" Then
@@ -193,9 +197,6 @@ Partial Public Class clsFprint
             End If
             tempInt += 1
         Loop While tempInt < tempString.Length
-        ' Replaces every '!' in the string, including any that were there before, not only those
-        ' converted from '?'.
-        tempString = tempString.Replace("!", "<P>Q<p>")
         tempString = InsertVTags2(tempString)
         Return tempString
     End Function
@@ -264,9 +265,9 @@ Partial Public Class clsFprint
                     tempBoolean = True
                 End If
                 tempInt += 1
-                ' The scan starts two past '[', so the first character of the group is never
-                ' checked for '_' or ']'.
-                For tempInt2 = tempInt + 2 To tempString.Length - 1
+                ' The scan starts right after '[', so every character of the group is checked
+                ' for '_' or ']'.
+                For tempInt2 = tempInt + 1 To tempString.Length - 1
                     If tempString.Chars(tempInt2) = "]" Then
                         If tempBoolean Then
                             tempString = tempString.Remove(tempInt, 1).Remove(tempInt - 2, 1).Insert(tempInt - 1, "<W>")
@@ -283,7 +284,7 @@ Partial Public Class clsFprint
             End If
             tempInt += 1
         Loop While tempInt < tempString.Length
-        ' Handles a leading '_' that the loop skipped. Example: 'P[_x]' ends as '<W>?:x<w>'.
+        ' Handles a '_' left right after '<W>'. Example: 'P[_x]' ends as '<W>?:x<w>'.
         tempString = tempString.Replace("<W>_", "<W>?:")
         ' Wherever a ':' or 'for' touches a tag edge or each other, a '?' goes between them. This
         ' applies across the whole string.
@@ -320,7 +321,7 @@ Partial Public Class clsFprint
                 ' tempInt2 is the bracket depth: 0 inside the group and -1 at its closing ']'. The
                 ' group also ends at the first position with no ']' after it, and the character
                 ' there is the one replaced by '<z>'.
-                For tempInt3 = tempInt + 2 To tempString.Length - 1
+                For tempInt3 = tempInt + 1 To tempString.Length - 1
                     If tempString.Chars(tempInt3) = "[" Then
                         tempInt2 += 1
                     ElseIf tempString.Chars(tempInt3) = "]" Then
@@ -336,7 +337,7 @@ Partial Public Class clsFprint
                         ' '<Z>SET,' is 7 characters for the 2 removed, so positions after the
                         ' opener have shifted by 5.
                         tempString = tempString.Remove(tempInt3 + 5, 1).Insert(tempInt3 + 5, "<z>")
-                        tempInt += 9
+                        tempInt += 5
                         Exit For
                     ElseIf tempString.Chars(tempInt3) = "_" Then
                         tempString = tempString.Remove(tempInt3, 1)
@@ -373,7 +374,7 @@ Partial Public Class clsFprint
                 End If
                 tempInt2 = 0
                 tempInt += 1
-                For tempInt3 = tempInt + 2 To tempString.Length - 1
+                For tempInt3 = tempInt + 1 To tempString.Length - 1
                     If tempString.Chars(tempInt3) = "[" Then
                         tempInt2 += 1
                     ElseIf tempString.Chars(tempInt3) = "]" Then
@@ -422,7 +423,7 @@ Partial Public Class clsFprint
                 End If
                 tempInt2 = 0
                 tempInt += 1
-                For tempInt3 = tempInt + 2 To tempString.Length - 1
+                For tempInt3 = tempInt + 1 To tempString.Length - 1
                     If tempString.Chars(tempInt3) = "[" Then
                         tempInt2 += 1
                     ElseIf tempString.Chars(tempInt3) = "]" Then
@@ -514,6 +515,7 @@ Partial Public Class clsFprint
                             tempString = tempString.Remove(tempInt - 1, 2).Insert(tempInt - 1, "<G>")
                         End If
                         tempString = tempString.Remove(tempInt2 + 1, 1).Insert(tempInt2 + 1, "<g>")
+                        tempString = tempString.Substring(0, tempInt + 2) & tempString.Substring(tempInt + 2, tempInt2 - tempInt - 1).Replace("!", "<P>Q<p>") & tempString.Substring(tempInt2 + 1)
                         tempInt += 5
                         Exit For
                     ElseIf tempString.Chars(tempInt2) = "?" Then
@@ -527,7 +529,6 @@ Partial Public Class clsFprint
         ' Only triangle groups, and any '<G>' or '<g>' already in the input, get 'triangle,' and
         ' ',A,C,B'.
         tempString = tempString.Replace("<G>", "<G>triangle,").Replace("<g>", ",A,C,B<g>")
-        tempString = tempString.Replace("!", "<P>Q<p>")
         tempString = InsertGTags2(tempString)
         ' Order matters here. Area names are set before V[ groups are tagged, so 'V[C,...]'
         ' becomes volume-cylinder rather than area-circle, and 'V[P,...]' becomes volume-pyramid.
