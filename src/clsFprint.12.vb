@@ -18,7 +18,6 @@ Partial Public Class clsFprint
         Dim h As Integer
         Dim ParenBrackCount As Integer
 
-        Dim StillOTagging As Boolean
         Dim CharCount1 As Integer
         Dim CharCountNumeratorStart As Integer
         Dim TagsEnded As Boolean
@@ -89,7 +88,6 @@ Partial Public Class clsFprint
         CharCount1 = 0
         SuperScriptLvl = 0
         CharCountNumeratorStart = 0
-        StillOTagging = False
         EnfOTagPresent = False
         Do
             ' Between <E> and <e> no other character ends or resets a run. The += 2 plus the += 1
@@ -136,7 +134,6 @@ Partial Public Class clsFprint
                         ' 14 characters were inserted. With the += 1 below, the scan resumes on
                         ' the character that ended the run, now at level 0.
                         CharCount1 += 13
-                        StillOTagging = True
                     End If
                     SuperScriptLvl = 0
                     CharCountNumeratorStart = 0
@@ -146,8 +143,8 @@ Partial Public Class clsFprint
             CharCount1 += 1
         Loop While CharCount1 < Ans.Length
 
-        ' A run that reaches the end of the string. It is tagged only when no earlier run was.
-        If StillOTagging = False And SuperScriptLvl Mod 2 = 1 And SuperScriptLvl > 2 Then
+        ' A run that reaches the end of the string. It is tagged whether or not an earlier run was.
+        If SuperScriptLvl Mod 2 = 1 And SuperScriptLvl > 2 Then
             Ans = Ans.Insert(CharCount1, "<o>")
             Ans = Ans.Insert(CharCountNumeratorStart, "<O>fogmode,")
         End If
