@@ -358,7 +358,7 @@ TheEnd:
                         J = J + 3
                     ElseIf getString.IndexOf("<i>", J) = J Then
                         registeredNameoverStackCount = registeredNameoverStackCount - 1
-                        J = J + 3
+                        If registeredNameoverStackCount >= 0 Then J = J + 3
                     End If
                     ' These separators reset every count, so brackets and tags opened before them
                     ' no longer hold the exponent open.
