@@ -174,7 +174,9 @@ Partial Public Class clsFprint
                 If yS(1) = "Statement" Then
                     If printIt Then
                         newY = CSng(gr.MeasureString("|", Font).Height * 1.5)
-                        gr.DrawLine(New Pen(whichBrush, 1), X, Y + newY, fAnXAxis * 2, Y + newY)
+                        Using headerPen As New Pen(whichBrush, 1)
+                            gr.DrawLine(headerPen, X, Y + newY, fAnXAxis * 2, Y + newY)
+                        End Using
                     End If
                     ' A header statement starts at 350 - 220 = 130, and it is underlined across
                     ' both columns out to 350 * 2 = 700.
@@ -213,7 +215,11 @@ Partial Public Class clsFprint
 
             ' The column divider is three line heights tall and starts at the row top whether or
             ' not a statement was given.
-            If printIt Then gr.DrawLine(New Pen(whichBrush, 1), fAnXAxis, Y, fAnXAxis, Y + gr.MeasureString("|", Font).Height * 3)
+            If printIt Then
+                Using dividerPen As New Pen(whichBrush, 1)
+                    gr.DrawLine(dividerPen, fAnXAxis, Y, fAnXAxis, Y + gr.MeasureString("|", Font).Height * 3)
+                End Using
+            End If
             If yS.Length > 2 Then
                 If yS(2) = "Reason" Then
                     X = fAnXAxis + 120
@@ -245,6 +251,7 @@ Partial Public Class clsFprint
                 Next
                 ' Returning here skips the restore at the end, so the caller sees Y on the last
                 ' wrapped reason line and Font as it was left.
+                If pn IsNot Nothing Then pn.Dispose()
                 Return
             End If
         Else
@@ -472,8 +479,8 @@ Partial Public Class clsFprint
 
                     Font = New Font(Font.Name, CSng(getSize * 0.75))
                     If printIt Then gr.DrawString(type, Font, whichBrush, maxX + (charWidth / 2), baseY * 0.97)
-                    ' X ends just past the widest label, because xDeep is reset on each pass.
-                    xDeep = maxX + gr.MeasureString(type, Font).Width * 1.02
+                    ' X ends just past the widest label, because xDeep keeps the largest end seen.
+                    xDeep = Max(xDeep, maxX + gr.MeasureString(type, Font).Width * 1.02)
                 Next
                 X = xDeep
                 ' The bottom trackers move only when printing, so a measuring pass leaves them
@@ -601,6 +608,7 @@ Partial Public Class clsFprint
         End If
         Y = saveY
         Font = saveFont
+        If pn IsNot Nothing Then pn.Dispose()
     End Sub
 #End Region
 End Class
