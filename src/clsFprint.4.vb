@@ -254,6 +254,11 @@ Partial Public Class clsFprint
             Next
         Next
 
+        circleHexDot.Dispose()
+        tinyFont.Dispose()
+        MyPen.Dispose()
+        MyBrush.Dispose()
+
     End Sub
 
 
