@@ -40,6 +40,8 @@ Partial Public Class clsFprint
 
                 gr.DrawLine(thisPen, X, Y, X + gr.MeasureString("--", Font).Width, Y) 'bottom '!changed to y from SigY
                 gr.DrawLine(thisPen, CSng(X + gr.MeasureString("--", Font).Width), Y, CSng(X + gr.MeasureString("--", Font).Width), CSng(Y - gr.MeasureString(getString, Font).Height * 0.2)) '*back to top right (where line was original drawn), but don't come up qute as high
+                thisPen.Dispose()
+                arbitraryPen.Dispose()
             End If
 
 
@@ -88,9 +90,11 @@ Partial Public Class clsFprint
                     gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                     Dim thisP As Pen = New Pen(whichBrush, 2)
                     gr.DrawLine(thisP, X, CSng(Y - gr.MeasureString(getString, Font).Height * 1.4), X, CSng(Y + gr.MeasureString(getString, Font).Height * 0.5))
+                    thisP.Dispose()
                 Else
                     Dim thisP As Pen = New Pen(whichBrush, 1)
                     gr.DrawLine(thisP, X, CSng(Y - gr.MeasureString(getString, Font).Height * 1.4), X, CSng(Y + gr.MeasureString(getString, Font).Height * 0.5))
+                    thisP.Dispose()
                 End If
             End If
             ' Despite the name, this is an X position. It guarantees an advance of at least one
@@ -125,6 +129,7 @@ Partial Public Class clsFprint
 
                 gr.DrawBezier(thisPen, CSng(X + gr.MeasureString(".", Font).Width * 0.3), CSng(Y - gr.MeasureString(getString, Font).Height), CSng(X + gr.MeasureString(".", Font).Width * 0.45), CSng(Y - gr.MeasureString(getString, Font).Height * 1.46), CSng(X + gr.MeasureString(".", Font).Width * 0.65), CSng(Y - gr.MeasureString(getString, Font).Height * 1.46), CSng(X + gr.MeasureString(".", Font).Width * 0.75), CSng(Y - gr.MeasureString(getString, Font).Height * 1.14)) 'down curve then up cur for hook'
                 gr.DrawBezier(thisPen, X, Y, CSng(X - gr.MeasureString(".", Font).Width * 0.15), CSng(Y + gr.MeasureString(getString, Font).Height * 0.56), CSng(X - gr.MeasureString(".", Font).Width * 0.3), CSng(Y + gr.MeasureString(getString, Font).Height * 0.56), CSng(X - gr.MeasureString(".", Font).Width * 0.4), CSng(Y + gr.MeasureString(getString, Font).Height * 0.17)) 'back up
+                thisPen.Dispose()
             End If
 
             Dim SigNextWidth As Single = X + gr.MeasureString(".", Font).Width 'precaution in  case "sig" is negative
