@@ -101,7 +101,7 @@ Partial Public Class clsFprint
                 gr.DrawLine(getPen, leftX, Y, X, Y + Font.Size * 20) 'draw left side.
                 gr.DrawLine(getPen, X, Y + Font.Size * 20, rightX, Y + Font.Size * 20) 'draw base.
                 gr.DrawLine(getPen, rightX, Y + Font.Size * 20, leftX, Y) 'draw right side.
-                If messUp.Length > 1 Then
+                If messUp.Length > 2 Then
                     ' Only an exact "90" in the bottom-angle field draws the right-angle square at
                     ' the bottom-left vertex. A tagged 90 draws no square.
                     If messUp(2) = "90" Then
@@ -134,7 +134,7 @@ Partial Public Class clsFprint
                 X = saveX : Y = saveY1
                 X = ((((leftX + X) / 2 + X) / 2 + X) / 2) + Font.Size
                 Y = Y + Font.Size * 17.5
-                If messUp.Length > 1 Then
+                If messUp.Length > 2 Then
                     ' A 90 label is suppressed because the square already marks that angle.
                     If Not messUp(2) = "90" Then fControl(messUp(2) + " <E><E>O<e><e>", printIt, False)
                 End If
@@ -206,6 +206,7 @@ Partial Public Class clsFprint
                     ' plus 8 font sizes, to 0.3 font sizes before the label.
                     gr.DrawLine(redPen, X - Font.Size * 7.5F, Y + Font.Size * 0.5F, X - Font.Size * 0.3F, Y + Font.Size * 0.5F)
                     fControl(messUp(1), printIt, False)
+                    redPen.Dispose() : redBrush.Dispose()
                 End If
                 X = saveX : Y = saveY
                 X = X + Font.Size * 17
@@ -227,6 +228,7 @@ Partial Public Class clsFprint
                     ' font sizes, directly under the apex.
                     gr.DrawLine(redPen, X, Y - Font.Size * 7.5F, X, Y + Font.Size * 7.5F)
                     fControl(messUp(1), printIt, False)
+                    redPen.Dispose() : redBrush.Dispose()
                 End If
                 X = saveX : Y = saveY
                 If messUp.Length > 2 Then
@@ -255,6 +257,7 @@ Partial Public Class clsFprint
                     ' 12 font sizes.
                     gr.DrawLine(redPen, X, Y - Font.Size * 5.5F, X, Y + Font.Size * 6.5F)
                     fControl(messUp(1), printIt, False)
+                    redPen.Dispose() : redBrush.Dispose()
                 End If
                 X = saveX : Y = saveY
                 If messUp.Length > 2 Then
@@ -291,6 +294,7 @@ Partial Public Class clsFprint
                     Dim redPen As Pen = New Pen(redBrush, 1)
                     gr.DrawLine(redPen, X, Y - Font.Size * 5.5F, X, Y + Font.Size * 6.5F)
                     fControl(messUp(2), printIt, False)
+                    redPen.Dispose() : redBrush.Dispose()
                 End If
                 X = saveX : Y = saveY
                 If messUp.Length > 3 Then
@@ -366,6 +370,7 @@ Partial Public Class clsFprint
                     X = X + Font.Size * 0.25
                     fControl(messUp(2), printIt, False)
                 End If
+                redPen.Dispose() : redBrush.Dispose()
                 X = saveX : Y = saveY
                 X = X + Font.Size * 17
                 bottomY = Math.Max(saveY + Font.Size * 16.5, bottomY)
@@ -395,6 +400,7 @@ Partial Public Class clsFprint
                     X = X + Font.Size * 0.25
                     fControl(messUp(2), printIt, False)
                 End If
+                redPen.Dispose() : redBrush.Dispose()
                 X = saveX : Y = saveY
                 X = X + Font.Size * 21
                 bottomY = Math.Max(saveY + Font.Size * 16.5, bottomY)
@@ -420,6 +426,7 @@ Partial Public Class clsFprint
                     X = X + Font.Size * 0.25
                     fControl(messUp(1), printIt, False)
                 End If
+                redPen.Dispose() : redBrush.Dispose()
                 X = saveX : Y = saveY
                 Y = Y + Font.Size * 15.5 : X = X + Font.Size * 10
                 If messUp.Length > 2 Then
@@ -452,6 +459,7 @@ Partial Public Class clsFprint
                     Dim redPen As Pen = New Pen(redBrush, 1)
                     gr.DrawLine(redPen, X - Font.Size * 7.5F, Y + Font.Size * 0.5F, X - Font.Size * 0.3F, Y + Font.Size * 0.5F)
                     fControl(messUp(1), printIt, False)
+                    redPen.Dispose() : redBrush.Dispose()
                 End If
                 X = saveX : Y = saveY
                 X = X + Font.Size * 17
@@ -464,6 +472,7 @@ Partial Public Class clsFprint
             MaxX = Math.Max(MaxX, X)
             ' This sets None rather than restoring whatever mode was in force before the call.
             gr.SmoothingMode = Drawing2D.SmoothingMode.None
+            getPen.Dispose()
         End If
     End Sub
     Private Function RemoveShapeTags(ByVal getString As String) As String
