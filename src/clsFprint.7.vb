@@ -33,7 +33,9 @@ Partial Public Class clsFprint
                 MatrixBoldLevel = BoldCount
 
                 getString = getString.Remove(0, 3)
+                Dim levelFont As Drawing.Font = Font
                 Font = New Drawing.Font(Font.Name, Font.Size - 1)
+                If levelFont IsNot SaveFont Then levelFont.Dispose()
             End If
         Next
 
@@ -267,6 +269,8 @@ Partial Public Class clsFprint
                     ' with level 2 give 30 + 15 + 40 = 85, so XX is otherX + 92.
                     Dim XX As Single = otherX + shift1 + 7
                     gr.DrawLine(linePen, XX, maxBottomY - gr.MeasureString(getString, Font).Height * (0.2 - shift), XX, SaveY + gr.MeasureString(getString, Font).Height * (0.8 + shift))
+                    linePen.Dispose()
+                    myHatch.Dispose()
                 End If
                 ' Mode 1 adds short horizontal serifs to make square brackets. Mode 4 leaves plain
                 ' vertical bars.
@@ -308,6 +312,7 @@ Partial Public Class clsFprint
                 End If
 
             End If
+            newPen.Dispose()
             ' Smoothing is reset so later text and lines are not antialiased.
             gr.SmoothingMode = SmoothingMode.None
 
@@ -317,6 +322,7 @@ Partial Public Class clsFprint
             MaxX = Math.Max(MaxX, X)
         End If
 
+        If Font IsNot SaveFont Then Font.Dispose()
         Font = SaveFont
 
         MatrixTab = 0
