@@ -345,11 +345,11 @@ Partial Public Class clsFprint
                 ParenInParen = False
                 ' A "(" right after a bar or a ")" right before one is the kind InsertAbs adds. It
                 ' is neither pushed nor popped, so it cannot unbalance the stack.
-                If CurPointer > 0 Then If ConvertedAnswer(CurPointer - 1) = "|" Then ParenInParen = True
+                If CurPointer > 0 Then If ConvertedAnswer(CurPointer - 1) = "|" And TotAbs = True Then ParenInParen = True
                 If ParenInParen = False Then TTags.Add("(")
             ElseIf ConvertedAnswer(CurPointer) = ")" Then
                 ParenInParen = False
-                If CurPointer < ConvertedAnswer.Length - 1 Then If ConvertedAnswer(CurPointer + 1) = "|" Then ParenInParen = True
+                If CurPointer < ConvertedAnswer.Length - 1 Then If ConvertedAnswer(CurPointer + 1) = "|" And TotAbs = True Then ParenInParen = True
                 If ParenInParen = False Then
                     If TTags.Count = 0 Then
                         AddExplanation(" - The <C>)<c> needs an opening <C>(<c>")
@@ -390,7 +390,7 @@ Partial Public Class clsFprint
             ElseIf ConvertedAnswer(CurPointer) = ">" Then
                 ' InStr is 1-based and returns 0 when not found. A ">" that does not close a tag,
                 ' with items still open, is reported, and the stack is dropped.
-                If InStr(Me.TagStr, ConvertedAnswer(CurPointer - 1).ToString.ToUpper) = 0 And TTags.Count > 0 Then
+                If CurPointer > 0 AndAlso (InStr(Me.TagStr, ConvertedAnswer(CurPointer - 1).ToString.ToUpper) = 0 And TTags.Count > 0) Then
                     AddExplanation(" - There are still open parenthesis, brackets, and/or absolute values on the left side of <C>><c>")
                     SpotTags.Add(CurPointer)
                     TTags.Clear()
@@ -459,7 +459,7 @@ Partial Public Class clsFprint
         Next
 
         If OPointer > -1 Then
-            For ForwardPointer = getPointerLoc + 1 To getString.Length - 1
+            For ForwardPointer = getPointerLoc To getString.Length - 1
                 ' In input mode the tag ends at "]". A "[" reached first means a new tag, so there
                 ' is no match.
                 If InputMode Then
@@ -482,7 +482,7 @@ Partial Public Class clsFprint
 
         ' The result is True only when both ends are found. If either pointer stays at -1, the
         ' function returns its default of False.
-        If OPointer < getPointerLoc And getPointerLoc < CPointer Then
+        If OPointer < getPointerLoc And getPointerLoc <= CPointer Then
             CursorInTag = True
         End If
 
