@@ -150,6 +150,7 @@ Partial Public Class clsFprint
         With getObj
 
             Dim returnPoint As Point = startFprint(getString, autoSpace)
+            gr.Dispose()
 
             getObj.BackGroundImage = bm
 
@@ -166,6 +167,7 @@ Partial Public Class clsFprint
         gr.DrawImage(getObj.BackgroundImage, 0, 0, getBitmap.Width, getBitmap.Height)
 
         Dim returnPoint As Point = startFprint(getString, autoSpace)
+        gr.Dispose()
         getObj.BackGroundImage = getBitmap
         Return returnPoint
     End Function
@@ -230,13 +232,18 @@ Partial Public Class clsFprint
         ' is enough because only saveBottomY is read back.
         Dim testObject As New clsFprint
 
+        testObject.Font.Dispose()
         testObject.Font = getFont
 
         testObject.CheckLinks = False
 
         'dont change anything, just want to find bottomY
 
-        testObject.fPrint(" <N>" & getString & "<n>", Drawing.Graphics.FromImage(bm))
+        Using testGraphics As Drawing.Graphics = Drawing.Graphics.FromImage(bm)
+            testObject.fPrint(" <N>" & getString & "<n>", testGraphics)
+        End Using
+        testObject.whichBrush.Dispose()
+        bm.Dispose()
 
         ' Adds three font sizes below the lowest drawn point; at size 12 that is 36.
         Return testObject.saveBottomY + getFont.Size * 3
@@ -296,11 +303,13 @@ Partial Public Class clsFprint
 
             For n = 0 To getString.Length - 1
 
-                If getString.Substring(n, 1) = "F" Then
+                Dim isTag As Boolean = n > 0 AndAlso n < getString.Length - 1 AndAlso getString.Substring(n - 1, 1) = "<" AndAlso getString.Substring(n + 1, 1) = ">"
+
+                If isTag And getString.Substring(n, 1) = "F" Then
                     cFractionLevel = cFractionLevel + 1
-                ElseIf getString.Substring(n, 1) = "E" Then
+                ElseIf isTag And getString.Substring(n, 1) = "E" Then
                     fractionLevel = fractionLevel + 1
-                ElseIf getString.Substring(n, 1) = "e" Then
+                ElseIf isTag And getString.Substring(n, 1) = "e" Then
                     fractionLevel = fractionLevel - 1
                 ElseIf getString.Substring(n, 1) = "/" And fractionLevel <= 0 Then
 
@@ -318,7 +327,7 @@ Partial Public Class clsFprint
 
                     End If
 
-                ElseIf getString.Substring(n, 1) = "f" Then
+                ElseIf isTag And getString.Substring(n, 1) = "f" Then
                     cFractionLevel = cFractionLevel - 1
                 End If
 
@@ -489,13 +498,15 @@ Partial Public Class clsFprint
 
                     ' When either side of the bar holds its own nested fraction, the bar is
                     ' lengthened past both ends so it reads as the main bar.
-                    If GobbledeGook = True Then
-                        gr.DrawLine(New Pen(whichBrush, usePrintWidth), CSng(originalX - (gr.MeasureString("_", Font).Width * 0.1)), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale), CSng(originalX + divisionX2ary(divisionX2ary.Count - 1) + (gr.MeasureString("_", Font).Width * 0.35)), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale))
+                    Using barPen As New Pen(whichBrush, usePrintWidth)
+                        If GobbledeGook = True Then
+                            gr.DrawLine(barPen, CSng(originalX - (gr.MeasureString("_", Font).Width * 0.1)), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale), CSng(originalX + divisionX2ary(divisionX2ary.Count - 1) + (gr.MeasureString("_", Font).Width * 0.35)), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale))
 
-                    Else
-                        gr.DrawLine(New Pen(whichBrush, usePrintWidth), CSng(originalX + gr.MeasureString("_", Font).Width * 0.2), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale), CSng(originalX + divisionX2ary(divisionX2ary.Count - 1)), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale))
+                        Else
+                            gr.DrawLine(barPen, CSng(originalX + gr.MeasureString("_", Font).Width * 0.2), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale), CSng(originalX + divisionX2ary(divisionX2ary.Count - 1)), Y + (CSng(gr.MeasureString(stringAry(n), Font).Height) * useScale))
 
-                    End If
+                        End If
+                    End Using
 
                     gr.SmoothingMode = Drawing2D.SmoothingMode.None
 
@@ -586,7 +597,12 @@ Partial Public Class clsFprint
                 Y = Y - (gr.MeasureString("-", Font).Width * 0.1)
 
                 Font = tempFont
-                fControl(whatsInBrakets, printIt, False)
+                Try
+                    fControl(whatsInBrakets, printIt, False)
+                Finally
+                    Font = regFont
+                    tempFont.Dispose()
+                End Try
 
 
 
@@ -653,6 +669,7 @@ Partial Public Class clsFprint
             gr.DrawLine(pen1, lineX2, storeTopY, lineX1, SaveRootBottomY + (gr.MeasureString(getString, Font).Height * useScale))
 
             gr.DrawLine(pen1, lineX1, SaveRootBottomY + (gr.MeasureString(getString, Font).Height * useScale), CSng(lineX1 - (gr.MeasureString(getString, Font).Height * 0.2)), CSng(SaveRootBottomY + (gr.MeasureString(getString, Font).Height * (useScale - 0.2))))
+            pen1.Dispose()
             gr.SmoothingMode = Drawing2D.SmoothingMode.None
 
         End If
@@ -716,6 +733,7 @@ Partial Public Class clsFprint
         End If
 
         ' Restores the caller's font so text after the exponent is back at full size.
+        If Font IsNot savefont Then Font.Dispose()
         Font = savefont
 
     End Sub
@@ -761,6 +779,7 @@ Partial Public Class clsFprint
 
         fControl(getString, printIt, False)
 
+        whichBrush.Dispose()
         whichBrush = savewhichBrush
 
     End Sub
@@ -789,7 +808,11 @@ Partial Public Class clsFprint
         End If
 
         If printIt = True Then
-            If getString <> "W|" Then gr.DrawString(compareString, Font, New SolidBrush(Color.FromArgb(33, 93, 198)), X, Y)
+            If getString <> "W|" Then
+                Using pointerBrush As New SolidBrush(Color.FromArgb(33, 93, 198))
+                    gr.DrawString(compareString, Font, pointerBrush, X, Y)
+                End Using
+            End If
         End If
 
         If compareString = "?" Then
@@ -864,6 +887,7 @@ Partial Public Class clsFprint
 
                 'y+ is down, y- is up
                 gr.SmoothingMode = Drawing2D.SmoothingMode.None
+                pen1.Dispose()
 
             End If
 
