@@ -191,7 +191,7 @@ Public Class StepResults
                 Me._tutorial.Add("")
                 Me._preStepText.Add("")
                 Me._explText.Add("")
-                Me._actualStep.Add(removedStep)
+                Me._actualStep.Add(steps.stepCount - 1)
                 Me._altSteps.Add(New ArrayList)
                 Me._topicId.Add(-1)
                 Me._fillBlank.Add(False)
@@ -225,13 +225,12 @@ Public Class StepResults
     End Sub
 
     ''' <summary>
-    ''' Keeps each step whose formatted text differs from the one before. Step 0 is never copied,
-    ''' because the loop starts at 1.
+    ''' Keeps step 0 and each later step whose formatted text differs from the one before.
     ''' </summary>
     Public Function cleanUpExtraSteps(ByVal inSteps As StepHolder) As StepHolder
         Dim outSteps As New StepHolder
-        For i = 1 To inSteps.stepCount - 1
-            If inSteps.stepTextFormat(i - 1) <> inSteps.stepTextFormat(i) Then
+        For i = 0 To inSteps.stepCount - 1
+            If i = 0 OrElse inSteps.stepTextFormat(i - 1) <> inSteps.stepTextFormat(i) Then
                 outSteps.add(inSteps.step(i))
             End If
         Next
@@ -300,8 +299,7 @@ Public Class StepResults
     End Property
     Public ReadOnly Property stepTexUnformat(ByVal stepcount As Integer) As String
         Get
-            ' Index 0 counts as out of range here and returns "".
-            If (stepcount < _steptext.Count And stepcount >= 1) Then
+            If (stepcount < _steptext.Count And stepcount >= 0) Then
                 Return Me._stepTextUnformat(stepcount)
             Else
                 Return ""
@@ -344,6 +342,7 @@ Public Class StepResults
         Get
             If (stepcount < Me._steptext.Count And stepcount >= 0) Then
                 Dim tmpText As String = Me._explText(stepcount)
+                Return tmpText
             Else
                 Return ""
             End If
@@ -593,12 +592,12 @@ Public Class StepResults
 
                 altAnswers.Add(preAnswer)
             Next
-        ElseIf (altAnswers.Count - 1 > Me._numberOfAltAnswers) Then
+        ElseIf (altAnswers.Count > Me._numberOfAltAnswers) Then
             Dim tmpAnswer As ArrayList
             tmpAnswer = altAnswers.Clone
             altAnswers.Clear()
             For i = 1 To Me._numberOfAltAnswers
-                altAnswers.Add(tmpAnswer(generator.Next(0, tmpAnswer.Count - 1)))
+                altAnswers.Add(tmpAnswer(generator.Next(0, tmpAnswer.Count)))
             Next
         ElseIf (altAnswers.Count < Me._numberOfAltAnswers And saveSteps.altFormat <> "") Then
             Dim preAnswer As String = ""
@@ -635,6 +634,7 @@ Public Class StepResults
         While checkValid(preAnswer, answerStr) = False Or preAnswer = inStr
             newAltAnswer = ""
             numberExp = False
+            letterCount = 0
             If (generator.Next(0, 2) = 1) Then
                 addMinus = True
             Else
