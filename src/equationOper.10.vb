@@ -679,8 +679,10 @@ Partial Public Class EquationOper
                                 & orig & "# and solving.  In this case, "
                             If InStr(sol1, ",") > 0 Then
                                 msg1 = msg1 & "the solutions (#" & sol1 & "#) were proven to be invalid by substituting them back into the original equation."
-                            Else
+                            ElseIf sol1 <> "" Then
                                 msg1 = msg1 & "the solution (#" & sol1 & "#) was proven to be invalid during this process."
+                            Else
+                                msg1 = msg1 & "each of the solutions was found to be valid."
                             End If
                             sumSH.add(Me.var & Me.cEqTxt.equal & sol2, msg1, 1, "", "", False, False, False)
                             sumSH.problemComplete = True
