@@ -129,6 +129,7 @@ Partial Public Class EquationOper
                   ' A solved factor can give several comma-separated roots on its right side. Each
                   ' root is filed under the first variable of the solved left side.
                   For Each term As String In eqFact.rightSide.str.Split(",")
+                     nonRepeatTerms = False
                      Dim key As String = eqFact.leftSide.getVar(0)
                      If solutions.Count > 0 And Not solutions(key) Is Nothing Then
                         'check for number in list and associated value for term where number = value.
@@ -503,6 +504,7 @@ Partial Public Class EquationOper
                If cEqTxt.leftSide.isComplex Then
                   factorHolder.merge(simplify(False, False))
                   If factorHolder.last <> "" Then
+                     cnt = 0
                      For Each term As ComplexExprStr In cEqTxt.leftSide.getExprAll
                         If term.hasVarInExp Then
                            cnt += 1
@@ -536,7 +538,7 @@ Partial Public Class EquationOper
                         'solve variable factors.
                         states.merge(New ComplexExprOper(modEquation, probInfo, True, False, False, False, False, False, False, False, False, False, False).simplify())
                         'now try to solve healthy factors as above. (new changes for case when variable is not being factored out.)
-                        cEqTxt = New EquationStr(states.last & cEqTxt.equal & cEqTxt.rightSide.str)
+                        cEqTxt = New EquationStr(states.last)
                         Dim factors As New ComplexFactorStr(cEqTxt.leftSide.str) 'not necessarily factored out.
                         states.startPoly = ""
                         states.endPoly = ""
