@@ -78,11 +78,14 @@ Public Class frmExplain
         P.ForeColor = System.Drawing.Color.FromArgb(33, 93, 198)
         P.CTagColor = System.Drawing.Color.Red
         P.HyperLinkLocation = Me.ExplainArea
+        ' The trimmed copy is not kept: the quick tips end with "<VBCRLF> <VBCRLF> ", and that
+        ' last space adds the blank line below the text that holds PictureBox2.
         ExplainText.Trim()
 
         Dim Lines As New ArrayList
         Dim tempstring As String
         Dim TempList() As String = ExplainText.Split(CChar(" "))
+        Dim MeasureGraphics As Graphics = Graphics.FromImage(Me.TempBitmap)
         tempstring = ""
 
         For i As Integer = 0 To TempList.Length - 1
@@ -94,7 +97,7 @@ Public Class frmExplain
             End If
             ' The word that does not fit, or the "<VBCRLF>" token, ends the current line. That
             ' word then starts the next line.
-            If TempList(i) = "<VBCRLF>" Or Not P.checkHorizontalFit(tempstring, Graphics.FromImage(Me.TempBitmap), 10) Then
+            If TempList(i) = "<VBCRLF>" Or Not P.checkHorizontalFit(tempstring, MeasureGraphics, 10) Then
                 'Need to split here...
                 If LineText.Trim.StartsWith("<C>") And LineText.Trim.IndexOf("<c>") = -1 Then
                     Lines.Add(LineText.Trim & "<c>")
@@ -118,6 +121,7 @@ Public Class frmExplain
                 LineText &= " "
             End If
         Next
+        MeasureGraphics.Dispose()
         ' The last line may close a colour run that was opened on an earlier line. It then gets
         ' its own "<C><I>…<i>" prefix so the closing tag has an opening.
         If LineText <> "" Then
