@@ -402,6 +402,7 @@ Partial Public Class frmInsert
                 ColumnValue.Top = RowValue.Top
                 MoveButton(Fraction, 6, 0)
                 MoveButton(NthRoot, 5, 1)
+                RootBaseValue.Top = NthRoot.Top + 6
                 RootBaseValue.Left = NthRoot.Left + 10
                 MoveButton(SquareRoot, 4, 1)
                 MoveButton(Exponent, 2, 1)
