@@ -8,9 +8,10 @@ Partial Public Class frmInsert
     Private Sub Table_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Table.Click
         Dim temp As String = ""
 
-        ' Only the first character of the text is tested here, so CInt below still parses the
-        ' whole text.
-        If Char.IsNumber(CChar(TableRowValue.Text)) = True Then
+        Dim rows As Integer
+        ' The first character and then the whole text are tested here, so CInt below can parse
+        ' the whole text.
+        If Char.IsNumber(CChar(TableRowValue.Text)) = True AndAlso Integer.TryParse(TableRowValue.Text, rows) Then
             If CInt(TableRowValue.Text) > 0 Then
                 For i As Integer = 1 To 2
                     If i% = 1 Then
@@ -42,8 +43,9 @@ Partial Public Class frmInsert
     Private Sub Table2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Table2.Click
         Dim temp As String = ""
 
-        ' Only the first character of the text is tested here.
-        If Char.IsNumber(CChar(TableRowValue2.Text)) = True Then
+        Dim rows As Integer
+        ' The first character and then the whole text are tested here.
+        If Char.IsNumber(CChar(TableRowValue2.Text)) = True AndAlso Integer.TryParse(TableRowValue2.Text, rows) Then
             If CInt(TableRowValue2.Text) > 0 Then
                 For i As Integer = 1 To 2
                     If i% = 1 Then
