@@ -128,8 +128,10 @@ Private Sub CreateButton_Click(ByVal sender As System.Object, ByVal e As System.
             TextBox2.SelectAll()
             Exit Sub
         End If
-        If ExecuteSQL("INSERT INTO Users (UserName) VALUES ('" & TextBox2.Text.Trim.Replace("'", "''") & "')") And
-                ExecuteSQL("INSERT INTO UserNotes (UserName) VALUES ('" & TextBox2.Text.Trim.Replace("'", "''") & "')") Then
+        ' Only the Users insert decides; the notes insert fails where a failed delete left the
+        ' name's notes row, which the student then keeps.
+        If ExecuteSQL("INSERT INTO Users (UserName) VALUES ('" & TextBox2.Text.Trim.Replace("'", "''") & "')") Then
+            ExecuteSQL("INSERT INTO UserNotes (UserName) VALUES ('" & TextBox2.Text.Trim.Replace("'", "''") & "')")
             FMsgBox(TextBox2.Text.Trim & " has been created successfully!", MsgBoxStyle.OKOnly, Me.Text, 3, False)
             Me.Close()
         Else
