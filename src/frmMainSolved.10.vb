@@ -13,6 +13,7 @@ Partial Public Class frmMainSolved
 
 
     Private Sub SaveNotebook()
+        Dim File As Integer = 0
         Try
             SaveFileDialog1.Filter = "Galmevex Notebook Files (.bgx)|*.bgx"
             SaveFileDialog1.DefaultExt = "bgx"
@@ -26,7 +27,7 @@ Partial Public Class frmMainSolved
                 ' Keeps only the file name without ".bgx". For example, "C:\N\week1.bgx" becomes
                 ' "week1". Any ".bgx" inside the name is removed as well.
                 TreeView1.Nodes(0).Text = IO.Path.GetFileName(SaveFileDialog1.FileName).Replace(".bgx", "") ' Mono writes the path with "/"
-                Dim File As Integer = FreeFile()
+                File = FreeFile()
                 FileOpen(File, SaveFileDialog1.FileName, OpenMode.Output)
                 Dim ProblemString As String = ""
                 Dim GraphString As String = ""
@@ -160,8 +161,15 @@ Partial Public Class frmMainSolved
                 End If
                 Print(File, str)
                 FileClose(File)
+                File = 0
             End If
         Catch ex As Exception
+            If File <> 0 Then
+                Try
+                    FileClose(File)
+                Catch
+                End Try
+            End If
             FMsgBox("An error occurred while saving the Galmevex Notebook.", MsgBoxStyle.OkOnly, "", 2, False)
         End Try
         ' This runs after success, cancel and failure alike, so the wait cursor is always cleared.
@@ -392,7 +400,15 @@ Partial Public Class frmMainSolved
         ' nested call from redoing the cleanup.
         If Not IsEditing Then
             If Not ActiveMdiChild Is Nothing Then
-                TextBox4.Text = TextBox4.Text.Replace("&", "")
+                If TextBox4.Text.IndexOf("&") > -1 Then
+                    IsEditing = True
+                    Dim caret As Integer = TextBox4.SelectionStart
+                    Dim before As String = TextBox4.Text.Substring(0, caret)
+                    Dim removed As Integer = before.Length - before.Replace("&", "").Length
+                    TextBox4.Text = TextBox4.Text.Replace("&", "")
+                    TextBox4.SelectionStart = caret - removed
+                    IsEditing = False
+                End If
                 If CType(ActiveMdiChild, frmPaper).newfPrint.allowSpaces = False Then
                     If TextBox4.Text.IndexOf(" ") > -1 Then
                         IsEditing = True
