@@ -184,7 +184,7 @@ Partial Public Class frmMainSolved
             Else
                 If Me.TextBox4.Text.Trim <> "" Then
                     If e.KeyCode = Keys.Up Then
-                        Dim start As Integer = Me.TextBox4.SelectionStart
+                        Dim start As Integer = Math.Min(Me.TextBox4.SelectionStart, Me.TextBox4.Text.Length - 1)
                         Dim i As Integer
                         ' Up looks back from the caret for a subscript mark or fraction bar. On
                         ' "/", the caret goes before a ")" or "]" that ends the numerator. In
@@ -248,7 +248,7 @@ Partial Public Class frmMainSolved
                     ' "[". Moving left puts it before the letter, and moving right puts it after
                     ' the "[".
                     If e.KeyCode = Keys.Left Or e.KeyCode = Keys.Up Then '<---- left arrow or up arrow
-                        If Me.TextBox4.SelectionStart > 0 Then
+                        If Me.TextBox4.SelectionStart > 0 And Me.TextBox4.SelectionStart < Me.TextBox4.Text.Length Then
                             If CStr(Me.TextBox4.Text.Chars(Me.TextBox4.SelectionStart)) = "[" Then
                                 If InStr("TMLSIFRNPBCG", CStr(Me.TextBox4.Text.Chars(Me.TextBox4.SelectionStart - 1))) Then
                                     Me.TextBox4.SelectionStart -= 1
