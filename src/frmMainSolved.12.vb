@@ -464,9 +464,9 @@ Partial Public Class frmMainSolved
             FMsgBox("This feature is not available in the free trial.", MsgBoxStyle.OKOnly, "Free Trial", WaitLength.Short, False)
         Else
             Dim tStartDate As String
-            ' The short date text for the current culture has its slashes stripped and is read as
-            ' a number. If the culture's date format uses other separators, CDbl throws.
-            Dim tDate As String = CStr(Today).Replace("/", "")
+            ' The short date text for the current culture has its slashes, dots and dashes stripped
+            ' and is read as a number.
+            Dim tDate As String = CStr(Today).Replace("/", "").Replace(".", "").Replace("-", "")
             ' The date number is doubled and sent as the start value in the update query.
             tStartDate = CStr(CDbl(tDate) * 2)
 
