@@ -26,7 +26,8 @@ Partial Public Class frmMainSolved
         regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Galmevex\" & ProductInfo.exeName, True)
         If regKey Is Nothing Then
             regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE", True)
-            regKey.CreateSubKey("Galmevex\" & ProductInfo.exeName)
+            regKey.CreateSubKey("Galmevex\" & ProductInfo.exeName).Close()
+            regKey.Close()
             regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Galmevex\" & ProductInfo.exeName, True)
         End If
         LoadSettings()
