@@ -67,7 +67,7 @@ Public Class frmMathWord
         AddHandler QI.DragInsertBox.MouseDown, AddressOf DragInsertBox_MouseDown
         AddHandler QI.DragInsertBox.MouseMove, AddressOf DragInsertBox_MouseMove
         AddHandler QI.DragInsertBox.MouseUp, AddressOf DragInsertBox_MouseUp
-        QI.Left = (Me.Left + Me.Width / 2) - (QI.Width / 2)
+        QI.Left = (Me.Width / 2) - (QI.Width / 2)
         QI.Top = 180
         QI.BringToFront()
     End Sub
@@ -273,11 +273,12 @@ Public Class frmMathWord
             For I2 = 0 To StringArray.Length - 1
                 StringArray(I2) = StringArray(I2).Replace("[SPACE]", " ")
             Next
+            Dim MeasureGraphics As Graphics = Graphics.FromImage(TempBitmap)
             For I2 = 0 To StringArray.Length - 1
                 ' A line is closed at an explicit break or when the next token would not fit. It
                 ' is only closed if CheckZCount accepts it; otherwise the token is appended and
                 ' the line keeps growing.
-                If StringArray(I2) = "<VBCRLF>" Or newFprint.checkHorizontalFit(resultStr + StringArray(I2), Graphics.FromImage(TempBitmap), 10) = False Then
+                If StringArray(I2) = "<VBCRLF>" Or newFprint.checkHorizontalFit(resultStr + StringArray(I2), MeasureGraphics, 10) = False Then
                     If CheckZCount(resultStr) = True Then
                         finalArrayList.Add(resultStr)
                         resultStr = ""
@@ -291,6 +292,7 @@ Public Class frmMathWord
                 End If
                 If resultStr <> "" Then resultStr = resultStr + " "
             Next
+            MeasureGraphics.Dispose()
             If resultStr <> "" Then finalArrayList.Add(resultStr)
             ' The assembled string starts with a space, and each wrapped line is enclosed in
             ' <N>...<n>.
@@ -858,7 +860,7 @@ Public Class frmMathWord
             QI.Left = 0
             QI.Top = ClientSize.Height - 22
         Else
-            QI.Left = (Me.Left + Me.Width / 2) - (QI.Width / 2)
+            QI.Left = (Me.Width / 2) - (QI.Width / 2)
             QI.Top = 180
         End If
     End Sub
