@@ -149,10 +149,10 @@ Partial Public Class frmOptions
         If Not IsNumeric(testans) Or testans = "Infinity" Or testans = "NaN" Then
             CheckTextBox = False
         Else
-            ' CInt rounds, so a fractional value differs from it: "2.5" gives 2.5 <> 2 and fails
+            ' Math.Round rounds, so a fractional value differs from it: "2.5" gives 2.5 <> 2 and fails
             ' when MustBeInteger. The range check runs only when that test passes or is not
             ' needed. Both bounds are inclusive, so 0.1 and 25 pass.
-            If CDbl(testans) <> CInt(testans) And MustBeInteger Then CheckTextBox = False Else If CSng(testans) < MinValue Or CSng(testans) > MaxValue Then CheckTextBox = False
+            If MustBeInteger AndAlso CDbl(testans) <> Math.Round(CDbl(testans)) Then CheckTextBox = False Else If CSng(testans) < MinValue Or CSng(testans) > MaxValue Then CheckTextBox = False
         End If
 
 
