@@ -155,6 +155,8 @@ Partial Public Class frmPaper
                     Dim drwBrush2 As SolidBrush = New SolidBrush(Color.FromArgb(33, 93, 198))
                     gr.FillEllipse(drwBrush1, objPoint(PointIndex).X - 5, objPoint(PointIndex).Y - 5, 10, 10)
                     gr.DrawString(objPointLabel(PointIndex), geomFont, drwBrush2, objPoint(PointIndex).X - 5, objPoint(PointIndex).Y + 5)
+                    drwBrush1.Dispose()
+                    drwBrush2.Dispose()
                     DrawSurface.Refresh()
                 End If
             End If
