@@ -81,6 +81,9 @@ Partial Public Class frmPaper
                 End If
             Next
         Next
+        LinePen.Dispose()
+        BrushDot.Dispose()
+        BrushName.Dispose()
 
         ' Keep this order. Several calls here take list boxes that earlier steps in this method
         ' were also given.
