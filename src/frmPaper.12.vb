@@ -274,8 +274,8 @@ Partial Public Class frmPaper
 
         If Not CanAddGivenProve() Then Exit Sub
 
-        ' Fields are joined with commas and split on commas when reselected, so no field may
-        ' contain a comma.
+        ' Fields are joined with commas and split on commas when reselected, so only the typed
+        ' fourth field may contain a comma.
         tempString = Choice1.Text & "," & Choice2.Text & "," & Choice3.Text & "," & Choice4.Text & "," & Choice5.Text  'Make comma delimited String.
 
         If Not GivenCommaList.Items.Contains(tempString) Then 'Add if not already present.
@@ -360,11 +360,11 @@ Partial Public Class frmPaper
         ' In DropDown style Choice4 holds a typed value that need not be in its items, so it is
         ' assigned as text.
         If Choice4.DropDownStyle = ComboBoxStyle.DropDown Then
-            Choice4.Text = GetText(3)
+            Choice4.Text = String.Join(",", GetText, 3, GetText.Length - 4)
         Else
             Choice4.SelectedItem = GetText(3)
         End If
-        Choice5.SelectedItem = GetText(4)
+        Choice5.SelectedItem = GetText(GetText.Length - 1)
     End Sub
 
 #End Region
