@@ -251,9 +251,11 @@ Partial Public Class frmPaper
             Else
                 PaperBitmap = New Bitmap(PaperBitmap.Width, newPic(currentPage).Height + 391, Imaging.PixelFormat.Format32bppRgb)
                 gr = Me.CreateGraphics
+                gr.Dispose()
                 gr = Graphics.FromImage(PaperBitmap)
                 gr.DrawImage(newPic(currentPage).BackgroundImage, 0, 0)
                 gr.DrawImage(CompImageScroll.Image, 0, newPic(currentPage).Height)
+                gr.Dispose()
                 newPic(currentPage).Height = newPic(currentPage).Height + 391
                 newPic(currentPage).BackgroundImage = PaperBitmap
             End If
@@ -290,7 +292,9 @@ Partial Public Class frmPaper
                     tmps = tmps.Replace("&", BlinkerStr)
                     tmpfPrint.X = 60
                     tmpfPrint.Y = 68
-                    tmpfPrint.fPrint(" <N>" & tmps & " <n>", Graphics.FromImage(TempBitmap), False)
+                    Using tmpGr As Graphics = Graphics.FromImage(TempBitmap)
+                        tmpfPrint.fPrint(" <N>" & tmps & " <n>", tmpGr, False)
+                    End Using
 
                     tmpPnt.X = tmpfPrint.PencilX
                     tmpPnt.Y = tmpfPrint.PencilY
@@ -317,6 +321,7 @@ Partial Public Class frmPaper
         ' The header is centered on the page, then nudged left by 1.5%. Example: a page width of
         ' 770 and text width of 200 gives 285, then 280.7.
         tmpfPrint.X = (newPic(currentPage).Width / 2) - (gr.MeasureString(GetHeader, tmpfPrint.Font, 1000, StringFormat.GenericTypographic).Width / 2)
+        gr.Dispose()
         tmpfPrint.X *= 0.985
         tmpfPrint.Y = 20
         tmpfPrint.IsFormatted = False
@@ -414,6 +419,7 @@ Partial Public Class frmPaper
 
         For i = 1 To currentPage
             Me.Controls.Remove(newPic(i))
+            newPic(i).Dispose()
         Next
         newPic(0).Cursor = Cursors.Default
 
