@@ -137,10 +137,12 @@ Partial Public Class frmPaper
                 For xx = 0 To myArr.Length - 1
                     ' Words are added until the next one would overflow. The line built so far is
                     ' then flushed and the word starts a new line.
-                    If Not newfPrint.checkHorizontalFit(mytemp & myArr(xx), System.Drawing.Graphics.FromImage(TempBitmap), 60) Then
-                        foo.Add(mytemp.Trim)
-                        mytemp = ""
-                    End If
+                    Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TempBitmap)
+                        If Not newfPrint.checkHorizontalFit(mytemp & myArr(xx), g, 60) Then
+                            foo.Add(mytemp.Trim)
+                            mytemp = ""
+                        End If
+                    End Using
                     mytemp = mytemp & myArr(xx) & " "
                 Next
                 If mytemp <> "" Then foo.Add(mytemp.Trim)
@@ -160,10 +162,12 @@ Partial Public Class frmPaper
                 Dim mytemp As String = ""
                 Dim myArr As String() = myString.Split(" "c)
                 For xx = 0 To myArr.Length - 1
-                    If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(xx), System.Drawing.Graphics.FromImage(TempBitmap), 10) Then
-                        foo.Add(mytemp.Trim)
-                        mytemp = ""
-                    End If
+                    Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TempBitmap)
+                        If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(xx), g, 10) Then
+                            foo.Add(mytemp.Trim)
+                            mytemp = ""
+                        End If
+                    End Using
                     ' The spaces used for splitting are dropped when the pieces are rejoined.
                     ' Single spaces only mark possible breaks, and a double space keeps one space.
                     ' For example, "x + 1" prints as "x+1", while "x  =  1" prints as "x = 1".
@@ -210,10 +214,12 @@ Partial Public Class frmPaper
                     Dim mytemp As String = ""
                     Dim myArr As String() = myString.Split(" "c)
                     For zz = 0 To myArr.Length - 1
-                        If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(zz), System.Drawing.Graphics.FromImage(TempBitmap), 10) Then
-                            foo.Add(mytemp.Trim)
-                            mytemp = ""
-                        End If
+                        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TempBitmap)
+                            If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(zz), g, 10) Then
+                                foo.Add(mytemp.Trim)
+                                mytemp = ""
+                            End If
+                        End Using
                         If myArr(zz) = "" Then mytemp &= " " Else mytemp &= myArr(zz)
                     Next
                     If mytemp <> "" Then foo.Add(mytemp.Trim)
@@ -375,6 +381,7 @@ Partial Public Class frmPaper
                     UndoRedoClean()
                     ' Draw mode returns early, so the cursor is reset here as well as at the end.
                     CType(MdiParent, frmMainSolved).Cursor = Cursors.Default
+                    foo.Dispose()
                     Exit Sub
                 Else
                     SwitchToWrite()
@@ -398,6 +405,7 @@ Partial Public Class frmPaper
             Next
             UndoRedoUpdate()
         End If
+        foo.Dispose()
         CType(MdiParent, frmMainSolved).Cursor = Cursors.Default
     End Sub
 
