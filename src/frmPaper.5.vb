@@ -341,7 +341,7 @@ Partial Public Class frmPaper
             Dim tmpNode As TreeNode
             Dim c As Integer
             ' The node is found by its Tag, and only the first match is renamed.
-            For c = 0 To CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(0).GetNodeCount(False)
+            For c = 0 To CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(0).GetNodeCount(False) - 1
                 tmpNode = CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(0).Nodes(c)
                 If tmpNode.Tag = Me.Tag Then
                     CType(MdiParent, frmMainSolved).TreeView1.Nodes(0).Nodes(0).Nodes(c).Text = Me.Text
@@ -407,6 +407,7 @@ Partial Public Class frmPaper
         frmP.TextBox1.Text = PrintHeader
         frmP.CheckBox3.Checked = gShowPaperExplanation
         frmP.ShowDialog()
+        frmP.Dispose()
     End Sub
 
     Public Sub DoPrint()
@@ -454,10 +455,11 @@ Partial Public Class frmPaper
                     Dim aLine As String = ""
                     Dim s() As String = newString.Split(" ")
                     Dim j As Integer
+                    Dim g As Graphics = Graphics.FromImage(TempBitmap)
                     For j = 0 To s.Length - 1
                         ' Words are added until the next one would overflow, and then a new line
                         ' is started. An empty token from consecutive spaces adds a single space.
-                        If newfPrint.checkHorizontalFit(aLine & s(j), Graphics.FromImage(TempBitmap), 10) = False Then
+                        If newfPrint.checkHorizontalFit(aLine & s(j), g, 10) = False Then
                             aList.Add(aLine.Trim)
                             aLine = ""
                         End If
@@ -468,6 +470,7 @@ Partial Public Class frmPaper
                         End If
 
                     Next
+                    g.Dispose()
                     If aLine <> "" Then aList.Add(aLine.Trim)
 
                     newString = ""
