@@ -8,7 +8,7 @@ Partial Public Class frmPaper
 
         Dim iObj, iPoint, xLine1, yLine1, xLine2, yLine2, SlopeX, xTargetX, yTargetY, LineCircle As Integer
         Dim xSlopeX, xTarget, yTarget, yStepY, DistCenter, xCircle As Integer
-        Dim ySlopeY, xStepX, xStep, yStep As Single
+        Dim ySlopeY, xStepX, xStep, yStep, walkX, walkY As Single
 
         For iObj = 0 To AllObjects.Count - 1
             For iPoint = 0 To AllObjects(iObj).Point.Length - 1
@@ -139,17 +139,21 @@ Partial Public Class frmPaper
                     ' but not LastSnapLocation.
                     Exit For
                 ElseIf xCircle > 0 Then
+                    walkX = getX
+                    walkY = getY
                     While DistCenter - AllObjects(iObj).Radius > 1
-                        If getX < AllObjects(iObj).Point(0).X Then
-                            getX = getX + xStep
-                        ElseIf getX > AllObjects(iObj).Point(0).X Then
-                            getX = getX - xStep
+                        If walkX < AllObjects(iObj).Point(0).X Then
+                            walkX = walkX + xStep
+                        ElseIf walkX > AllObjects(iObj).Point(0).X Then
+                            walkX = walkX - xStep
                         End If
-                        If getY < AllObjects(iObj).Point(0).Y Then
-                            getY = getY + yStep
-                        ElseIf getY > AllObjects(iObj).Point(0).Y Then
-                            getY = getY - yStep
+                        If walkY < AllObjects(iObj).Point(0).Y Then
+                            walkY = walkY + yStep
+                        ElseIf walkY > AllObjects(iObj).Point(0).Y Then
+                            walkY = walkY - yStep
                         End If
+                        getX = walkX
+                        getY = walkY
                         DistCenter = Math.Sqrt(((getX - AllObjects(iObj).Point(0).X) ^ 2) + ((getY - AllObjects(iObj).Point(0).Y) ^ 2))
                     End While
                     PointClosest.X = getX
