@@ -9,6 +9,7 @@ Partial Public Class frmPaper
         If Not MouseIsDown Then Exit Sub
         'first, put a picture from BufferPic as DrawBitmap as background.
         DrawSurface.BackgroundImage = BufferPic2.BackgroundImage
+        If gr IsNot Nothing Then gr.Dispose()
         gr = Graphics.FromImage(DrawBitmap)
         ' The saved background is copied first so the previous preview frame is erased on every
         ' move.
@@ -27,6 +28,7 @@ Partial Public Class frmPaper
             End If
             ' A 10 by 10 dot centered on the cursor, gray while right-dragging a point.
             gr.FillEllipse(p2, e.X - 5, e.Y - 5, 10, 10)
+            p2.Dispose()
             GoTo Goahead
         End If
 
@@ -119,6 +121,7 @@ Partial Public Class frmPaper
         End If
 
 Goahead:
+        p.Dispose()
         LastMouseX = e.X
         LastMouseY = e.Y
         DrawSurface.BackgroundImage = DrawBitmap
