@@ -421,8 +421,9 @@ Partial Public Class frmPaper
 
             If falseOrTrue1 And falseOrTrue2 Then
                 ' Two roots closer than 50 pixels on both axes are merged into their midpoint and
-                ' reported as a single crossing.
-                If Abs(ix1 - ix2) < 50 And Abs(iy1 - iy2) < 50 Then
+                ' reported as a single crossing, but only while that midpoint lies less than 5
+                ' pixels inside the circle (a near tangent). A real chord keeps both crossings.
+                If Abs(ix1 - ix2) < 50 And Abs(iy1 - iy2) < 50 And radius - Sqrt(((ix1 + ix2) / 2 - cx) ^ 2 + ((iy1 + iy2) / 2 - cy) ^ 2) < 5 Then
                     ix1 = (ix1 + ix2) / 2
                     iy1 = (iy1 + iy2) / 2
                     dist = 1
