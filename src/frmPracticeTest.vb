@@ -57,6 +57,7 @@ Public Class frmPracticeTest
         ' 229.5.
         newfPrint.X = CType(PaperImage.Width / 2 - surface.MeasureString(Text, newfPrint.Font, 1000, StringFormat.GenericTypographic()).Width / 2, Single)
         newfPrint.X = newfPrint.X * 0.985
+        surface.Dispose()
         newfPrint.Y = 14
         newfPrint.IsFormatted = False
         newfPrint.fPrint(Text, PaperImage, PaperBitmap, True)
@@ -165,6 +166,7 @@ Public Class frmPracticeTest
             End If
             CreateNewRow(newfrmTopics.SelectedSubject.id, Getindex, newfrmTopics.DifficultyLevel.SelectedIndex)
         End If
+        newfrmTopics.Dispose()
         CType(MdiParent, frmMainSolved).Cursor = Cursors.Default
     End Sub
     Private Sub EraseLine_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -173,13 +175,16 @@ Public Class frmPracticeTest
         ' cleared at that same index.
         TestTopic.RemoveAt(sender.tag)
         PaperImage.Controls.Remove(NumberCombo(sender.tag))
+        NumberCombo(sender.tag).Dispose()
         ' The slot is set to Nothing first so ResyncArrays drops it and closes the gap.
         Array.Clear(NumberCombo, sender.tag, 1)
         ResyncArrays(NumberCombo)
         PaperImage.Controls.Remove(EraseLineButton(sender.tag))
+        EraseLineButton(sender.tag).Dispose()
         Array.Clear(EraseLineButton, sender.tag, 1)
         ResyncArrays(EraseLineButton)
         PaperImage.Controls.Remove(DifficultyCombo(sender.tag))
+        DifficultyCombo(sender.tag).Dispose()
         Array.Clear(DifficultyCombo, sender.tag, 1)
         ResyncArrays(DifficultyCombo)
         ' When the only row is erased, ResyncArrays leaves the arrays as Nothing, so the Tag loop
@@ -328,6 +333,13 @@ Public Class frmPracticeTest
         TestTopic.Clear()
         TestDifficulty.Clear()
         TestNumber.Clear()
+        If Not NumberCombo Is Nothing Then
+            For rowCount As Integer = 0 To NumberCombo.Length - 1
+                NumberCombo(rowCount).Dispose()
+                DifficultyCombo(rowCount).Dispose()
+                EraseLineButton(rowCount).Dispose()
+            Next
+        End If
         ' The arrays are set to Nothing rather than emptied; CreateNewRow and EraseLine_Click both
         ' handle Nothing.
         NumberCombo = Nothing
@@ -390,6 +402,7 @@ Public Class frmPracticeTest
         NewProb = dialogBox.NewProb
         ProbTopic = dialogBox.ProbTopic
         ExampleProb = dialogBox.ExampleProb
+        dialogBox.Dispose()
         CType(MdiParent, frmMainSolved).MultipleChoiceButton.Enabled = True
         CType(MdiParent, frmMainSolved).PrintTestButton.Enabled = True
         MenuItem8.Enabled = True
