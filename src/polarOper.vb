@@ -76,7 +76,7 @@ Public Class PolarOper
                     cTerm = "-1"
                 End If
                 If cCons = "+" Then
-                    cTerm = "+1"
+                    cCons = "+1"
                 ElseIf cCons = "-" Then
                     cCons = "-1"
                 End If
@@ -99,13 +99,15 @@ Public Class PolarOper
                         [cType] = "A circle is a curve with the equation #r=asin(" & Chr(7) & ")# or #r=acos(n" & Chr(7) & ")#, where #r# is the diameter. If it is #sin# based, the circle is symmetric about #`/2# radians and if its #cos# based, its symmetric about #0# radians."
                     End If
                 ElseIf cTType = "" Then
-                    cEq = "Circle: c=" & cTerm
+                    cEq = "Circle: c=" & cCons
                     [cType] = "The equation is that of a circle centered at the origin, where c is the radius."
                 End If
-                sh.add(cEq, [cType])
-                ' The graph expression uses "T" where the steps use Chr(7), and has every "@" and
-                ' "&" removed.
-                sh.graphInput = cEqTxt.str.Replace(Chr(7), "T").Replace("@", "").Replace("&", "")
+                If cEq <> "" Then
+                    sh.add(cEq, [cType])
+                    ' The graph expression uses "T" where the steps use Chr(7), and has every "@" and
+                    ' "&" removed.
+                    sh.graphInput = cEqTxt.str.Replace(Chr(7), "T").Replace("@", "").Replace("&", "")
+                End If
             End If
         End If
         Return sh
