@@ -189,7 +189,7 @@ Public Class ShapesOper
             ins = "+1/2*" & hei.str & "*" & bas.str
         End If
 
-        sl1.add(ins, "Substitute the value of the base (#b=" & hei.str & "#) and height (#h=" & bas.str & "#) into the formula for the area of a " & shape & ".")
+        sl1.add(ins, "Substitute the value of the base (#b=" & bas.str & "#) and height (#h=" & hei.str & "#) into the formula for the area of a " & shape & ".")
         sl1.merge(simplify(ins))
         Return sl1
     End Function
@@ -486,8 +486,8 @@ Public Class ShapesOper
         sl1.startPoly = "SA="
 
         ' Each slant term is the root of half a base edge squared plus the height squared. With
-        ' l=6, w=8 and h=4 this gives 48 plus 5*6 plus root 32 times 8.
-        ins = len.str & "*" & wid.str & "+~((" & len.str & "/2)^2^+(" & hei.str & ")^2^)~*" & len.str & "+~((" & wid.str & "/2)^2^+(" & hei.str & ")^2^)~*" & wid.str
+        ' l=6, w=8 and h=4 this gives 48 plus root 32 times 6 plus 5*8.
+        ins = len.str & "*" & wid.str & "+~((" & wid.str & "/2)^2^+(" & hei.str & ")^2^)~*" & len.str & "+~((" & len.str & "/2)^2^+(" & hei.str & ")^2^)~*" & wid.str
         sl1.add(ins, "Substitute the values of the length (#l=" & len.str & "#), the width (#w=" & wid.str & "#), and the height (#h=" & hei.str & "#) into the formula for surface area of a pyramid.")
         sl1.merge(simplify(ins))
 
