@@ -626,7 +626,7 @@ Public Class TrigVerifier
         retStep.merge(currStep)
         If (dontFactorExpr And retStep.last <> cTrigTxt.str) Then
 
-            retStep.merge(New TrigPolyOper(retStep.last, probInfo, False, False, False, False, False, False).simplify())
+            currStep = New TrigPolyOper(retStep.last, probInfo, False, False, False, False, False, False).simplify()
             retStep.merge(currStep)
             interTrigTxt = New TrigPolyStr(retStep.last)
             retStep.merge(New TrigPolyOper(retStep.last, probInfo, False, False, True, False, False, False).simplify())
@@ -663,6 +663,7 @@ Public Class TrigVerifier
         If (temporaryStr.numberOfTerms = 1 And temporaryStr.hasFraction) Then
 
 
+            interTrigTxt = New TrigPolyStr(temporaryStr.str)
             call1 = replacer.replaceOutExpr(New ComplexPolyStr(temporaryStr.str))
             retStep.merge(New ComplexPolyOper(call1, probInfo, False, False, True, False, False, False, False, False, False, _
                                     False, False).divideExpr(False))
@@ -837,9 +838,9 @@ Public Class TrigVerifier
                 Return retStep
 
             Else
-                ' With no match, cTrigTxt keeps the combined form rather than savedTxt, so later
-                ' strategies in verify start from it.
-                cTrigTxt = New TrigPolyStr(currStep.last)
+                ' With no match, cTrigTxt is restored to savedTxt, so later strategies in verify
+                ' start from the original left side.
+                cTrigTxt = New TrigPolyStr(savedTxt)
 
 
             End If
@@ -879,6 +880,7 @@ Public Class TrigVerifier
                     ' Each placeholder produced by replaceOutExpr is tried in turn as the divisor.
                     For Each vari As String In replacer.used
 
+                        currStep = New StepHolder(Nothing)
                         leftSide = ""
                         rightSide = ""
                         insert = "("
@@ -941,6 +943,7 @@ Public Class TrigVerifier
     ''' </summary>
     Private Function factorVerify(ByVal starting As String) As StepHolder
         Dim retStep As New StepHolder(Nothing)
+        interTrigTxt = New TrigPolyStr(starting)
         retStep = factor()
         If (retStep.last <> "" And cTrigTxt.str <> retStep.last) Then
             If (checkIfDone(retStep.last)) Then
@@ -951,7 +954,7 @@ Public Class TrigVerifier
                                 False, True, True, False, False, False).simplify())
                 If Not (checkIfDone(retStep.last)) Then
                     ' The nested verifier has noRecursive = True, so it never swaps sides.
-                    retStep = New TrigVerifier(retStep.last & "=" & cTrigEqTxt.rightSide.str, probInfo, True).verify
+                    retStep.merge(New TrigVerifier(retStep.last & "=" & cTrigEqTxt.rightSide.str, probInfo, True).verify)
                     If (checkIfDone(retStep.last)) Then
                         Return retStep
                     End If
