@@ -220,6 +220,26 @@ Public Class SolveTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A word problem is split into words and math pieces (ProblemBreakdown, with markers) by the
+    ''' translator's rules; a rule that merges three tags gives one piece.
+    ''' </summary>
+    <Theory>
+    <InlineData("solve x=1,y=2", "solve @x=1@,@y=2@")>
+    <InlineData("add 3 12/5", "add @3;12/5@")>
+    <InlineData("x = 5", "@x=5@")>
+    Public Sub AWordProblemIsSplitIntoItsMathPieces(ByVal typed As String, ByVal pieces As String)
+        Dim saved As New ArrayList(gTranslations)
+        Try
+            gTranslations.Clear()
+            gTranslations.Add("reduce;;VAR EQ EX;;x;;EQ")
+            Assert.Equal(pieces, New WordProblemTranslator("reduce").breakdown(typed, True, False))
+        Finally
+            gTranslations.Clear()
+            gTranslations.AddRange(saved)
+        End Try
+    End Sub
+
 End Class
 
 ''' <summary>
