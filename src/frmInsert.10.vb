@@ -1094,7 +1094,8 @@ Partial Public Class frmInsert
     Private Sub Matrix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Matrix.Click
         Dim temp As String = ""
 
-        If Char.IsNumber(CChar(RowValue.Text)) = True And Char.IsNumber(CChar(ColumnValue.Text)) = True Then
+        Dim rows, columns As Integer
+        If Char.IsNumber(CChar(RowValue.Text)) = True And Char.IsNumber(CChar(ColumnValue.Text)) = True AndAlso Integer.TryParse(RowValue.Text, rows) AndAlso Integer.TryParse(ColumnValue.Text, columns) Then
             If CInt(RowValue.Text) > 0 And CInt(ColumnValue.Text) > 0 Then
                 For i As Integer = 1 To CInt(RowValue.Text)
                     If i > 1 Then temp &= "_"
