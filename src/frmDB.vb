@@ -467,7 +467,9 @@ Public Class frmDB
             Dim avgParts() As String = AverageLabel.Text.Split(" ")
             AddLegend = AddLegend & vbNewLine & "Average: " & avgParts(avgParts.Length - 1)
         End If
-        GlobalPrintPage(sender, e, New Font("Microsoft Sans Serif", 12), Color.Black, AddLegend, BarGraph.Image, PrintHeader, PrintHeaderFirstPageOnly, PrintFooter, False)
+        Using printFont As New Font("Microsoft Sans Serif", 12)
+            GlobalPrintPage(sender, e, printFont, Color.Black, AddLegend, BarGraph.Image, PrintHeader, PrintHeaderFirstPageOnly, PrintFooter, False)
+        End Using
 
         If BackAva Then
             BarGraph.BackgroundImage = TempImage

@@ -1126,7 +1126,9 @@ Partial Public Class frmGraph
             Next
         End If
         If printThis = "" Then printThis = " "
-        GlobalPrintPage(sender, e, New Font("GalmevexFont", 12), Color.Black, printThis, GraphBitmap, PrintHeader, PrintHeaderFirstPageOnly, PrintFooter, False)
+        Using printFont As New Font("GalmevexFont", 12)
+            GlobalPrintPage(sender, e, printFont, Color.Black, printThis, GraphBitmap, PrintHeader, PrintHeaderFirstPageOnly, PrintFooter, False)
+        End Using
     End Sub
 
     Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
