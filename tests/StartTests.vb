@@ -70,6 +70,16 @@ Public Class StartTests
                 Next
             Next
             Assert.True(inked > 50, "nothing drawn where the input is written")
+            ' Up with the caret at the end finds no fraction to move to; a typed "&" is dropped
+            ' where it was typed.
+            Dim input As TextBox = CType(Find(main, "TextBox4"), TextBox)
+            input.SelectionStart = input.Text.Length
+            main.GetType().GetMethod("TextBox4_KeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {input, New KeyEventArgs(Keys.Up)})
+            Assert.Equal(9, input.SelectionStart)
+            input.SelectionStart = 2
+            input.SelectedText = "&"
+            Assert.Equal("2x^2+3x-5", input.Text)
+            Assert.Equal(2, input.SelectionStart)
         Finally
             answer.Stop()
             answer.Dispose()
