@@ -121,6 +121,14 @@ Public Class QuickInsertTests
                 Assert.Contains("Inserting this object will erase the current problem.", messages())
                 Assert.Equal("x[2]", input.Text)
 
+                ' A row count that only starts with a digit is no whole number.
+                CType(Find(qi, "TableRowValue"), TextBox).Text = "3a"
+                Click(Find(qi, "Table"))
+                CType(Find(qi, "RowValue"), TextBox).Text = "2a"
+                Click(Find(qi, "Matrix"))
+                Assert.EndsWith("Please enter a whole number. Please enter a whole number. ", messages())
+                Assert.Equal("x[2]", input.Text)
+
                 ' Auto-hide parks the palette at the bottom of the page and a second click brings it back.
                 Click(Find(qi, "AutoHideButton"))
                 Assert.Equal(0, qi.Left)
