@@ -99,6 +99,7 @@ Public Class OptionsGlossaryTests
     <InlineData("2.5", False)>
     <InlineData("-1", False)>
     <InlineData("x+", False)>
+    <InlineData("99999999999", False)>
     Public Sub RoundingDigitsMustBeAWholeNumberFrom0To9(ByVal digits As String, ByVal accepted As Boolean)
         gRoundVar = 2
         Dim options As frmOptions = OkWith(Sub(o) Ctl(o, "RoundVarText").Text = digits)
