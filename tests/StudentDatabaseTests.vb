@@ -97,6 +97,8 @@ Public Class StudentDatabaseTests
     <Fact>
     Public Sub CreatedStudentsAreListedForSignIn()
         Create("Bob")
+        ' A notes row that a failed delete left behind does not stop the name.
+        Assert.True(ExecuteSQL("INSERT INTO UserNotes (UserName) VALUES ('Ann')"))
         Create("Ann")
         Assert.Equal({"Bob has been created successfully!", "Ann has been created successfully!"}, Said.ToArray())
         Assert.Equal({"Ann"}, Rows("SELECT UserName FROM UserNotes WHERE UserName = 'Ann'"))
