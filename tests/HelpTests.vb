@@ -69,6 +69,23 @@ Public Class HelpTests
         End Using
     End Sub
 
+    ' Check for updates sends the date whatever separators the short date format uses.
+    <Fact>
+    Public Sub CheckForUpdatesOpensTheUpdatePage()
+        Dim saved As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Using main As New frmMainSolved
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ru-RU")
+                main.GetType().GetMethod("MenuItem83_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {main, EventArgs.Empty})
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = saved
+            End Try
+            Using frm As frmBrowser = Application.OpenForms.OfType(Of frmBrowser)().Last()
+                Assert.EndsWith("?sta=" & CLng(Today.ToString("ddMMyyyy")) * 2, frm.Controls.Find("FlatComboBox6", True)(0).Text)
+            End Using
+        End Using
+    End Sub
+
     ' "Default Browser >>" hands the window's address to the system's browser; BROWSER names a
     ' script that writes down what it is given.
     <Fact>
