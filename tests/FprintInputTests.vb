@@ -38,4 +38,22 @@ Public Class FprintInputTests
         Assert.Equal("<Z>DRAW[SPACE]a[SPACE]b<z> c", New clsFprint().InTagSpaceReplace("<Z>DRAW a b<z> c"))
     End Sub
 
+    ' Text drawn after a figure or a fraction goes on where it goes after the same layout written
+    ' another way: a triangle given one angle is drawn whole, an element entry ends past its widest
+    ' label, and a letter e is not taken for an exponent tag.
+    <Theory>
+    <InlineData("<G>triangle,60<g>x", "<G>triangle,60,<g>x")>
+    <InlineData("<Z>ELEMENT,1,H,Hydrogen<z>x", "<Z>ELEMENT,1,H<z>x")>
+    <InlineData("<F>e<E><F>1/2<f><e>/100<f>", "<F>x<E><F>1/2<f><e>/100<f>")>
+    Public Sub DrawnTextGoesOnAfterTheLayout(drawn As String, sameLayout As String)
+        Dim ends As New List(Of Drawing.Point)
+        For Each text As String In {sameLayout, drawn}
+            Using page As New Drawing.Bitmap(1000, 800), g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+                Dim fp As New clsFprint With {.X = 20, .Y = 300}
+                ends.Add(fp.fPrint(text, g))
+            End Using
+        Next
+        Assert.Equal(ends(0), ends(1))
+    End Sub
+
 End Class
