@@ -101,6 +101,33 @@ Public Class StepHolderTests
         Assert.Equal("A<N>B<n>", r.step(1))
         Assert.Equal("x=2", r.step(2))
         Assert.Equal("Simplify.", r.explText(2))
+        ' A closing text run has no sub-steps (the deeper step belongs to "x=2").
+        h = New StepHolder(Nothing)
+        h.add("x+1=3", "Start.", 1)
+        h.add("x=3-1", "Subtract 1 from each side.", 2)
+        h.add("x=2", "Simplify.", 1)
+        h.add("Done", "", 1) : h.setLastAsTextOnly()
+        h.noGraphOverride = True
+        r = New StepResults(False, ProductInfo, h, 1, 0, False)
+        Assert.True(r.hasExtraSteps(1))
+        Assert.False(r.hasExtraSteps(2))
+    End Sub
+
+    ''' <summary>
+    ''' A practice-test question gets the number of choices asked for, and a made-up choice keeps
+    ''' the answer's exponents.
+    ''' </summary>
+    <Fact>
+    Public Sub PracticeChoicesAreTheNumberAskedAndKeepExponents()
+        Dim h As New StepHolder(Nothing)
+        h.add("x=2", "Solve.", 1)
+        h.noGraphOverride = True
+        h.altAnswers = New ArrayList From {"x=3", "x=4", "x=5", "x=6"}
+        Assert.Equal(3, New StepResults(False, ProductInfo, h, 1, 3, True).altAnswers.Count)
+        h = New StepHolder(Nothing)
+        h.add("x<E>2<e>", "Simplify.", 1)
+        h.noGraphOverride = True
+        Assert.Contains("<E>2<e>", CStr(New StepResults(False, ProductInfo, h, 1, 1, True).altAnswers(0)))
     End Sub
 
     ''' <summary>
