@@ -11,6 +11,7 @@ Public Class EngineQuadraticComplexTests
     <InlineData("100", "2x<E>2<e>+3x-2=0", "x=<F>1/2<f>,-2")>
     <InlineData("112", "x<E>2<e>+6x-7=0", "x=1,-7")>
     <InlineData("102", "x<E>2<e>+x-12=0", "x=-4,3")>
+    <InlineData("102", "(x-2)(x<E>2<e>-4)=0", "x=2,-2")>
     <InlineData("252", "x<E>2<e>-5x", "c=<F>25/4<f>")>
     <InlineData("1501", "<F>5/(2+i)<f>", "2-i")>
     <InlineData("1501", "<F>3i/(1+i)<f>", "<F>3(1+i)/2<f>")>
