@@ -388,7 +388,7 @@ Partial Public Class clsFprint
                             tempString = tempString.Remove(tempInt - 1, 2).Insert(tempInt - 1, "<Z>ISET,")
                         End If
                         tempString = tempString.Remove(tempInt3 + 6, 1).Insert(tempInt3 + 6, "<z>")
-                        tempInt += 10
+                        tempInt += 6
                         Exit For
                     ElseIf tempString.Chars(tempInt3) = "_" Then
                         tempString = tempString.Remove(tempInt3, 1)
@@ -437,7 +437,7 @@ Partial Public Class clsFprint
                             tempString = tempString.Remove(tempInt - 1, 2).Insert(tempInt - 1, "<Z>table,")
                         End If
                         tempString = tempString.Remove(tempInt3 + 7, 1).Insert(tempInt3 + 7, "<z>")
-                        tempInt += 11
+                        tempInt += 7
                         Exit For
                     ElseIf tempString.Chars(tempInt3) = "_" Then
                         tempString = tempString.Remove(tempInt3, 1)
