@@ -33,6 +33,25 @@ Public Class FprintInputTests
         Assert.Equal(spaced, New clsFprint().ProblemSpacer(stepText))
     End Sub
 
+    ''' <summary>
+    ''' Typed text gets its tags as the solver's words do (Problem.changeOnce).
+    ''' </summary>
+    <Theory>
+    <InlineData("|x|(x+1)=2", "|x|(x+1)=2")>
+    <InlineData("(x+1)|x|=2", "(x+1)|x|=2")>
+    <InlineData("(x+1)x=2", "(x+1)*x=2")>
+    <InlineData("x<2;1/3", "x<<J>2,<F>1/3<f><j>")>
+    <InlineData("3!+[1+2]=9", "3!+[1+2]=9")>
+    <InlineData("B[B[1],2]+B[3]", "<Z>SET,<Z>SET,1<z>,2<z>+<Z>SET,3<z>")>
+    <InlineData("~2^3:x", "<R><I>2<E>3<e><i>x<r>")>
+    <InlineData("fog(x)=hof", "<O>fogmode,fog<o>(x)=<O>fogmode,hof<o>")>
+    Public Sub TypedTextGetsItsTags(typed As String, tagged As String)
+        Dim fp As New clsFprint With {.AllowedBegin = "", .AllowedPhrases = "", .Explanation = "",
+            .AllowedKeyString = "1234567890abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ()[]./*+-^~,`|{<>=?:&_%!;"}
+        Dim s As String = fp.InsertCTags(fp.InsertMTags(fp.InsertETags(fp.InsertRTags(fp.InsertJTags(fp.InsertFTags(fp.InsertQMarks(fp.InsertAbs(typed)), True, True)), True), True)))
+        Assert.Equal(tagged, fp.AbsCleanup(fp.InsertNTags(fp.InsertSTags(fp.InsertOTags(s, True)))))
+    End Sub
+
     <Fact>
     Public Sub DrawingTagsKeepTheirSpaces()
         Assert.Equal("<Z>DRAW[SPACE]a[SPACE]b<z> c", New clsFprint().InTagSpaceReplace("<Z>DRAW a b<z> c"))
