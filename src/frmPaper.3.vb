@@ -250,8 +250,6 @@ Partial Public Class frmPaper
                 Me.Update()
             Else
                 PaperBitmap = New Bitmap(PaperBitmap.Width, newPic(currentPage).Height + 391, Imaging.PixelFormat.Format32bppRgb)
-                gr = Me.CreateGraphics
-                gr.Dispose()
                 gr = Graphics.FromImage(PaperBitmap)
                 gr.DrawImage(newPic(currentPage).BackgroundImage, 0, 0)
                 gr.DrawImage(CompImageScroll.Image, 0, newPic(currentPage).Height)
@@ -286,21 +284,21 @@ Partial Public Class frmPaper
 
 
                 tmpfPrint.Font = newfPrint.Font
+                Dim tmpGr As Graphics = Graphics.FromImage(TempBitmap)
                 For i As Integer = 0 To BuildStr.Length
                     tmps = BuildStr.Insert(i, "&")
                     tmps = FixInput(tmps, False, True)
                     tmps = tmps.Replace("&", BlinkerStr)
                     tmpfPrint.X = 60
                     tmpfPrint.Y = 68
-                    Using tmpGr As Graphics = Graphics.FromImage(TempBitmap)
-                        tmpfPrint.fPrint(" <N>" & tmps & " <n>", tmpGr, False)
-                    End Using
+                    tmpfPrint.fPrint(" <N>" & tmps & " <n>", tmpGr, False)
 
                     tmpPnt.X = tmpfPrint.PencilX
                     tmpPnt.Y = tmpfPrint.PencilY
                     BuildStrHash.Add(i, tmpPnt)
 
                 Next
+                tmpGr.Dispose()
             End If
 
         Else

@@ -134,17 +134,17 @@ Partial Public Class frmPaper
                 Dim xx As Integer
                 Dim mytemp As String = ""
                 Dim myArr As String() = NewProb.results.explText(currentStep).Split(" "c)
+                Dim g As Graphics = Graphics.FromImage(TempBitmap)
                 For xx = 0 To myArr.Length - 1
                     ' Words are added until the next one would overflow. The line built so far is
                     ' then flushed and the word starts a new line.
-                    Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TempBitmap)
-                        If Not newfPrint.checkHorizontalFit(mytemp & myArr(xx), g, 60) Then
-                            foo.Add(mytemp.Trim)
-                            mytemp = ""
-                        End If
-                    End Using
+                    If Not newfPrint.checkHorizontalFit(mytemp & myArr(xx), g, 60) Then
+                        foo.Add(mytemp.Trim)
+                        mytemp = ""
+                    End If
                     mytemp = mytemp & myArr(xx) & " "
                 Next
+                g.Dispose()
                 If mytemp <> "" Then foo.Add(mytemp.Trim)
                 For xx = 0 To foo.Count - 1
                     writePage(CStr(foo(xx)), True, False, False)
@@ -161,18 +161,18 @@ Partial Public Class frmPaper
                 Dim xx As Integer
                 Dim mytemp As String = ""
                 Dim myArr As String() = myString.Split(" "c)
+                Dim g As Graphics = Graphics.FromImage(TempBitmap)
                 For xx = 0 To myArr.Length - 1
-                    Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TempBitmap)
-                        If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(xx), g, 10) Then
-                            foo.Add(mytemp.Trim)
-                            mytemp = ""
-                        End If
-                    End Using
+                    If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(xx), g, 10) Then
+                        foo.Add(mytemp.Trim)
+                        mytemp = ""
+                    End If
                     ' The spaces used for splitting are dropped when the pieces are rejoined.
                     ' Single spaces only mark possible breaks, and a double space keeps one space.
                     ' For example, "x + 1" prints as "x+1", while "x  =  1" prints as "x = 1".
                     If myArr(xx) = "" Then mytemp &= " " Else mytemp &= myArr(xx)
                 Next
+                g.Dispose()
                 If mytemp <> "" Then foo.Add(mytemp.Trim)
                 For xx = 0 To foo.Count - 1
                     writePage(CStr(foo(xx)), True, False, False)
@@ -213,15 +213,15 @@ Partial Public Class frmPaper
                     Dim zz As Integer
                     Dim mytemp As String = ""
                     Dim myArr As String() = myString.Split(" "c)
+                    Dim g As Graphics = Graphics.FromImage(TempBitmap)
                     For zz = 0 To myArr.Length - 1
-                        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TempBitmap)
-                            If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(zz), g, 10) Then
-                                foo.Add(mytemp.Trim)
-                                mytemp = ""
-                            End If
-                        End Using
+                        If Not newfPrint.checkHorizontalFit(mytemp & "" & myArr(zz), g, 10) Then
+                            foo.Add(mytemp.Trim)
+                            mytemp = ""
+                        End If
                         If myArr(zz) = "" Then mytemp &= " " Else mytemp &= myArr(zz)
                     Next
+                    g.Dispose()
                     If mytemp <> "" Then foo.Add(mytemp.Trim)
                     myString = ""
                     For zz = 0 To foo.Count - 1
