@@ -1,5 +1,5 @@
 ''' <summary>
-''' Module imported by EquationOper.11.vb. Nothing in it is used.
+''' Module imported by EquationOper.PlusMinus.vb. Nothing in it is used.
 ''' </summary>
 Public Module Constants
 End Module

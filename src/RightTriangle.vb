@@ -1,5 +1,5 @@
 ''' <summary>
-''' Base of EquationOper (see EquationOper15.vb). It places EquationOper under OperBase, so that an
+''' Base of EquationOper (see EquationOper.SlopeIntercept.vb). It places EquationOper under OperBase, so that an
 ''' EquationOper can be used through IOperations (SimplePolyOper.checkBounds calls
 ''' completeTheSquare that way).
 ''' </summary>

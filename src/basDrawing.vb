@@ -1,7 +1,7 @@
 Imports System.Runtime.CompilerServices
 
 ''' <summary>
-''' clsFprint.3.vb and clsFprint.7.vb, which import this, draw its symbols with Single and Double arithmetic mixed, such as
+''' clsFprint.Symbols.vb and clsFprint.Matrix.vb, which import this, draw its symbols with Single and Double arithmetic mixed, such as
 ''' Y + Height / 1.35. These take such Double coordinates to the Single overloads of Graphics.
 ''' </summary>
 Namespace FprintDrawing

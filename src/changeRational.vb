@@ -1,5 +1,5 @@
 ''' <summary>
-''' Module imported by EquationOper.14.vb. Nothing in it is used.
+''' Module imported by EquationOper.Quadratic.vb. Nothing in it is used.
 ''' </summary>
 Public Module changeRational
 End Module

@@ -2,7 +2,7 @@ Partial Public Class frmOptions
     Inherits System.Windows.Forms.Form
 
     ' The opening piece of the designer file: the components container, the fields of the controls
-    ' that InitializeComponent (frmOptions.2.designer.vb) creates but no other piece declares, the
+    ' that InitializeComponent (frmOptions.OptionScreens.Designer.vb) creates but no other piece declares, the
     ' constructor and Dispose.
 
     Public Sub New()
