@@ -28,7 +28,7 @@ Public Class SolveTests
     End Function
 
     ''' <summary>
-    ''' One problem per chapter whose engine is in the first commit, through the topic's solve
+    ''' One problem per chapter whose engine is this program's own (not a stand-in), through the topic's solve
     ''' method: the last step is the answer at every detail level.
     ''' </summary>
     <Theory>
