@@ -1,8 +1,0 @@
-Partial Public Class frmPaper
-    Inherits System.Windows.Forms.Form
-
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-End Class
