@@ -222,8 +222,8 @@ Public Class SolutionSet
                 Dim tSet As New SolutionSet '6/5/06 7:42 pm.
                 Dim tSet2 As New SolutionSet
                 Dim tSetout As SolutionSet
-                If _noSolution Then
-                    tSetout = New SolutionSet("No Solution")
+                If _noSolution Or getInequality = "No Solution" Then
+                    tSetout = New SolutionSet("-Infinity", "Infinity", _var)
                     Return tSetout
                 Else
                     Dim eq As New MultiIneqStr(Me.getInequality)
@@ -239,7 +239,7 @@ Public Class SolutionSet
                         Return tSet.getUnion(tSet2)
                     Else
                         Dim opEquality As New EquationStr(Me.getInequality)
-                        Dim tInequality As String = opEquality.leftSide.str & opEquality.flipEqual & opEquality.rightSide.str
+                        Dim tInequality As String = opEquality.leftSide.str & changeEqual(opEquality.flipEqual) & opEquality.rightSide.str
                         'That should do it...
                         Return New SolutionSet(tInequality)
                     End If

@@ -115,6 +115,29 @@ Public Class EngineLinesSystemsTests
         Assert.Equal("-2<x<3", s.getInequality)
     End Sub
 
+    ''' <summary>
+    ''' The complement of a set: a bound left out of the set is in its complement, and an empty
+    ''' set's complement is every real number.
+    ''' </summary>
+    <Theory>
+    <InlineData("x<5", "x>=5")>
+    <InlineData("x>=-2", "x<-2")>
+    <InlineData("x<-2 or x>2", "-2<=x<=2")>
+    <InlineData("No Solution", "All Real Numbers")>
+    <InlineData("2<y<-3", "All Real Numbers")>
+    Public Sub ComplementOfASet(ByVal typed As String, ByVal answer As String)
+        Assert.Equal(answer, New SolutionSet(typed).opposite.getInequality)
+    End Sub
+
+    ''' <summary>
+    ''' A square root is defined where its radicand is not negative, so the domain keeps the ends
+    ''' where the radicand is zero.
+    ''' </summary>
+    <Fact>
+    Public Sub TheDomainOfARootKeepsItsEnds()
+        Assert.Equal("-2<=x<=2", SolveTests.Solve("201", "<R>-x<E>2<e>+4<r>").results.answer)
+    End Sub
+
     <Theory>
     <InlineData("402", "<O>f,x<o>=2x+3,x=4", "<O>f,4<o>=11")>
     <InlineData("450", "<O>f,x<o>=2x+3,<O>g,x<o>=x<E>2<e>,(f+g)(x)", "(f+g)(x)=x<E>2<e>+2x+3")>
