@@ -629,7 +629,7 @@ Partial Public Class Example
             Case "area_square"
                 tempCB = areaVolume("A", "R", 2, True)
             Case "perim_square"
-                tempCB = areaVolume("A", "R", 2, False)
+                tempCB = areaVolume("A", "R", 2, True)
             Case "area_circle"
                 tempCB = areaVolume("A", "C", 1, False)
             Case "circum_circle"

@@ -274,6 +274,8 @@ Partial Public Class Example
             trigStr = "sin"
         ElseIf trigNum = 2 Then
             trigStr = "cos"
+        Else
+            trigStr = "tan"
         End If
 
         trigCoef = getRand(1, 4)
@@ -379,7 +381,7 @@ Partial Public Class Example
         If getRandBool() Then
             total = total & angle1 & "," & "90" & ",,"
         Else
-            total = total & "," & angle2 & "," & "90" & ","
+            total = total & "," & "90" & "," & angle2 & ","
         End If
 
         total = total & ",,]"
@@ -432,6 +434,8 @@ Partial Public Class Example
             oneStr = "sec"
         End If
 
+        b = getRand(1, Me.complexity)
+
         ' Fixed exact values are used at complexity 1, and at complexity 2 except for tan and cot.
         If complexity = 1 Or (complexity = 2 And Not (oneStr = "tan" Or oneStr = "cot")) Then
             Select Case getRand(0, 5)
@@ -449,8 +453,6 @@ Partial Public Class Example
         Else
             oneNum = getRand(Rnd() * b, 2)
         End If
-
-        b = getRand(1, Me.complexity)
 
         oneStr = oneStr & "(" & b & ")"
 

@@ -121,4 +121,26 @@ Public Class ExampleTests
         Assert.InRange(rows, level, level + 1)
     End Sub
 
+    ''' <summary>
+    ''' Styles that no Algebra 2 topic names, set on the subject directly: a square's perimeter
+    ''' has equal sides, every triple-angle term names its function, and a right triangle with
+    ''' one angle given has its right angle in the second place (C).
+    ''' </summary>
+    <Fact>
+    Public Sub StyleGivesItsForm()
+        Dim forms As New Dictionary(Of String, String) From {
+            {"perim_square", "^A\[R,(\d+),\1\]$"},
+            {"triple_angle_formula", "^(\+?\d*(sin|cos|tan)\(\d+[xyzT]\))+$"},
+            {"find_angle_given_angle", "^T\[[\d.]*,90,[\d.]*,,,\]$"}}
+        For Each style As String In forms.Keys
+            For seed As Integer = 0 To 29
+                Dim subj As New Subject("202", False, Algebra2())
+                Dim data As Object = GetType(Subject).GetField("subjData", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(subj)
+                data.GetType().GetField("_example", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(data, style)
+                Dim ex As New Example(subj, seed) With {.complexity = 1 + seed Mod 3}
+                Assert.Matches(forms(style), ex.generate())
+            Next
+        Next
+    End Sub
+
 End Class
