@@ -233,7 +233,7 @@ Public Class RectangleOper
     Private cReTxt As RectangleStr
     Public Sub New(ByRef topLevel As DrawingStr, ByVal pInfo As ProblemInfo)
         MyBase.New(topLevel, pInfo)
-        cReTxt.topLevel = topLevel
+        If cReTxt IsNot Nothing Then cReTxt.topLevel = topLevel
         probInfo = pInfo
     End Sub
     Public Sub New(ByRef rect As RectangleStr, ByRef topLevel As DrawingStr, ByVal pInfo As ProblemInfo)
@@ -365,7 +365,7 @@ Partial Public Class SquareOper
     Private cSqTxt As SquareStr
     Public Sub New(ByRef topLevel As DrawingStr, ByVal pInfo As ProblemInfo)
         MyBase.New(topLevel, pInfo)
-        cSqTxt.topLevel = topLevel
+        If cSqTxt IsNot Nothing Then cSqTxt.topLevel = topLevel
         probInfo = pInfo
     End Sub
     Public Overloads Sub prove()
