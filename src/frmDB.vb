@@ -70,10 +70,14 @@ Public Class frmDB
                 AdminButton.Visible = True
                 IsAdmin = True
             Else
-                ' The student combo stays hidden at x = 0, so the average label moves into its
-                ' place.
+                ' The student combo at x = 0 is hidden, so the average label moves into its
+                ' place. The admin view is closed in case an admin used the form before.
+                FlatComboBox4.Visible = False
+                ClassAverageLabel.Visible = False
                 AverageLabel.Left = 0
                 AdminButton.Visible = False
+                IsAdmin = False
+                If PanelMain2.Visible Then SwitchMode()
             End If
             myArr.Clear()
             myStr = "SELECT AVG(UserScore) FROM UserRecords WHERE 1 = 1"
@@ -281,13 +285,14 @@ Public Class frmDB
     End Function
 
     ''' <summary>
-    ''' Removes the bar controls from the previous draw before new ones are added.
+    ''' Removes and disposes the bar controls from the previous draw before new ones are added.
     ''' </summary>
     Private Sub ClearPics()
         Dim i As Integer
         If NewPic Is Nothing = False Then
             For i = 0 To NewPic.Length - 1
                 BarGraph.Controls.Remove(NewPic(i))
+                NewPic(i).Dispose()
             Next
         End If
     End Sub
@@ -459,7 +464,7 @@ Public Class frmDB
         AddLegend = ""
         If PrintLegend Then
             AddLegend = FlatComboBox1.Text & " - " & DifficultyLevel.Text & vbNewLine & vbNewLine & "<U>Score (%)<u><T>200<t><U>Date/Time<u>" & vbNewLine
-            For myStrProgPosition As Integer = 0 To DataGrid1.VisibleRowCount - 1
+            For myStrProgPosition As Integer = 0 To NewArray.Count - 1
                 AddLegend = AddLegend & DataGrid1(myStrProgPosition, 0) & "<T>200<t>" & DataGrid1(myStrProgPosition, 1)
                 AddLegend = AddLegend & vbNewLine
             Next

@@ -180,6 +180,54 @@ Public Class StudentDatabaseTests
     End Sub
 
     <Fact>
+    Public Sub AfterAnAdminAStudentWhoIsNotSeesOnlyTheirOwnData()
+        Create("Ann")
+        Create("Bob")
+        Assert.True(ExecuteSQL("UPDATE Users SET UserAdmin = 0 WHERE UserName = 'Bob'"))
+        CurrentUser = "Ann"
+        Using data As New frmDB
+            Answering(Sub() data.Show())
+            Press(data, "AdminButton")
+            CurrentUser = "Bob"
+            Answering(Sub() data.RefreshAll())
+            Assert.False(Find(data, "FlatComboBox4").Visible)
+            Assert.False(Find(data, "PanelMain2").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RedrawingTheGraphDisposesTheOldBars()
+        Create("Ann")
+        Record("Ann", "Polynomials", "Beginner", 90, "'18/20'")
+        CurrentUser = "Ann"
+        Using data As New frmDB
+            Answering(Sub() data.Show())
+            Dim bars As Control() = Find(data, "BarGraph").Controls.Cast(Of Control)().ToArray()
+            Answering(Sub() data.RefreshAll())
+            Assert.True(bars.Single().IsDisposed)
+        End Using
+    End Sub
+
+    ''' <summary>The printed score list holds every score, not only the rows the grid shows.</summary>
+    <Fact>
+    Public Sub PrintListsEveryScore()
+        Create("Ann")
+        For i As Integer = 1 To 30
+            Record("Ann", "Polynomials", "Beginner", i, "'" & i & "/30'")
+        Next
+        CurrentUser = "Ann"
+        Using data As New frmDB, page As New Drawing.Bitmap(827, 1169), g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+            Answering(Sub() data.Show())
+            Dim doc As New Drawing.Printing.PrintDocument With {.PrintController = New Drawing.Printing.PreviewPrintController}
+            GlobalBeginPrint()
+            GetType(frmDB).GetMethod("PrintDocument1_PrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(data, {doc, New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(100, 100, 627, 969), New Drawing.Rectangle(0, 0, 827, 1169), New Drawing.Printing.PageSettings)})
+            GlobalEndPrint()
+        End Using
+        Dim lines As ArrayList = GetType(frmDB).Assembly.GetType("algebra2Solved06.basEffects").GetField("printerArrayList", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Assert.Contains(lines.Cast(Of String)(), Function(l) l.StartsWith("30 (30/30)<T>"))
+    End Sub
+
+    <Fact>
     Public Sub DifficultyFilterAppliesToTheStudentAndClassAverages()
         Create("Ann")
         Create("Bob")
