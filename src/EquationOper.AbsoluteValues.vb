@@ -254,6 +254,7 @@ Partial Public Class EquationOper
             Dim isAlwaysTrue As Boolean
             Dim currSR As SolutionSet
             Dim currSS As String
+            Dim trueSets As New ArrayList
             'Solve each part of the system
             j = 0
             For Each f In outStr
@@ -289,10 +290,20 @@ Partial Public Class EquationOper
                 solEq = New EquationStr(solutionOfSystem(i))
                 currSS = solEq.rightSide.str
 
-                ' An always-true piece is only reported when no other interval contributes a value
-                ' to combSol.
+                ' An always-true piece of an equation solves it over its whole interval, and at the
+                ' interval's left end too, where both (continuous) sides meet the piece before.
+                ' Touching always-true pieces make one interval.
                 If InStr(solutionOfSystem(i), "Always True") > 0 Then
                     isAlwaysTrue = True
+                    If Me.cEqTxt.equal = "=" Then
+                        If trueSets.Count > 0 AndAlso trueSets(trueSets.Count - 1).rightBound = currSR.leftBound Then
+                            trueSets(trueSets.Count - 1).rightBound = currSR.rightBound
+                            trueSets(trueSets.Count - 1).rightInclusive = currSR.rightInclusive
+                        Else
+                            currSR.leftInclusive = True
+                            trueSets.Add(currSR)
+                        End If
+                    End If
                 ElseIf InStr(solutionOfSystem(i), "No Solution") <= 0 And Not solEq.hasImag Then
                     ' A comma list holds several roots for one piece. Each is checked against that
                     ' piece's interval separately.
@@ -334,7 +345,21 @@ Partial Public Class EquationOper
 
             Next
 
-            If combSol = "" Then
+            ' Unless the equation holds everywhere, the always-true intervals are the solution,
+            ' with each value found outside them.
+            If trueSets.Count > 0 AndAlso trueSets(0).getInequality <> "All Real Numbers" Then
+                Dim trueSol As String = ""
+                For Each trueSet As SolutionSet In trueSets
+                    trueSol &= trueSet.getInequality & " or "
+                Next
+                For Each mySol As String In Split(combSol, ",")
+                    For Each trueSet As SolutionSet In trueSets
+                        If mySol <> "" AndAlso trueSet.valInInterval(convertIneqSolutionToDecimal(mySol)) Then mySol = ""
+                    Next
+                    If mySol <> "" Then trueSol &= var & "=" & mySol & " or "
+                Next
+                combSol = trueSol.Remove(trueSol.Length - 4)
+            ElseIf combSol = "" Then
                 If isAlwaysTrue Then
                     combSol = "Always True"
                 Else

@@ -157,7 +157,7 @@ Partial Public Class EquationOper
                                 ' Roots of a denominator factor are kept apart as test values,
                                 ' since the expression is undefined there and they cannot belong
                                 ' to the solution set.
-                                If denomFacNum.Contains(currentFactorNum) Then rationalTestVals.Add(tempStr4)
+                                If denomFacNum.Contains(currentFactorNum) Then rationalTestVals.AddRange(tempStr4.Split(","))
                             Else
                                 If tempStr3 = "" Then
                                     tempStr3 = tempStr3 & sH.last

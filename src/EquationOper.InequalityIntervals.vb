@@ -11,6 +11,7 @@ Partial Public Class EquationOper
         Dim dict As New Hashtable
         Dim listOfSol As New ArrayList
         If domain Is Nothing Then domain = New ArrayList
+        If squared Is Nothing Then squared = New ArrayList
 
         ' Entries that still contain a variable are skipped, so only numeric boundaries build the
         ' intervals.
@@ -21,20 +22,21 @@ Partial Public Class EquationOper
                     Dim arrs() As String = Split(s, " and ")
                     For Each s2 As String In arrs
                         tmp = convertIneqSolutionToDecimal(s2)
-                        ' Hashtable.Add raises an exception on a repeated key, so split values
-                        ' must be distinct. The single-value branch below skips repeats instead.
-                        dict.Add(CStr(CDbl(tmp)), New MathString(s2).replaceFrontPlus)
+                        ' A repeated value is skipped.
+                        If dict(CStr(CDbl(tmp))) Is Nothing Then dict.Add(CStr(CDbl(tmp)), New MathString(s2).replaceFrontPlus)
                     Next
                 ElseIf InStr(s, ",") Then
                     Dim arrs() As String = Split(s, ",")
                     For Each s2 As String In arrs
                         tmp = convertIneqSolutionToDecimal(s2)
-                        dict.Add(CStr(CDbl(tmp)), New MathString(s2).replaceFrontPlus)
+                        ' A value found again is a double root: like a root of a squared factor, it
+                        ' does not change the sign (isNegative).
+                        If dict(CStr(CDbl(tmp))) Is Nothing Then dict.Add(CStr(CDbl(tmp)), New MathString(s2).replaceFrontPlus) Else squared.Add(CStr(CDbl(tmp)))
                     Next
                 Else
                     If s <> "" Then
                         tmp = convertIneqSolutionToDecimal(s)
-                        If dict(CStr(CDbl(tmp))) Is Nothing Then dict.Add(CStr(CDbl(tmp)), New MathString(s).replaceFrontPlus)
+                        If dict(CStr(CDbl(tmp))) Is Nothing Then dict.Add(CStr(CDbl(tmp)), New MathString(s).replaceFrontPlus) Else squared.Add(CStr(CDbl(tmp)))
                     End If
                 End If
             End If
@@ -225,15 +227,18 @@ Partial Public Class EquationOper
         arbitrary = "  In this expression, #" & var & "$"
         ' Values that zero a denominator cannot be endpoints, so their inclusive bounds become
         ' strict. For example, with domain value 2, "x>=2" becomes "x>2". The text must match the
-        ' replaceFrontPlus display form used in dict.
+        ' replaceFrontPlus display form used in dict, as a whole bound: the spaces put around
+        ' oper keep 2 from matching in -2, 25 or 2.5.
+        oper = " " & oper & " "
         For Each s As String In domain
             Dim m As String = New MathString(s).replaceFrontPlus()
-            oper = oper.Replace(m & "<=", m & "<")
-            oper = oper.Replace("<=" & m, "<" & m)
-            oper = oper.Replace(m & ">=", m & ">")
-            oper = oper.Replace(">=" & m, ">" & m)
+            oper = oper.Replace(" " & m & "<=", " " & m & "<")
+            oper = oper.Replace("<=" & m & " ", "<" & m & " ")
+            oper = oper.Replace(" " & m & ">=", " " & m & ">")
+            oper = oper.Replace(">=" & m & " ", ">" & m & " ")
             arbitrary &= m & ","
         Next
+        oper = oper.Trim
         If domain.Count > 0 Then
             arbitrary = arbitrary.TrimEnd(","c)
             arbitrary &= "#"
@@ -378,12 +383,12 @@ Partial Public Class EquationOper
                 stepHolder.merge(Me.checkEqual(tmpLeft, tmpRight))
             Else
                 If cEqTxt.equal.IndexOf("<") >= 0 Then
-                    If CSng(tmpLeft) < CSng(tmpRight) Then
+                    If CSng(convertIneqSolutionToDecimal(tmpLeft)) < CSng(convertIneqSolutionToDecimal(tmpRight)) Then
                         stepHolder.add("Always True", "Since #" & cEqTxt.leftSide.str & cEqTxt.equal & cEqTxt.rightSide.str & "#, the equation will always be true.", 1, "", "", False, False, False)
                         stepHolder.problemComplete = True
                     End If
                 ElseIf cEqTxt.equal.IndexOf(">") >= 0 Then
-                    If CSng(tmpLeft) > CSng(tmpRight) Then
+                    If CSng(convertIneqSolutionToDecimal(tmpLeft)) > CSng(convertIneqSolutionToDecimal(tmpRight)) Then
                         stepHolder.add("Always True", "Since #" & cEqTxt.leftSide.str & cEqTxt.equal & cEqTxt.rightSide.str & "#, the equation will always be true.", 1, "", "", False, False, False)
                         stepHolder.problemComplete = True
                     End If

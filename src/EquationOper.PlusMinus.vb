@@ -134,7 +134,8 @@ Partial Public Class EquationOper
                 cSteps.endPoly = cEqTxt.equal & cEqTxt.rightSide.str
                 cSteps.merge(New LogPolyOper(cEqTxt.leftSide.str, probInfo).expand)
             End If
-            Dim expand1 As New EquationStr(cSteps.last)
+            ' The left side as expanded above, or as it stands when it held no log.
+            Dim expand1 As New EquationStr(If(cSteps.last <> "", cSteps.last, cEqTxt.str))
             If cEqTxt.rightSide.hasLog Then
                 cSteps.endPoly = ""
                 cSteps.startPoly = expand1.leftSide.str & cEqTxt.equal
@@ -276,9 +277,9 @@ Partial Public Class EquationOper
                 cSteps.add(equation, "First, substitute in the #++# portion of the #\# to find the first solution.", 1, "", "", False, False, False)
                 cSteps.merge(e1)
                 ' The minus branch uses the flipped sign, so for an inequality the direction
-                ' reverses on this portion.
+                ' reverses on this portion. Minus zero is written +0.
                 equation = cEqTxt.leftSide.str & cEqTxt.flipEqual & cEqTxt.rightSide.str.Replace("\", "-")
-                equation = equation.Replace("-0", "+0")
+                If cEqTxt.rightSide.isZero Then equation = cEqTxt.leftSide.str & cEqTxt.flipEqual & "+0"
                 If cEqTxt.rightSide.numberOfTerms = 1 And cEqTxt.leftSide.numberOfTerms = 1 And Not cEqTxt.leftSide.isComplex Then
                     o2 = equation
                     e2 = New StepHolder(Nothing)

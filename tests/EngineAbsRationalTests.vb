@@ -20,11 +20,14 @@ Public Class EngineAbsRationalTests
     <InlineData("107", "2=|x+3|+2", "x=-3")>
     <InlineData("107", "|2x-1|=((x+|3|))", "x=4,-<F>2/3<f>")>
     <InlineData("107", "|2x-1|=|x-0.5|", "x=0.5")>
+    <InlineData("107", "|x-1|+|x-3|=2", "1<=x<=3")>
+    <InlineData("107", "|x|+|x-3|=|x-1|+|x-2|", "x<=0 or x>=3")>
     <InlineData("205", "<R>32<r>", "4<R>2<r>")>
     <InlineData("205", "(1+<R>2<r>)<E>2<e>", "2<R>2<r>+3")>
     <InlineData("205", "<R><I>3<i>-0.008<r>", "-0.2")>
     <InlineData("206", "<F>(1+<R>2<r>)/(1-<R>2<r>)<f>", "-2<R>2<r>-3")>
     <InlineData("110", "<R>x+3<r>=5", "x=22")>
+    <InlineData("110", "<R>x<r>=log(100)", "x=4")>
     <InlineData("206", "<F>3/<R>2<r><f>", "<F>3<R>2<r>/2<f>")>
     <InlineData("206", "<F><R>2<r>/(<R>2<r>+1)<f>", "-<R>2<r>+2")>
     <InlineData("206", "<F>1/((1+<R>2<r>)(1+<R>3<r>))<f>", "<F><R>6<r>-<R>2<r>-<R>3<r>+1/2<f>")>

@@ -64,6 +64,25 @@ Public Class SolveTests
     End Sub
 
     ''' <summary>
+    ''' Inequalities and plus-or-minus: a value out of the domain opens only the bounds that are
+    ''' that value, a repeated root keeps the sign, constant sides compare as numbers, and the minus
+    ''' branch of a decimal keeps its sign.
+    ''' </summary>
+    <Theory>
+    <InlineData("302", "<F>(x+2)/(x-2)<f><=0", "-2<=x<2")>
+    <InlineData("302", "<F>(x-2.5)/(x-2)<f><=0", "2<x<=2.5")>
+    <InlineData("302", "<F>(x+1)/(x<E>2<e>-2)<f>>=0", "-<R>2<r><x<=-1 or x><R>2<r>")>
+    <InlineData("301", "x<E>3<e>-2<R>2<r>x<E>2<e>+2x>0", "0<x<<R>2<r> or x><R>2<r>")>
+    <InlineData("100", "x<E>2<e>-2x+1>0", "x<1 or x>1")>
+    <InlineData("303", "<F>1/2<f><<F>3/4<f>", "Always True")>
+    <InlineData("102", "(x-0.5)<E>2<e>=4", "x=2.5,-1.5")>
+    Public Sub InequalitiesAndPlusMinusKeepTheirBounds(ByVal id As String, ByVal typed As String, ByVal answer As String)
+        Dim prob As Problem = Solve(id, typed)
+        Assert.True(prob.success)
+        Assert.Equal(answer, prob.results.answer)
+    End Sub
+
+    ''' <summary>
     ''' A problem its topic can't handle ends in the program's own messages, not an exception:
     ''' a solver that fails leaves success False (LoadingTimer_Tick's error message), and one that
     ''' finds nothing leaves only the problem, step 0 (nextStep's "no additional steps").
