@@ -73,6 +73,8 @@ Partial Public Class ComplexAbsExprOper
         If imagPart = "-" Then imagPart = "-1"
         If realPart = "+" Then realPart = "+1"
         If realPart = "-" Then realPart = "-1"
+        ' A purely imaginary number has a real part of 0.
+        If realPart = "" Then realPart = "+0"
         rPart = New PolyStr(realPart)
         iPart = New PolyStr(imagPart)
         Dim result As String = "~("
@@ -120,8 +122,8 @@ Partial Public Class ComplexAbsExprOper
     End Function
     Public Function derivative(ByVal var As String, ByVal implicit As ImplicitInfo, ByVal usedName As System.Collections.ArrayList) As StepHolder Implements IOperations.derivative
         Dim aStep As StepHolder = New StepHolder(Nothing)
-        ' Only the inside of the bars is differentiated.
-        Dim op As PolyOper = New PolyOper(cAbsTxt.insideAbs.str, probInfo)
+        ' The whole expression is differentiated, the bars and the text around them included.
+        Dim op As PolyOper = New PolyOper(cAbsTxt.str, probInfo)
 
         aStep.merge(op.derivative(var, implicit, usedName))
 

@@ -61,4 +61,15 @@ Public Class EngineQuadraticComplexTests
     Public Sub QuadraticFormulaAnswerHoldsBothRoots(ByVal typed As String, ByVal answer As String)
         Assert.StartsWith(answer, SolveTests.Solve("100", typed).results.answer)
     End Sub
+
+    ''' <summary>
+    ''' The modulus of a purely imaginary number takes 0 for its real part (ComplexAbsExprOper.modulus).
+    ''' </summary>
+    <Theory>
+    <InlineData("|3i|", "3")>
+    <InlineData("|-i|", "1")>
+    <InlineData("2|3i|", "6")>
+    Public Sub ModulusOfAnImaginaryNumber(ByVal typed As String, ByVal answer As String)
+        Assert.Equal(answer, SolveTests.Solve("1500", typed).results.answer)
+    End Sub
 End Class

@@ -99,6 +99,17 @@ Public Class OperBaseTests
         Assert.Equal(direct.last, New ExprOper(expr, info, False, False, False, False, False, False, False, False, False, False, False, False, False, False).simplify.last)
     End Sub
 
+    ''' <summary>
+    ''' The derivative of an absolute value of a complex number takes in the bars and the text
+    ''' around them, not the inside alone.
+    ''' </summary>
+    <Theory>
+    <InlineData("+x|+3i|", "+3")>
+    <InlineData("+|+2i|+x", "+1")>
+    Public Sub DerivativeOfAModulusKeepsItsFactors(expr As String, derivative As String)
+        Assert.Equal(derivative, New ComplexAbsExprOper(expr, New ProblemInfo).derivative("x", New ImplicitInfo, New ArrayList).last)
+    End Sub
+
     <Fact>
     Public Sub InterfaceCallReachesAMethodWithoutImplements()
         Dim dv As IOperations = New ComplexExprOper("(+x^2^-1)/(+x-1)", New ProblemInfo)
