@@ -149,7 +149,7 @@ Public Class ComplexRootPolyOper
         'return holder for this step
         Dim sh As New StepHolder(Nothing)
 
-        'number of insideroots with negative numbers
+        'number of square roots with negative numbers inside
         Dim negCount As Integer
         Dim complexMult As New ComplexPolyStr(rootMult)
         Dim rootStr As RootExprStr
@@ -190,10 +190,10 @@ Public Class ComplexRootPolyOper
 
                     'check if insideroot is a negative number
                     If rootStr.insideRoot.numberOfTerms = 1 And rootStr.insideRoot.getExpr(0).isNegative Then
-                        negCount += 1
-                        ' The radicand is stored as its absolute value in parentheses, and the
-                        ' sign is handled only through negCount.
-                        numTable.Add(rootStr.index, "(" & rootStr.insideRoot.getExpr(0).abs & ")")
+                        ' The radicand keeps its sign. Only square roots are counted in negCount,
+                        ' as two negatives under them multiply to a negative, not a positive.
+                        If rootStr.index = 2 Then negCount += 1
+                        numTable.Add(rootStr.index, "(" & rootStr.insideRoot.getExpr(0).str & ")")
 
                         'not a negative number
                     Else
@@ -205,8 +205,8 @@ Public Class ComplexRootPolyOper
 
                     'change for negative roots multiply properly
                     If rootStr.insideRoot.numberOfTerms = 1 And rootStr.insideRoot.getExpr(0).isNegative Then
-                        negCount += 1
-                        numTable(rootStr.index) = CStr(numTable(rootStr.index)) & "(" & rootStr.insideRoot.getExpr(0).abs & ")"
+                        If rootStr.index = 2 Then negCount += 1
+                        numTable(rootStr.index) = CStr(numTable(rootStr.index)) & "(" & rootStr.insideRoot.getExpr(0).str & ")"
                     Else
                         numTable(rootStr.index) = CStr(numTable(rootStr.index)) & "(" & rootStr.insideRoot.str & ")"
                     End If
@@ -223,8 +223,9 @@ Public Class ComplexRootPolyOper
                 'include the indice and insideroot for the simplify
                 stR = "~;" & CStr(index) & ";(" & CStr(numTable(index)) & ")~"
 
-                'multiply negatives under the roots
-                If negCount = 2 Then
+                'multiply negatives under the square roots: each pair is i*i, so -1; one left over
+                'keeps its sign under the root
+                If index = 2 And negCount Mod 4 >= 2 Then
                     stR = "-" & stR
                 End If
 

@@ -60,6 +60,20 @@ Public Class SimplifyTests
     ''' Like terms whose second coefficient is positive are added, as the sum shows, even when the
     ''' first is negative.
     ''' </summary>
+    ''' <summary>
+    ''' Radicands keep their signs when roots are multiplied (ComplexRootPolyOper.multiplyInsideRoots):
+    ''' one or three negatives under square roots leave a factor of i, and a cube root of a negative
+    ''' stays negative.
+    ''' </summary>
+    <Theory>
+    <InlineData("<R>-2<r>*<R>3<r>", "i<R>6<r>")>
+    <InlineData("<R>-2<r>*<R>-3<r>*<R>-5<r>", "-i<R>30<r>")>
+    <InlineData("<R><I>3<i>-2<r>*<R><I>3<i>4<r>", "-2")>
+    <InlineData("<R><I>3<i>-2<r>*<R><I>3<i>-4<r>", "2")>
+    Public Sub ProductsOfRootsOfNegatives(ByVal typed As String, ByVal answer As String)
+        Assert.Equal(answer, SolveTests.Solve("205", typed).results.answer)
+    End Sub
+
     <Fact>
     Public Sub LikeTermsWithAPositiveSecondTermAreAdded()
         Dim prob As Problem = SolveTests.Solve("203", "-3x+5x")
