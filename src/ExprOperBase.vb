@@ -917,7 +917,7 @@ Public MustInherit Class ExprOperBase
     ''' to subNum. If var still appears in the result, an empty StepHolder is returned.
     ''' </summary>
     Public Function backSub(ByVal full As ComplexExprStr, ByVal var As String, ByVal subV As String, ByVal intStr As IntegralStr, _
-                ByVal noBar As Boolean, Optional ByVal saveItDontMultiplyThis As String = "NOTHING", Optional ByVal solveForVar As Boolean = False) As StepHolder
+                ByVal noBar As Boolean, Optional ByVal saveItDontMultiplyThis As String = "NOTHING", Optional ByVal solveForVar As Boolean = True) As StepHolder
 
         Dim returnVal As New StepHolder(Nothing)
         Dim eqD As String

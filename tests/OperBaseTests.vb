@@ -110,6 +110,16 @@ Public Class OperBaseTests
         Assert.Equal(derivative, New ComplexAbsExprOper(expr, New ProblemInfo).derivative("x", New ImplicitInfo, New ArrayList).last)
     End Sub
 
+    ''' <summary>
+    ''' backSub solves for the variable unless told not to: the default call gets as far as the
+    ''' explicit one, to writing the integral, which the calculus edition's IntegralStr does.
+    ''' </summary>
+    <Fact>
+    Public Sub BackSubSolvesForTheVariableByDefault()
+        Dim op As New RootExprOper("+~;2;(+x+1)~", New ProblemInfo)
+        Assert.Throws(Of NotSupportedException)(Function() op.backSub(New ComplexExprStr("+~;2;(+x+1)~"), "x", "~;2;(+x+1)~", New IntegralStr, False))
+    End Sub
+
     <Fact>
     Public Sub InterfaceCallReachesAMethodWithoutImplements()
         Dim dv As IOperations = New ComplexExprOper("(+x^2^-1)/(+x-1)", New ProblemInfo)
