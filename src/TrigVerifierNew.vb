@@ -39,8 +39,8 @@ Public Class TrigVerifierNew
 
     ''' <summary>
     ''' Renames variables in varList order to x, y and onward. For example, the first variable
-    ''' becomes x (AscW("x") + 0) and the second becomes y. Replace is plain text replacement over
-    ''' the whole equation.
+    ''' becomes x (AscW("x") + 0) and the second becomes y. Each letter is renamed where it stood in
+    ''' eq, so function names and letters already renamed stay as they are.
     ''' </summary>
     Function changeToStandardVars(ByVal eq As EquationStr) As EquationStr
         Dim n As Integer
@@ -48,7 +48,9 @@ Public Class TrigVerifierNew
         Dim ret As String = eq.str
         For Each oldVar In eq.varList()
             stan = Chr(AscW("x") + n)
-            ret = ret.Replace(oldVar, stan)
+            For Each found As MathString.FoundVar In eq.initStr.findVars
+                If found.letter = oldVar Then Mid(ret, found.pos + 1, 1) = stan
+            Next
             n += 1
         Next
         Return New EquationStr(ret)

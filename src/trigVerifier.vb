@@ -33,7 +33,11 @@ Public Class TrigVerifier
         For Each Str As String In eq.varList
             ' Asc("x") is 120, so the counter offsets from it: 0 gives "x", 1 gives 121 = "y".
             updateVar = Chr(Asc("x") + x)
-            retText = retText.Replace(Str, updateVar)
+            ' Each letter is renamed where it stood in eq, so function names and letters already
+            ' renamed are not hit again.
+            For Each found As MathString.FoundVar In eq.initStr.findVars
+                If found.letter = Str Then Mid(retText, found.pos + 1, 1) = updateVar
+            Next
             x += 1
         Next
         Return New EquationStr(retText)

@@ -129,4 +129,15 @@ Public Class OperBaseTests
         Assert.Equal(0, dv.sumDifference.stepCount)
     End Sub
 
+    ''' <summary>
+    ''' The trig verifiers rename each variable once, where it stands, and leave function names alone.
+    ''' </summary>
+    <Theory>
+    <InlineData("+@cost&=+@tant&", "+@cosx&=+@tanx&")>
+    <InlineData("+@siny&=+@cosx&", "+@sinx&=+@cosy&")>
+    Public Sub TrigVerifiersRenameEachVariableOnce(eq As String, renamed As String)
+        Assert.Equal(renamed, New TrigVerifier(eq, New ProblemInfo, True).changeToStandardVars(New EquationStr(eq)).str)
+        Assert.Equal(renamed, New TrigVerifierNew(eq, New ProblemInfo, True, New MultiClassPerceptron(2)).changeToStandardVars(New EquationStr(eq)).str)
+    End Sub
+
 End Class
