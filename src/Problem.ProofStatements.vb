@@ -289,7 +289,7 @@ Partial Public Class Problem
 
     End Function
 
-    Public Function getProofStatement2(ByVal getTrue As Boolean) As String
+    Public Function getProofStatement2(ByVal getTrue As Boolean, ByVal tmpId As Integer) As String
         Dim skipPos As Boolean = Not getTrue
         ' Randomize reseeds Rnd from the system timer on every call.
         Randomize()
@@ -299,7 +299,7 @@ Partial Public Class Problem
         Dim id1, id2 As Integer
         Dim newId1, newId2 As String
         Dim goForever As Boolean
-        Dim i, tmpId, target As Integer
+        Dim i, target As Integer
         Dim tmpGo As Boolean
 
         Dim j As Integer
