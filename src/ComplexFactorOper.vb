@@ -794,11 +794,12 @@ Public Class ComplexFactorOper
                     End If
                     Return tempHolder
                 Else
-                    'base is one term and a power is a decimal
+                    'the base is constant, so its value is raised to the decimal power;
+                    'a negative value has no real power and is left as it is
                     Dim newVal As Double
                     line = "Expand the exponent to the term inside the parentheses."
-                    newVal = (fact.insideParen.str ^ CSng(fact.power.str))
-                    newAnswer = newVal
+                    newVal = (New PolyOper(fact.insideParen.str, probInfo).simplify.last ^ CSng(fact.power.str))
+                    If Not Double.IsNaN(newVal) Then newAnswer = newVal
                 End If
 
             ElseIf Not fact.power.insideParen.isComplex And Not fact.power.insideParen.hasFraction And Not fact.power.insideParen.hasVariable Then

@@ -74,6 +74,17 @@ Public Class SimplifyTests
         Assert.Equal(answer, SolveTests.Solve("205", typed).results.answer)
     End Sub
 
+    ''' <summary>
+    ''' A constant base of several terms under a decimal power is raised by its value
+    ''' (ComplexFactorOper.expandFactor); a negative value, with no real power, is left.
+    ''' </summary>
+    <Theory>
+    <InlineData("+(+1+2)^+1.5^", "+(5.19615242270663)")>
+    <InlineData("+(+1-3)^+0.5^", "")>
+    Public Sub ConstantSumsToADecimalPower(ByVal text As String, ByVal result As String)
+        Assert.Equal(result, New ComplexFactorOper(text, New ProblemInfo, False).expandExp(False).last)
+    End Sub
+
     <Fact>
     Public Sub LikeTermsWithAPositiveSecondTermAreAdded()
         Dim prob As Problem = SolveTests.Solve("203", "-3x+5x")
