@@ -62,11 +62,12 @@ Public Class SolutionSet
         'take in inequality as inEquality.
         If inEquality.IndexOf("or") > 0 Then
             Dim set1 As New SolutionSet(inEquality.Replace(" or ", "?").Split(CChar("?"))(0).Replace(" ", "").Replace("or", ""))
-
-            Dim set2 As New SolutionSet(inEquality.Replace(" or ", "?").Split(CChar("?"))(1).Replace(" ", "").Replace("or", ""))
             sets.Add(set1)
-            ' A second piece that parses to no solution is dropped, leaving only the first piece.
-            If set2._noSolution = False Then sets.Add(set2)
+            For p As Integer = 1 To inEquality.Replace(" or ", "?").Split(CChar("?")).Length - 1
+                Dim set2 As New SolutionSet(inEquality.Replace(" or ", "?").Split(CChar("?"))(p).Replace(" ", "").Replace("or", ""))
+                ' A later piece that parses to no solution is dropped.
+                If set2._noSolution = False Then sets.Add(set2)
+            Next
             _var = set1._var
         ElseIf inEquality.IndexOf("$") > 0 Then
             Dim tEquation As New EquationStr(inEquality)
@@ -91,9 +92,11 @@ Public Class SolutionSet
             Dim tSet2 As SolutionSet
             tSet1 = New SolutionSet(subSet1)
             tSet2 = New SolutionSet(subSet2)
-            ' An "and" inequality is the intersection of its two sides. Only the first two pieces
-            ' of the split are used.
+            ' An "and" inequality is the intersection of its pieces, taken two at a time.
             Dim tSet3 As SolutionSet = tSet1.getIntersection(tSet2)
+            For p As Integer = 2 To strIn.Replace("and", "?").Split(CChar("?")).Length - 1
+                tSet3 = tSet3.getIntersection(New SolutionSet(strIn.Replace("and", "?").Split(CChar("?"))(p)))
+            Next
 
             ' The bounds go through the properties so the Single copies are recomputed.
             Me.leftBound = tSet3.leftBound
@@ -186,7 +189,7 @@ Public Class SolutionSet
                 'have to consider the possibility of weird sets and messing up combining it.
                 '7-8-06
                 Dim visited As New Hashtable
-                Dim tString As String
+                Dim pairSet As SolutionSet
                 Dim setsIn As SolutionSet
 
                 For x As Integer = 0 To sets.Count - 1
@@ -197,19 +200,21 @@ Public Class SolutionSet
                         ' (1,2).
                         If x <> a And Not visited(CStr(x) & CStr(a)) And Not visited(CStr(a) & CStr(x)) Then
 
-                            Dim set1 As SolutionSet = CType(sets(x), SolutionSet)
-                            Dim set2 As SolutionSet = CType(sets(a), SolutionSet)
+                            ' Each complement is parsed again, so one printed with "or" becomes subsets.
+                            Dim set1 As New SolutionSet(CType(sets(x), SolutionSet).opposite.getInequality)
+                            Dim set2 As New SolutionSet(CType(sets(a), SolutionSet).opposite.getInequality)
 
                             ' By De Morgan, the complement of "A or B" is "not A and not B". Each
                             ' pair's intersection of complements is built, and the results are
-                            ' joined by union.
-                            tString = set1.opposite.getInequality & " and " & set2.opposite.getInequality
+                            ' intersected too. getIntersection is called on the side holding subsets.
+                            If set2.hasSets Then pairSet = set2.getIntersection(set1) Else pairSet = set1.getIntersection(set2)
                             visited(CStr(x) & CStr(a)) = True
                             If setsIn Is Nothing Then
-                                setsIn = New SolutionSet(tString)
+                                setsIn = pairSet
+                            ElseIf setsIn.hasSets Then
+                                setsIn = setsIn.getIntersection(pairSet)
                             Else
-                                setsIn = setsIn.getUnion(New SolutionSet(tString))
-
+                                setsIn = pairSet.getIntersection(setsIn)
                             End If
                         End If
 
@@ -225,6 +230,9 @@ Public Class SolutionSet
                 If _noSolution Or getInequality = "No Solution" Then
                     tSetout = New SolutionSet("-Infinity", "Infinity", _var)
                     Return tSetout
+                ElseIf getInequality = "All Real Numbers" Then
+                    ' Bounds in reverse order make the empty set.
+                    Return New SolutionSet("Infinity", "-Infinity", _var)
                 Else
                     Dim eq As New MultiIneqStr(Me.getInequality)
                     'so if the equality is single sided. then 
@@ -239,7 +247,8 @@ Public Class SolutionSet
                         Return tSet.getUnion(tSet2)
                     Else
                         Dim opEquality As New EquationStr(Me.getInequality)
-                        Dim tInequality As String = opEquality.leftSide.str & changeEqual(opEquality.flipEqual) & opEquality.rightSide.str
+                        ' A single point's complement is every other number, "$" (not equal).
+                        Dim tInequality As String = opEquality.leftSide.str & IIf(opEquality.equal = "=", "$", changeEqual(opEquality.flipEqual)) & opEquality.rightSide.str
                         'That should do it...
                         Return New SolutionSet(tInequality)
                     End If

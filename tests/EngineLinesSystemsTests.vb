@@ -125,8 +125,22 @@ Public Class EngineLinesSystemsTests
     <InlineData("x<-2 or x>2", "-2<=x<=2")>
     <InlineData("No Solution", "All Real Numbers")>
     <InlineData("2<y<-3", "All Real Numbers")>
+    <InlineData("x<=2 and x>=2", "x<2 or x>2")>
+    <InlineData("x<-5 or -1<x<1 or x>5", "-5<=x<=-1 or 1<=x<=5")>
+    <InlineData("-5<x<-1 or 1<x<5", "x<=-5 or -1<=x<=1 or x>=5")>
     Public Sub ComplementOfASet(ByVal typed As String, ByVal answer As String)
         Assert.Equal(answer, New SolutionSet(typed).opposite.getInequality)
+    End Sub
+
+    <Fact>
+    Public Sub TheComplementOfEveryNumberKeepsItsVariable()
+        Assert.Equal("x<3", New SolutionSet("x>-Infinity").opposite.getUnion(New SolutionSet("x<3")).getInequality)
+    End Sub
+
+    <Fact>
+    Public Sub EveryJoinedPieceIsRead()
+        Assert.Equal("(-INFINITY,-5) U (-1,1) U (5,INFINITY)", New SolutionSet("x<-5 or -1<x<1 or x>5").getSetNotation)
+        Assert.Equal("2<=x<=5", New SolutionSet("x>=1 and x<=5 and x>=2").getInequality)
     End Sub
 
     ''' <summary>
