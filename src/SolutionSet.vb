@@ -598,14 +598,14 @@ Public Class SolutionSet
                     'so if set 2's left side is in set two's range. then set one is greater and should be used all the time. 
                     'If If set two's left side is to right of set one's then.. this could be the same for infinity. as well.
                     If set2.leftDouble < set1.leftDouble And set2.rightDouble > set1.leftDouble Then 'as in the num
-                        tSet.leftBound = set2.leftBound : tSet.rightBound = "Infinity"
+                        tSet.leftBound = set2.leftBound : tSet.rightBound = "Infinity" : tSet.leftInclusive = set2.leftInclusive
                         Return tSet 'then there is some contiguity... and one of them goes all the way through. 
                     ElseIf set2.rightDouble < set1.leftDouble Then ' does not have any overlap in this if set 2 is greater.
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
                     ElseIf set2.rightDouble = set1.leftDouble Then
-                        If set2.leftInclusive Or set1.rightInclusive Then
-                            tSet.leftBound = set2.leftBound : tSet.rightBound = "Infinity"
+                        If set2.rightInclusive Or set1.leftInclusive Then
+                            tSet.leftBound = set2.leftBound : tSet.rightBound = "Infinity" : tSet.leftInclusive = set2.leftInclusive
                             Return tSet
                         Else
                             tSet.sets.Add(set2)
@@ -615,7 +615,7 @@ Public Class SolutionSet
                         'overall set. but what should we be able to equate set one to?  Set one obviously, but somehow it has to 
                         'work its way back down, down, down the or hierarchy. 
                         'we should have a hold of the or set. so we should just set it to that one.
-                        tSet.leftBound = set1.leftBound : tSet.rightBound = set1.rightBound
+                        tSet.leftBound = set1.leftBound : tSet.rightBound = set1.rightBound : tSet.leftInclusive = set1.leftInclusive
                     Else
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -641,7 +641,7 @@ Public Class SolutionSet
                             tSet.sets.Add(set1)
                         End If
                     ElseIf set2.rightDouble < set1.rightDouble Then
-                        tSet.leftBound = set1.leftBound : tSet.rightBound = set1.rightBound
+                        tSet.leftBound = set1.leftBound : tSet.rightBound = set1.rightBound : tSet.rightInclusive = set1.rightInclusive
                     Else
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -652,21 +652,21 @@ Public Class SolutionSet
                     If set1.leftDouble < set2.leftDouble And set1.rightDouble > set2.leftDouble Then 'as in the num
                         'when set2 is greater than set one's left double and less than set one's right double, and set one's left is 
                         'smaller than set two's left. 
-                        tSet.leftBound = set1.leftBound : tSet.rightBound = "Infinity"
+                        tSet.leftBound = set1.leftBound : tSet.rightBound = "Infinity" : tSet.leftInclusive = set1.leftInclusive
                         Return tSet
                     ElseIf set1.rightDouble < set2.leftDouble Then
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
                     ElseIf set1.rightDouble = set2.leftDouble Then
-                        If set1.leftInclusive Or set2.rightInclusive Then
-                            tSet.leftBound = set1.leftBound : tSet.rightBound = "Infinity"
+                        If set1.rightInclusive Or set2.leftInclusive Then
+                            tSet.leftBound = set1.leftBound : tSet.rightBound = "Infinity" : tSet.leftInclusive = set1.leftInclusive
                             Return tSet
                         Else
                             tSet.sets.Add(set2)
                             tSet.sets.Add(set1)
                         End If
                     ElseIf set1.leftDouble > set2.leftDouble Then
-                        tSet.leftBound = set2.leftBound : tSet.rightBound = set2.rightBound
+                        tSet.leftBound = set2.leftBound : tSet.rightBound = set2.rightBound : tSet.leftInclusive = set2.leftInclusive
                     Else 'if it escapes the other conditions and has to be the least if left.  4-15-07 set2. 
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -687,7 +687,7 @@ Public Class SolutionSet
                             tSet.sets.Add(set1)
                         End If
                     ElseIf set1.rightDouble < set2.rightDouble Then
-                        tSet.leftBound = set2.leftBound : tSet.rightBound = set2.rightBound
+                        tSet.leftBound = set2.leftBound : tSet.rightBound = set2.rightBound : tSet.rightInclusive = set2.rightInclusive
                     Else
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)

@@ -76,6 +76,20 @@ Public Class EngineAbsRationalTests
     End Sub
 
     ''' <summary>
+    ''' A union with an "or" set merges a piece with a ray only where the point between them is in
+    ''' one of the two, and the merged set keeps the piece's closed end.
+    ''' </summary>
+    <Theory>
+    <InlineData("1<=x<3 or x>10", "x>3", "[1,3) U (3,INFINITY) U (10,INFINITY)")>
+    <InlineData("x>3", "1<=x<3 or x>10", "(3,INFINITY) U [1,3) U (10,INFINITY)")>
+    <InlineData("1<=x<=3 or x>10", "x>3", "[1,INFINITY)")>
+    <InlineData("1<=x<3 or x>10", "x>2", "[1,INFINITY)")>
+    <InlineData("x>2", "1<=x<3 or x>10", "[1,INFINITY)")>
+    Public Sub UnionAtASharedBound(ByVal a As String, ByVal b As String, ByVal setNotation As String)
+        Assert.Equal(setNotation, New SolutionSet(a).getUnion(New SolutionSet(b)).getSetNotation)
+    End Sub
+
+    ''' <summary>
     ''' "$" (not equal) is the relation findDomain hands to SolutionSet ("x$+2").
     ''' </summary>
     <Fact>
