@@ -534,6 +534,7 @@ Public Class SolutionSet
 
             Dim sets1, sets2 As New ArrayList
             Dim tSet As New SolutionSet
+            tSet._var = _var
             If solSet.hasSets Then
                 sets1 = solSet.sets
             Else
@@ -615,7 +616,7 @@ Public Class SolutionSet
                         'overall set. but what should we be able to equate set one to?  Set one obviously, but somehow it has to 
                         'work its way back down, down, down the or hierarchy. 
                         'we should have a hold of the or set. so we should just set it to that one.
-                        tSet.leftBound = set1.leftBound : tSet.rightBound = set1.rightBound : tSet.leftInclusive = set1.leftInclusive
+                        tSet.sets.Add(set1)
                     Else
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -641,7 +642,7 @@ Public Class SolutionSet
                             tSet.sets.Add(set1)
                         End If
                     ElseIf set2.rightDouble < set1.rightDouble Then
-                        tSet.leftBound = set1.leftBound : tSet.rightBound = set1.rightBound : tSet.rightInclusive = set1.rightInclusive
+                        tSet.sets.Add(set1)
                     Else
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -666,7 +667,7 @@ Public Class SolutionSet
                             tSet.sets.Add(set1)
                         End If
                     ElseIf set1.leftDouble > set2.leftDouble Then
-                        tSet.leftBound = set2.leftBound : tSet.rightBound = set2.rightBound : tSet.leftInclusive = set2.leftInclusive
+                        tSet.sets.Add(set2)
                     Else 'if it escapes the other conditions and has to be the least if left.  4-15-07 set2. 
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -687,7 +688,7 @@ Public Class SolutionSet
                             tSet.sets.Add(set1)
                         End If
                     ElseIf set1.rightDouble < set2.rightDouble Then
-                        tSet.leftBound = set2.leftBound : tSet.rightBound = set2.rightBound : tSet.rightInclusive = set2.rightInclusive
+                        tSet.sets.Add(set2)
                     Else
                         tSet.sets.Add(set2)
                         tSet.sets.Add(set1)
@@ -745,7 +746,7 @@ Public Class SolutionSet
                 ElseIf leftDouble < solSet.leftDouble Then
                     locLeftS = leftBound : locLeftSIncl = Me.leftInclusive
                 Else
-                    locLeftS = solSet.leftBound : locLeftSIncl = CBool(solSet.leftInclusive)
+                    locLeftS = solSet.leftBound : locLeftSIncl = solSet.leftInclusive Or (leftInclusive And leftDouble = solSet.leftDouble)
                 End If
                 ' An open end at infinity is never inclusive.
                 If solSet.rightBound = "Infinity" Or rightBound = "Infinity" Then
@@ -753,7 +754,7 @@ Public Class SolutionSet
                 ElseIf rightDouble > solSet.rightDouble Then
                     locRightS = Me.rightBound : locRightSIncl = Me.rightInclusive
                 Else
-                    locRightS = solSet.rightBound : locRightSIncl = CBool(solSet.rightInclusive)
+                    locRightS = solSet.rightBound : locRightSIncl = solSet.rightInclusive Or (rightInclusive And rightDouble = solSet.rightDouble)
                 End If
                 getUnion = New SolutionSet(locLeftS, locRightS, _var)
                 getUnion.leftInclusive = locLeftSIncl
