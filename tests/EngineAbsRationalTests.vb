@@ -90,25 +90,6 @@ Public Class EngineAbsRationalTests
     End Sub
 
     ''' <summary>
-    ''' Two inequalities joined by a union (topic "Compound Inequalities"): a piece that holds the
-    ''' other side's piece stays beside the other pieces, a merged set keeps its variable, and at
-    ''' an equal bound the closed end is kept.
-    ''' </summary>
-    <Theory>
-    <InlineData("x<E>2<e>-4>0<Z>U<z>x-1>=0", "x>=1 or x<-2")>
-    <InlineData("x<E>2<e>-4>0<Z>U<z>x<E>2<e>-1>0", "x>1 or x<-1")>
-    <InlineData("x<E>2<e>-4>0<Z>U<z>3<x<5", "x>2 or x<-2")>
-    <InlineData("x<E>2<e>-8x+15>0<Z>U<z>1<=x<=2", "x<3 or x>5")>
-    <InlineData("x>=3<Z>U<z>x<E>3<e>-12x<E>2<e>+44x-48>0", "x>2")>
-    <InlineData("x>=1<Z>U<z>x>1", "x>=1")>
-    <InlineData("x<=5<Z>U<z>x<5", "x<=5")>
-    Public Sub AUnionKeepsEveryPiece(ByVal typed As String, ByVal answer As String)
-        Dim prob As Problem = SolveTests.Solve("6", typed)
-        Assert.True(prob.success)
-        Assert.Equal(answer, prob.results.answer)
-    End Sub
-
-    ''' <summary>
     ''' "$" (not equal) is the relation findDomain hands to SolutionSet ("x$+2").
     ''' </summary>
     <Fact>

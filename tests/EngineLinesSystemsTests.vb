@@ -55,6 +55,13 @@ Public Class EngineLinesSystemsTests
     <InlineData("1<=-2x+3<5", "-1<x<=1")>
     <InlineData("x>1<Z>X<z>x<5", "1<x<5")>
     <InlineData("2x+1<-1<Z>U<z>x-3>0", "x<-1 or x>3")>
+    <InlineData("x<E>2<e>-4>0<Z>U<z>x-1>=0", "x>=1 or x<-2")>
+    <InlineData("x<E>2<e>-4>0<Z>U<z>x<E>2<e>-1>0", "x>1 or x<-1")>
+    <InlineData("x<E>2<e>-4>0<Z>U<z>3<x<5", "x>2 or x<-2")>
+    <InlineData("x<E>2<e>-8x+15>0<Z>U<z>1<=x<=2", "x<3 or x>5")>
+    <InlineData("x>=3<Z>U<z>x<E>3<e>-12x<E>2<e>+44x-48>0", "x>2")>
+    <InlineData("x>=1<Z>U<z>x>1", "x>=1")>
+    <InlineData("x<=5<Z>U<z>x<5", "x<=5")>
     <InlineData("8>=-2x+2>=-4", "-3<=x<=3")>
     <InlineData("2<y<-3", "No Solution")>
     <InlineData("4<=c<=4", "c=4")>
