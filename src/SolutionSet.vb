@@ -63,8 +63,9 @@ Public Class SolutionSet
         If inEquality.IndexOf("or") > 0 Then
             Dim set1 As New SolutionSet(inEquality.Replace(" or ", "?").Split(CChar("?"))(0).Replace(" ", "").Replace("or", ""))
             sets.Add(set1)
-            For p As Integer = 1 To inEquality.Replace(" or ", "?").Split(CChar("?")).Length - 1
-                Dim set2 As New SolutionSet(inEquality.Replace(" or ", "?").Split(CChar("?"))(p).Replace(" ", "").Replace("or", ""))
+            Dim orPieces() As String = inEquality.Replace(" or ", "?").Split(CChar("?"))
+            For p As Integer = 1 To orPieces.Length - 1
+                Dim set2 As New SolutionSet(orPieces(p).Replace(" ", "").Replace("or", ""))
                 ' A later piece that parses to no solution is dropped.
                 If set2._noSolution = False Then sets.Add(set2)
             Next
@@ -94,8 +95,9 @@ Public Class SolutionSet
             tSet2 = New SolutionSet(subSet2)
             ' An "and" inequality is the intersection of its pieces, taken two at a time.
             Dim tSet3 As SolutionSet = tSet1.getIntersection(tSet2)
-            For p As Integer = 2 To strIn.Replace("and", "?").Split(CChar("?")).Length - 1
-                tSet3 = tSet3.getIntersection(New SolutionSet(strIn.Replace("and", "?").Split(CChar("?"))(p)))
+            Dim andPieces() As String = strIn.Replace("and", "?").Split(CChar("?"))
+            For p As Integer = 2 To andPieces.Length - 1
+                tSet3 = tSet3.getIntersection(New SolutionSet(andPieces(p)))
             Next
 
             ' The bounds go through the properties so the Single copies are recomputed.

@@ -46,9 +46,10 @@ Public Class TrigVerifierNew
         Dim n As Integer
         Dim stan, oldVar As String
         Dim ret As String = eq.str
+        Dim foundVars As ArrayList = eq.initStr.findVars
         For Each oldVar In eq.varList()
             stan = Chr(AscW("x") + n)
-            For Each found As MathString.FoundVar In eq.initStr.findVars
+            For Each found As MathString.FoundVar In foundVars
                 If found.letter = oldVar Then Mid(ret, found.pos + 1, 1) = stan
             Next
             n += 1

@@ -28,6 +28,7 @@ Public Class TrigVerifier
     ''' </summary>
     Public Function changeToStandardVars(ByVal eq As EquationStr) As EquationStr
         Dim retText As String = eq.str
+        Dim foundVars As ArrayList = eq.initStr.findVars
         Dim x As Integer
         Dim updateVar As String
         For Each Str As String In eq.varList
@@ -35,7 +36,7 @@ Public Class TrigVerifier
             updateVar = Chr(Asc("x") + x)
             ' Each letter is renamed where it stood in eq, so function names and letters already
             ' renamed are not hit again.
-            For Each found As MathString.FoundVar In eq.initStr.findVars
+            For Each found As MathString.FoundVar In foundVars
                 If found.letter = Str Then Mid(retText, found.pos + 1, 1) = updateVar
             Next
             x += 1
